@@ -1,0 +1,66 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents بToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents تحلیلخطاهاToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents یToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents نمایشگزارشToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ذخیرهنقشهToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents راهنماToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents یادداشتهایفنیToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents راهنماینرمافزارToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents وبسایتنرمافزارToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents دربارهToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents دربارهنرمافزارToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabel2 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabel3 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabel4 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabel5 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBox12 As System.Windows.Forms.GroupBox
+    Friend WithEvents txteY As System.Windows.Forms.TextBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents txteX As System.Windows.Forms.TextBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents BtnCol As System.Windows.Forms.Button
+    Friend WithEvents lblColType As System.Windows.Forms.Label
+    Friend WithEvents rdoNineDeg As System.Windows.Forms.RadioButton
+    Friend WithEvents rdoZeroDeg As System.Windows.Forms.RadioButton
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents MyZed As ZedGraph.ZedGraphControl
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents txtBY As System.Windows.Forms.TextBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents txtBX As System.Windows.Forms.TextBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents txttB As System.Windows.Forms.TextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents txtBoltNY As System.Windows.Forms.TextBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents txtBoltNX As System.Windows.Forms.TextBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents txtBoltCover As System.Windows.Forms.TextBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents cmbBoltDiam As System.Windows.Forms.ComboBox
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents DataGrid1 As System.Windows.Forms.DataGridView
+    Friend WithEvents Column4 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column2 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column3 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents txthS As System.Windows.Forms.TextBox
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents txttS As System.Windows.Forms.TextBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox5 As System.Windows.Forms.GroupBox
+    Friend WithEvents txtStiffDist As System.Windows.Forms.TextBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents rdoParallelY As System.Windows.Forms.RadioButton
+
+End Class
