@@ -357,7 +357,7 @@ Module Module1
         ' The viewer starts only when the link file exists. The quotes keep a path with spaces as
         ' one argument, and "hide 0" is passed as is.
         If File.Exists(My.Application.CommandLineArgs(0).TrimEnd(".csv".ToCharArray) & "-LINKS.csv") Then
-            Process.Start(My.Application.Info.DirectoryPath & "\SpringFilterGUI.exe", """" & My.Application.CommandLineArgs(0).TrimEnd(".csv".ToCharArray) & "-LINKS.csv"" hide 0")
+            Process.Start(Path.Combine(My.Application.Info.DirectoryPath, "SpringFilterGUI.exe"), """" & My.Application.CommandLineArgs(0).TrimEnd(".csv".ToCharArray) & "-LINKS.csv"" hide 0")
         End If
 
 theEnd:
