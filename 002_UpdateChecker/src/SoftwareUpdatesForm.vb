@@ -422,13 +422,13 @@ Public Class SoftwareUpdatesForm
         ' GDI indices for logical pixels per inch across and down; 96 dpi is the 100% baseline.
         Dim LOGPIXELSX As Integer = 88
         Dim LOGPIXELSY As Integer = 90
-        ' The screen device context from GetDC(0) has to be handed back with ReleaseDC below.
-        Dim hDC As Integer = GetDC(0)
+        ' The screen's Graphics has to be disposed below.
+        Dim hDC As Graphics = Graphics.FromHwnd(IntPtr.Zero)
         ' The ratio is rounded to a whole number with banker's rounding: 96 dpi gives 1, 120 dpi
         ' (1.25) also gives 1, 144 dpi (1.5) gives 2, and 192 dpi gives 2.
-        dpiScaleX = CInt(GetDeviceCaps(hDC, LOGPIXELSX) / 96.0)
-        dpiScaleY = CInt(GetDeviceCaps(hDC, LOGPIXELSY) / 96.0)
-        ReleaseDC(0, hDC)
+        dpiScaleX = CInt(hDC.DpiX / 96.0)
+        dpiScaleY = CInt(hDC.DpiY / 96.0)
+        hDC.Dispose()
     End Sub
 
     ''' <summary>

@@ -155,6 +155,7 @@ Public Module Utilities
         'Determine operating system is 32 or 64 bit.
         Dim localMachineRegKey As RegistryKey = Registry.LocalMachine
         Dim mySubKey As RegistryKey = localMachineRegKey.OpenSubKey("Hardware\Description\System\CentralProcessor\0")
+        If mySubKey Is Nothing Then Return Environment.Is64BitOperatingSystem
         Dim processorRegValue As String = mySubKey.GetValue("Identifier").ToString
         If processorRegValue.Contains("x86") Then
             'Is 32bit.
@@ -255,7 +256,7 @@ Public Module Utilities
                     Select Case x.Item("Type").InnerText
                         Case = "What's New"
                             intReturnValue = x.Item("thumbnail-news").InnerText.LastIndexOf("/") ' the last forward slash
-                            strFile = c & "\" & x.Item("thumbnail-news").InnerText.Substring(intReturnValue + 1)
+                            strFile = c & Path.DirectorySeparatorChar & x.Item("thumbnail-news").InnerText.Substring(intReturnValue + 1)
 
                             If intReturnValue > 0 Then ' there is a forward slash
                                 If Not isPathInFolder(c, strFile) Then
@@ -310,7 +311,7 @@ Public Module Utilities
                         Case = "Media Mentions"
 
                             intReturnValue = x.Item("thumbnail-media-mentions").InnerText.LastIndexOf("/") ' the last forward slash
-                            strFile = c & "\" & x.Item("thumbnail-media-mentions").InnerText.Substring(intReturnValue + 1)
+                            strFile = c & Path.DirectorySeparatorChar & x.Item("thumbnail-media-mentions").InnerText.Substring(intReturnValue + 1)
 
                             If intReturnValue > 0 Then ' there is a forward slash
                                 If Not isPathInFolder(c, strFile) Then
@@ -396,7 +397,7 @@ Public Module Utilities
 
                 For Each x As XmlNode In tempdoc.Item("xml").ChildNodes
 
-                    strFile = c & "\" & x.Item("title").InnerText & ".jpg"
+                    strFile = c & Path.DirectorySeparatorChar & x.Item("title").InnerText & ".jpg"
                     tempNode = doc.ImportNode(x, True)
 
                     If Not Trim(x.Item("thumbnail").InnerText) = "" Then
@@ -454,7 +455,7 @@ Public Module Utilities
             ' Save data
             '===============================================================
 
-            doc.Save(c & "\ETABS 2013 StartPageFeed.xml")
+            doc.Save(c & Path.DirectorySeparatorChar & "ETABS 2013 StartPageFeed.xml")
 
         Catch ex As Exception
             Exit Sub
@@ -633,7 +634,7 @@ Public Module Utilities
     Public Sub downloadConfigFile()
         'Download installation-wizard-config.xml file to a temporary directory and parse its contents. 
         Dim tempDir As String = Path.GetTempPath
-        If (Not tempDir.EndsWith("\")) Then
+        If (Not tempDir.EndsWith(Path.DirectorySeparatorChar)) Then
             tempDir = tempDir & "\"
         End If
 
