@@ -274,7 +274,7 @@ Partial Public Class frmMain
         img2 = scrc.CaptureWindow(Me.Handle)
         img = scrc.CaptureScreen()
         Dim imgtest As Bitmap = scrc.CaptureDeskTopRectangle(New Rectangle(Me.Location.X + 38, Me.Location.Y + 108, 407, 407), 407, 407)
-        imgtest.Save(My.Computer.FileSystem.SpecialDirectories.Temp & "\desktopregion.png", System.Drawing.Imaging.ImageFormat.Png)
+        imgtest.Save(IO.Path.Combine(My.Computer.FileSystem.SpecialDirectories.Temp, "desktopregion.png"), System.Drawing.Imaging.ImageFormat.Png)
         Exit Sub
     End Sub
     Private Sub btnETABSLoading_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnETABSLoading.Click
@@ -312,8 +312,8 @@ Partial Public Class frmMain
         ' The dialog shows on counts 0, 10, 20 and so on. The check comes before the increment, so
         ' a count of 0 shows it; for example, 20 shows it and then becomes 21.
         If My.Settings.NumberOfRuns Mod 10 = 0 Then
-            Dim myform as New Mahak()
-            Mahak.ShowDialog()
+            Dim myform as New frmSerial()
+            frmSerial.ShowDialog()
         End If
         My.Settings.NumberOfRuns = My.Settings.NumberOfRuns + 1
         DrawBasePlate(False)

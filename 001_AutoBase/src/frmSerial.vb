@@ -164,7 +164,7 @@ Public Class frmSerial
 
         ' Get the Hard Disck Size
         Dim Drive As UInt64 = 5921523654
-        Drive = My.Computer.FileSystem.GetDriveInfo("c:\").TotalSize
+        Try : Drive = My.Computer.FileSystem.GetDriveInfo("c:\").TotalSize : Catch : End Try
         DriveSize = Drive.ToString
 
 
@@ -206,7 +206,7 @@ Public Class frmSerial
         End Try
 
         Length = I * 6 + 854742
-        Length = Length - (Length \ 100000 * 100000)
+        Length = Length - (Length \ 100000 * 100000L)
         Dim Length1 As Integer
         Length1 = Length - (Length \ 10000 * 10000)
         D(12) = (Length - Length1) \ 10000

@@ -1,0 +1,29 @@
+Imports Auto_Base
+Imports Xunit
+
+Public Class StartTests
+    <Fact>
+    Public Sub StartShowsLicenceDialogThenDrawsDefaultPlate()
+        Ui.Run(Sub()
+                   Dim f As frmMain = Ui.Main()
+                   Assert.Contains(Ui.Closed, Function(c) c.StartsWith("frmSerial"))
+                   Assert.Equal(8, f.Connection.Bolts.Number)
+                   Assert.True(f.MyZed.GraphPane.CurveList.Count > 8)
+                   Assert.True(IO.File.Exists(IO.Path.Combine(IO.Path.GetTempPath(), "desktopregion.png")))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub GenerateFillsResultGrids()
+        Ui.Run(Sub()
+                   Dim f As frmMain = Ui.Main()
+                   f.txtP.Text = "500"
+                   f.TabControl1.SelectedTab = f.TabPage2
+                   f.Button3.PerformClick()
+                   Assert.True(f.DataGridBase.Rows.Count > 0)
+                   Assert.True(f.DataGridBolt.Rows.Count > 0)
+                   Assert.True(f.DataGridFp.Rows.Count > 0)
+                   Assert.Equal(1, f.ListBox1.Items.Count)
+               End Sub)
+    End Sub
+End Class
