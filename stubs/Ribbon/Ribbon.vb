@@ -32,6 +32,7 @@ Public Class Ribbon
     Private m_HoverItem As RibbonItem
     Private ReadOnly m_ToolTip As New ToolTip()
     Private m_OrbBounds, m_QuickAccessDropDownBounds, m_HelpBounds As Rectangle
+    Private m_Squeezed As Boolean
     Private m_PhysicalPerLogicalX As Single = 1.0F, m_PhysicalPerLogicalY As Single = 1.0F
 
     Public Property OrbImage As Image
@@ -53,6 +54,7 @@ Public Class Ribbon
 
     Public Sub New()
         SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.ResizeRedraw Or ControlStyles.UserPaint, True)
+        SetStyle(ControlStyles.StandardDoubleClick, False)
         m_Tabs = New RibbonTabCollection(Me)
         m_OrbDropDown = New RibbonOrbDropDown(Me)
         m_QuickAccessToolbar = New RibbonQuickAccessToolbar(Me)
@@ -227,9 +229,12 @@ Public Class Ribbon
         Return CInt(Math.Ceiling(g.MeasureString(s, Font).Width))
     End Function
 
-    Private Shared Function IsLarge(ByVal item As RibbonItem) As Boolean
+    ''' <summary>Large (image over text) unless its sizes say otherwise; when the panels do not fit,
+    ''' only buttons whose MinSizeMode is Large stay large.</summary>
+    Private Function IsLarge(ByVal item As RibbonItem) As Boolean
         If TypeOf item IsNot RibbonButton Then Return False
         If item.MaxSizeMode = RibbonElementSizeMode.Medium OrElse item.MaxSizeMode = RibbonElementSizeMode.Compact Then Return False
+        If m_Squeezed Then Return item.MinSizeMode = RibbonElementSizeMode.Large
         Return item.MinSizeMode = RibbonElementSizeMode.None OrElse item.MinSizeMode = RibbonElementSizeMode.Large
     End Function
 
@@ -256,6 +261,15 @@ Public Class Ribbon
 
     ''' <summary>Places the top row, the tabs and the active tab's panels, setting every Bounds.</summary>
     Private Sub LayoutRibbon(ByVal g As Graphics)
+        m_Squeezed = False
+        If LayoutRibbonOnce(g) > Width Then
+            m_Squeezed = True
+            LayoutRibbonOnce(g)
+        End If
+    End Sub
+
+    ''' <summary>One layout pass; returns the right edge of the last panel.</summary>
+    Private Function LayoutRibbonOnce(ByVal g As Graphics) As Integer
         m_OrbBounds = New Rectangle(2, 2, 56, TopRowHeight - 4)
         Dim x As Integer = m_OrbBounds.Right + 6
         For Each it As RibbonItem In m_QuickAccessToolbar.Items
@@ -277,7 +291,7 @@ Public Class Ribbon
             x += w + 2
         Next
 
-        If m_ActiveTab Is Nothing Then Return
+        If m_ActiveTab Is Nothing Then Return 0
         Dim top As Integer = TopRowHeight + TabRowHeight + 3
         Dim bottom As Integer = Height - PanelCaptionHeight - 3
         x = 4
@@ -329,7 +343,8 @@ Public Class Ribbon
             End If
             x += panelW + 3
         Next
-    End Sub
+        Return x
+    End Function
 
     ' ---------------------------------------------------------------- painting
 
