@@ -25,6 +25,8 @@ Public Class Ribbon
     Private m_Renderer As RibbonProfessionalRenderer
     Private m_ActiveTab As RibbonTab
     Private m_Minimized As Boolean
+    ''' <summary>True while a minimized ribbon shows the active tab's panels after a tab was clicked.</summary>
+    Private m_PoppedOut As Boolean
     Private m_ExpandedHeight As Integer = 138
     Private m_SuspendCount As Integer
     Private m_HookActive As Boolean = True
@@ -112,13 +114,28 @@ Public Class Ribbon
             If value = m_Minimized Then Return
             If value Then m_ExpandedHeight = Height
             m_Minimized = value
+            m_PoppedOut = False
             Height = If(value, MinimizedHeight, m_ExpandedHeight)
             Invalidate()
         End Set
     End Property
 
+    ''' <summary>Shows or hides the panels of a minimized ribbon.</summary>
+    Private Sub SetPoppedOut(ByVal value As Boolean)
+        If Not m_Minimized OrElse value = m_PoppedOut Then Return
+        m_PoppedOut = value
+        Height = If(value, m_ExpandedHeight, MinimizedHeight)
+        Invalidate()
+    End Sub
+
+    Private ReadOnly Property PanelsHidden As Boolean
+        Get
+            Return m_Minimized AndAlso Not m_PoppedOut
+        End Get
+    End Property
+
     Protected Overrides Sub SetBoundsCore(x As Integer, y As Integer, width As Integer, height As Integer, specified As BoundsSpecified)
-        If m_Minimized Then
+        If m_Minimized AndAlso Not m_PoppedOut Then
             If (specified And BoundsSpecified.Height) <> 0 AndAlso height <> MinimizedHeight Then m_ExpandedHeight = height
             height = MinimizedHeight
         End If
@@ -365,7 +382,7 @@ Public Class Ribbon
         DrawText(g, "File", New Rectangle(m_OrbBounds.X + m_OrbBounds.Height, m_OrbBounds.Y, m_OrbBounds.Width - m_OrbBounds.Height, m_OrbBounds.Height), ct.TabActiveText, True)
         g.DrawRectangle(New Pen(ct.PanelDarkBorder), m_OrbBounds)
         For Each it As RibbonItem In m_QuickAccessToolbar.Items
-            If it.Visible Then DrawSmallButton(g, ct, it, False)
+            If it.Visible Then DrawSmallButton(g, ct, it, False, False)
         Next
         DrawArrow(g, m_QuickAccessDropDownBounds, ct.FormText)
         If HelpImage IsNot Nothing Then
@@ -376,7 +393,7 @@ Public Class Ribbon
 
         ' Tabs.
         For Each t As RibbonTab In m_Tabs
-            If t Is m_ActiveTab AndAlso Not m_Minimized Then
+            If t Is m_ActiveTab AndAlso Not PanelsHidden Then
                 Using b As New SolidBrush(ct.TabActiveBack)
                     g.FillRectangle(b, t.TabBounds)
                 End Using
@@ -389,7 +406,7 @@ Public Class Ribbon
                 DrawText(g, t.AltKey, tip, Color.Black, True)
             End If
         Next
-        If m_Minimized OrElse m_ActiveTab Is Nothing Then Return
+        If PanelsHidden OrElse m_ActiveTab Is Nothing Then Return
 
         ' The active tab's panels and items.
         For Each p As RibbonPanel In m_ActiveTab.Panels
@@ -416,7 +433,7 @@ Public Class Ribbon
             g.DrawLine(New Pen(ct.PanelDarkBorder), r.X + 3, r.Y + 2, r.X + 3, r.Bottom - 2)
         ElseIf TypeOf it Is RibbonItemGroup Then
             For Each c As RibbonItem In DirectCast(it, RibbonItemGroup).Items
-                If c.Visible Then DrawSmallButton(g, ct, c, Not enabled)
+                If c.Visible Then DrawSmallButton(g, ct, c, Not enabled, True)
             Next
         ElseIf TypeOf it Is RibbonComboBox Then
             Dim cbo = DirectCast(it, RibbonComboBox)
@@ -442,11 +459,11 @@ Public Class Ribbon
             DrawText(g, it.Text, textR, If(enabled, ct.PanelText, ct.DisabledText), True)
             If HasDropDown(it) Then DrawArrow(g, New Rectangle(r.X, r.Bottom - 9, r.Width, 8), ct.PanelText)
         Else
-            DrawSmallButton(g, ct, it, Not enabled)
+            DrawSmallButton(g, ct, it, Not enabled, True)
         End If
     End Sub
 
-    Private Sub DrawSmallButton(ByVal g As Graphics, ByVal ct As RibbonProfesionalRendererColorTable, ByVal it As RibbonItem, ByVal forceDisabled As Boolean)
+    Private Sub DrawSmallButton(ByVal g As Graphics, ByVal ct As RibbonProfesionalRendererColorTable, ByVal it As RibbonItem, ByVal forceDisabled As Boolean, ByVal withText As Boolean)
         Dim enabled As Boolean = it.Enabled AndAlso Not forceDisabled
         Dim r = it.Bounds
         If it.Checked Then
@@ -460,7 +477,7 @@ Public Class Ribbon
         End If
         Dim img = If(it.SmallImage, it.Image)
         If img IsNot Nothing Then DrawImage(g, img, New Rectangle(r.X + 3, r.Y + 3, 16, 16), enabled)
-        If Not String.IsNullOrEmpty(it.Text) Then
+        If withText AndAlso Not String.IsNullOrEmpty(it.Text) Then
             DrawText(g, it.Text, New Rectangle(r.X + 20, r.Y, r.Width - 20 - If(HasDropDown(it), 10, 0), r.Height), If(enabled, ct.PanelText, ct.DisabledText), False)
         End If
         If HasDropDown(it) Then DrawArrow(g, New Rectangle(r.Right - 10, r.Y, 10, r.Height), ct.PanelText)
@@ -500,7 +517,7 @@ Public Class Ribbon
         For Each it As RibbonItem In m_QuickAccessToolbar.Items
             If it.Visible AndAlso it.Bounds.Contains(pt) Then Return it
         Next
-        If m_Minimized OrElse m_ActiveTab Is Nothing Then Return Nothing
+        If PanelsHidden OrElse m_ActiveTab Is Nothing Then Return Nothing
         For Each p As RibbonPanel In m_ActiveTab.Panels
             If Not p.Bounds.Contains(pt) Then Continue For
             For Each it As RibbonItem In p.Items
@@ -569,6 +586,7 @@ Public Class Ribbon
         For Each t As RibbonTab In m_Tabs
             If t.TabBounds.Contains(e.Location) Then
                 HidePopUps()
+                SetPoppedOut(Not (m_PoppedOut AndAlso t Is m_ActiveTab))
                 ActiveTab = t
                 Return
             End If
@@ -592,6 +610,7 @@ Public Class Ribbon
     End Sub
 
     Private Sub RaiseButtonClicked(ByVal item As RibbonItem)
+        If item.OwnerTab IsNot Nothing Then SetPoppedOut(False)
         RaiseEvent ButtonClicked(item, New MouseEventArgs(MouseButtons.Left, 1, item.Bounds.X, item.Bounds.Y, 0))
         Invalidate()
     End Sub
