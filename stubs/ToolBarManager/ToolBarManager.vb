@@ -16,7 +16,8 @@ Public Class ToolBarManager
     Public Sub New(ByVal dockArea As ScrollableControl, ByVal mainForm As Form)
         m_DockArea = dockArea
         m_MainForm = mainForm
-        For Each side As DockStyle In New DockStyle() {DockStyle.Top, DockStyle.Bottom, DockStyle.Left, DockStyle.Right}
+        ' The last added is laid out first: the top and bottom edges span the full width.
+        For Each side As DockStyle In New DockStyle() {DockStyle.Left, DockStyle.Right, DockStyle.Bottom, DockStyle.Top}
             Dim area As New ToolBarDockArea(side)
             m_Areas.Add(side, area)
             dockArea.Controls.Add(area)
@@ -127,6 +128,7 @@ Public Class ToolBarDockHolder
     Private m_FloatForm As Form
     Private m_Shown As Boolean = True
     Private m_Dragging As Boolean
+    Private m_DragOffset As Point
     Private m_PreferredDockedLocation As Point
 
     Friend Sub New(ByVal manager As ToolBarManager, ByVal c As ToolStrip, ByVal areaName As String)
@@ -312,24 +314,33 @@ Public Class ToolBarDockHolder
 
     Private Sub Strip_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
         m_Dragging = (e.Button = MouseButtons.Left AndAlso m_Control.GripRectangle.Contains(e.Location))
+        m_DragOffset = e.Location
     End Sub
 
+    ' Dragged by its grip, a docked strip moves along its edge (or to the row under the cursor);
+    ' a floating strip carries its window along.
     Private Sub Strip_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs)
-        If Not m_Dragging OrElse m_Area Is Nothing Then Return
-        ' Dragged along its own edge, the strip moves in its row or to the row under the cursor.
+        If Not m_Dragging Then Return
         Dim p As Point = m_Control.PointToScreen(e.Location)
-        If m_Manager.AreaAt(p) Is m_Area Then
+        If m_Area Is Nothing Then
+            If m_FloatForm IsNot Nothing Then
+                Dim origin As Point = m_FloatForm.PointToScreen(Point.Empty)
+                m_FloatForm.Location = New Point(p.X - m_DragOffset.X - (origin.X - m_FloatForm.Left), p.Y - m_DragOffset.Y - (origin.Y - m_FloatForm.Top))
+            End If
+        ElseIf m_Manager.AreaAt(p) Is m_Area Then
             m_Area.MoveTo(Me, m_Area.PointToClient(p))
         End If
     End Sub
 
+    ' Let go away from the edges, a docked strip floats there; let go on an edge, the strip docks
+    ' on it.
     Private Sub Strip_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs)
         If Not m_Dragging Then Return
         m_Dragging = False
         Dim p As Point = m_Control.PointToScreen(e.Location)
         Dim area As ToolBarDockArea = m_Manager.AreaAt(p)
         If area Is Nothing Then
-            Float(p)
+            If m_Area IsNot Nothing Then Float(p)
         ElseIf area IsNot m_Area Then
             Detach()
             area.AddAt(Me, area.PointToClient(p))
@@ -473,6 +484,7 @@ Friend Class ToolBarDockArea
                     h.Control.Bounds = New Rectangle(rowStart, along, thickness, s.Height)
                     along += s.Height
                 End If
+                h.Control.PerformLayout()
                 h.SetDockedLocation(h.Control.Location)
             Next
             rowStart += thickness
