@@ -4,7 +4,7 @@ Option Explicit On
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
-    Public Const ProgramName_CSIBridge As String = "CSiBridge"
+
 
 #Region "Ribbon Helper Routines"
 
@@ -91,13 +91,13 @@ Partial Public Class MainForm
 #End Region '"Ribbon Helper Routines"
 
     ''' <summary>
-    ''' Only CSiBridge dispatches. SAP2000 and any other ProgramName do nothing here.
+    ''' Only ZenleLixBridge dispatches. SAP2000 and any other ProgramName do nothing here.
     ''' </summary>
     Private Sub CheckDoSomethingInForm(ByVal TabName As String, ByVal PanelName As String, ByVal ButtonName As String)
 
         If (ProgramName = ProgramName_SAP2000) Then
 
-        ElseIf (ProgramName = ProgramName_CSIBridge) Then
+        ElseIf (ProgramName = ProgramName_ZENLELIXBridge) Then
             BridgeCheckDoSomethingInForm(TabName, PanelName, ButtonName)
 
         End If
@@ -360,7 +360,7 @@ Partial Public Class MainForm
 
                     Case "QuickAccessDropDownRibbonColorSchemeBlue"
 
-                        CurrentRibbonColor = RibbonColor.Blue
+                        CurrentRibbonColor = xMDIBridge.RibbonColorEx.rcBlue
                         ' This is a run-time cast. A renderer of another type throws
                         ' InvalidCastException before the colour table changes.
                         Dim ribbonProfessionalRenderer As CSIRibbon.RibbonProfessionalRenderer = Ribbon1.Renderer
@@ -376,7 +376,7 @@ Partial Public Class MainForm
 
                     Case "QuickAccessDropDownRibbonColorSchemeSilver"
 
-                        CurrentRibbonColor = RibbonColor.Silver
+                        CurrentRibbonColor = xMDIBridge.RibbonColorEx.rcSilver
                         Dim ribbonProfessionalRenderer As CSIRibbon.RibbonProfessionalRenderer = Ribbon1.Renderer
                         ribbonProfessionalRenderer.ColorTable = New CSIRibbon.RibbonProfesionalRendererColorTableSilver()
 
@@ -394,7 +394,7 @@ Partial Public Class MainForm
 
                     Case "QuickAccessDropDownRibbonColorSchemeBlack"
 
-                        CurrentRibbonColor = RibbonColor.Black
+                        CurrentRibbonColor = xMDIBridge.RibbonColorEx.rcDoronBlack
                         Dim ribbonProfessionalRenderer As CSIRibbon.RibbonProfessionalRenderer = Ribbon1.Renderer
                         ribbonProfessionalRenderer.ColorTable = New CSIRibbon.RibbonProfesionalRendererColorTableBlack()
 

@@ -374,7 +374,7 @@ Partial Public Class MainForm
                 CFI = CInt(ChildForm.Tag)
                 cAnimate.StopAnimation(CFI)
                 ' Only views currently drawing with DirectX are rendered.
-                If ChildForm.CurrentGraphics = cSapModel.enumCurrentGraphics.cgDX Then
+                If ChildForm.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
                     ChildForm.dx.oneFrameRender()
                 End If
             End If

@@ -96,7 +96,7 @@ Public Class cAnimate
         ChForm = GetChildForm(i)
         If ChForm Is Nothing Then Exit Sub
 
-        If ChForm.CurrentGraphics = eGraphicsCode.DirectX Then
+        If ChForm.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
             If ChForm.dx Is Nothing Then Exit Sub
             UseDirectX = True
         End If

@@ -414,14 +414,14 @@ Public Class cDraftingHandles
         End If
         ' DirectX drawing needs the child's device object. Without it nothing is drawn and False
         ' is returned.
-        If Child.CurrentGraphics = GraphicType.DirectX AndAlso Child.dx Is Nothing Then
+        If Child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX AndAlso Child.dx Is Nothing Then
             Return False
         End If
 
         Dim i As Integer
         Dim iz(24) As Single
         Dim LineX(24), LineY(24) As Single
-        If Child.CurrentGraphics = GraphicType.DirectX Then
+        If Child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
             Dim zero, zone As Double
             Dim Xstart, Ystart, Xend, Yend As Double
             Dim x9, y9 As Double
@@ -429,7 +429,7 @@ Public Class cDraftingHandles
             ws1 = cSapDataStructures.OneWs(ipw)
             ' In a non-orthographic view the centre is projected first and then moved to screen
             ' space, so the circle is built around the projected centre.
-            If ws1.Display.Orthoview = OrthoView.NotOrthoView Then
+            If ws1.Display.Orthoview = SAP2000Form.eOrthoView.ViewNone Then
                 c2D.SetProjectedCoor(ipw, X, Y, Z, x9, y9, zone, zero, ws)
                 Child.dx.TransformRealToScreen(x9, y9, zone, x9, y9, zone)
             Else
@@ -457,7 +457,7 @@ Public Class cDraftingHandles
 
             ' In View13 the coordinates are drawn as given. In a non-orthographic view the circle
             ' is built around the projected centre, so it stays round.
-            If ws1.Display.Orthoview = OrthoView.View13 Then
+            If ws1.Display.Orthoview = SAP2000Form.eOrthoView.Pers Then
                 For i = 1 To 24
                     x1 = X + dx * Math.Cos((2 * Math.PI / 24) * (i - 1))
                     y1 = Y + dx * Math.Sin((2 * Math.PI / 24) * (i - 1))
@@ -467,7 +467,7 @@ Public Class cDraftingHandles
                     LineY(i) = y1
                     cGdiPlus.DrawLine(ipw, x1, y1, x2, y2, clr, (1 / Child.DllDrawPw.PixelsPerUnit), False, 128, False, 0, False)
                 Next i
-            ElseIf ws1.Display.Orthoview = OrthoView.NotOrthoView Then
+            ElseIf ws1.Display.Orthoview = SAP2000Form.eOrthoView.ViewNone Then
                 c2D.SetProjectedCoor(ipw, X, Y, Z, x9, y9, zone, zero, ws)
                 For i = 1 To 24
                     x1 = x9 + dx * Math.Cos((2 * Math.PI / 24) * (i - 1))
@@ -495,7 +495,7 @@ Public Class cDraftingHandles
             End If
         End If
         If isFilled Then
-            If Child.CurrentGraphics = GraphicType.DirectX Then
+            If Child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
                 Child.dx.DXAddOneHandleArea(clr, 128, 24, True, LineX, LineY, iz)
             Else
                 Dim ws1 As WINDOWSTATEARRAY
@@ -520,7 +520,7 @@ Public Class cDraftingHandles
         Dim PixelX, PixelY As Double
         ' DirectX draws handles in screen pixels, so one pixel is 1. GDI+ needs drawing units. For
         ' example, at 2 pixels per unit a 5-pixel handle is 2.5 units.
-        If Child.CurrentGraphics = GraphicType.DirectX Then
+        If Child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
             PixelX = 1.0#
             PixelY = 1.0#
         Else
@@ -563,13 +563,13 @@ Public Class cDraftingHandles
         If child Is Nothing Then
             Exit Function
         End If
-        If child.CurrentGraphics = GraphicType.DirectX AndAlso child.dx Is Nothing Then
+        If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX AndAlso child.dx Is Nothing Then
             Exit Function
         End If
 
         ' The DirectX handle list is rebuilt on every call, so emptying it first keeps handles
         ' from being queued twice.
-        If child.CurrentGraphics = GraphicType.DirectX Then
+        If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
             child.dx.DXInitializeHandleLinesAndTexts()
         End If
         Dim xx, xOffset As Double
@@ -593,12 +593,12 @@ Public Class cDraftingHandles
         For i = 1 To DraftingHandles.NumberLines
             With DraftingHandles.lines(i)
                 If (Not HighlitedOwnerID = 0) And (.OwnerId = HighlitedOwnerID) Then
-                    If child.CurrentGraphics = GraphicType.DirectX Then
+                    If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
                         child.dx.DXAddOneHandleLine(.x1, .y1, .z1, .x2, .y2, .z2, .clr Xor cSapDataStructures.ac.BackGround, False)
                     Else
                         ' In View13 the line coordinates are used directly. Other views project
                         ' both ends first.
-                        If cSapDataStructures.OneWs(ipw).Display.Orthoview = OrthoView.View13 Then
+                        If cSapDataStructures.OneWs(ipw).Display.Orthoview = SAP2000Form.eOrthoView.Pers Then
                             cGdiPlus.DrawLine(ipw, .x1, .y1, .x2, .y2, .clr Xor cSapDataStructures.ac.BackGround, DraftingHandles.lines(i).width, DraftingHandles.lines(i).IsDotted, DraftingHandles.lines(i).alpha, False, 0, False)
                         Else
                             c2D.SetProjectedCoor(ipw, .x1, .y1, .z1, X, Y, z1, PerpX, ws)
@@ -608,10 +608,10 @@ Public Class cDraftingHandles
                         End If
                     End If
                 Else
-                    If child.CurrentGraphics = GraphicType.DirectX Then
+                    If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
                         child.dx.DXAddOneHandleLine(.x1, .y1, .z1, .x2, .y2, .z2, .clr, False)
                     Else
-                        If cSapDataStructures.OneWs(ipw).Display.Orthoview = OrthoView.View13 Then
+                        If cSapDataStructures.OneWs(ipw).Display.Orthoview = SAP2000Form.eOrthoView.Pers Then
                             cGdiPlus.DrawLine(ipw, .x1, .y1, .x2, .y2, .clr, DraftingHandles.lines(i).width, DraftingHandles.lines(i).IsDotted, DraftingHandles.lines(i).alpha, False, 0, False)
                         Else
                             c2D.SetProjectedCoor(ipw, .x1, .y1, .z1, xQ, yQ, z1, PerpX, ws)
@@ -627,14 +627,14 @@ Public Class cDraftingHandles
 
             With DraftingHandles.Areas(i)
                 If (Not HighlitedOwnerID = 0) And (.OwnerId = HighlitedOwnerID) Then
-                    If child.CurrentGraphics = GraphicType.DirectX Then
+                    If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
 
                         child.dx.DXAddOneHandleArea(.clr Xor cSapDataStructures.ac.BackGround, .alpha, .Numpt, False, .x, .y, .z)
                     Else
                         cGdiPlus.DrawnSided3D(ipw, .x, .y, .z, .Numpt, .clr Xor cSapDataStructures.ac.BackGround, .clr Xor cSapDataStructures.ac.BackGround, .alpha, False, ws)
                     End If
                 Else
-                    If child.CurrentGraphics = GraphicType.DirectX Then
+                    If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
                         child.dx.DXAddOneHandleArea(.clr, .alpha, .Numpt, False, .x, .y, .z)
                     Else
                         cGdiPlus.DrawnSided3D(ipw, .x, .y, .z, .Numpt, .clr, .clr, .alpha, False, ws)
@@ -649,7 +649,7 @@ Public Class cDraftingHandles
                 c2D.SetProjectedCoor(ipw, .X, .Y, .Z, xx1, xx2, yy1, yy2, ws)
                 If (Not HighlitedOwnerID = 0) And (.OwnerId = HighlitedOwnerID) Then
 
-                    If child.CurrentGraphics = GraphicType.DirectX Then
+                    If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
                         ' The DirectX text is placed along a baseline 10 units either side of the
                         ' anchor at the text angle. At 0 degrees it runs from X-10 to X+10 at
                         ' height Y.
@@ -666,7 +666,7 @@ Public Class cDraftingHandles
                         xFonts.DrawStickFontNewForSnap(ipw, .Info, xx1, xx2, .size, 1, .angle, "C", .clr)
                     End If
                 Else
-                    If child.CurrentGraphics = GraphicType.DirectX Then
+                    If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
                         upperleft = .X - 10 * Math.Cos(.angle * Math.PI / 180)
                         downleft = .Y - 10 * Math.Sin(.angle * Math.PI / 180)
                         upperright = .X + 10 * Math.Cos(.angle * Math.PI / 180)
@@ -737,7 +737,7 @@ Public Class cDraftingHandles
         Dim PixelX, PixelY As Double
         Dim Child As ChildForm
         Child = xMdi.GetChildForm(ipw)
-        If Child.CurrentGraphics = GraphicType.DirectX Then
+        If Child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
             PixelX = 1.0#
             PixelY = 1.0#
         Else
@@ -780,7 +780,7 @@ Public Class cDraftingHandles
         Dim Child As ChildForm
         Child = xMdi.GetChildForm(ipw)
         Dim PixelX, PixelY As Double
-        If Child.CurrentGraphics = GraphicType.DirectX Then
+        If Child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
             PixelX = 1.0#
             PixelY = 1.0#
         Else
@@ -858,7 +858,7 @@ Public Class cDraftingHandles
         If child Is Nothing Then
             Exit Function
         End If
-        If child.CurrentGraphics = GraphicType.DirectX AndAlso child.dx Is Nothing Then
+        If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX AndAlso child.dx Is Nothing Then
             Exit Function
         End If
 
@@ -884,7 +884,7 @@ Public Class cDraftingHandles
 
         Else
             Dim x9, y9 As Double, z9 As Double
-            If child.CurrentGraphics = GraphicType.DirectX Then
+            If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
                 StandardPixelSnapSize = cSapDataStructures.Dimensions.PixelSnapSize
             Else
                 ' In DirectX the handles are compared in screen pixels after
@@ -900,10 +900,10 @@ Public Class cDraftingHandles
                     ' changes, the handles must be added again for hit testing to follow.
                     x9 = .XProj
                     y9 = .YProj
-                    If child.CurrentGraphics = GraphicType.DirectX Then
+                    If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
                         Dim ws1 As WINDOWSTATEARRAY
                         ws1 = cSapDataStructures.OneWs(ipw)
-                        If ws1.Display.Orthoview = OrthoView.NotOrthoView Then
+                        If ws1.Display.Orthoview = SAP2000Form.eOrthoView.ViewNone Then
                             c2D.SetProjectedCoor(ipw, .Xreal, _
                             .Yreal, .Zreal, x9, _
                             y9, z9, zJack, ws)
@@ -945,7 +945,7 @@ Public Class cDraftingHandles
 
                     ' In View13 the raw line coordinates are tested. Other views test the
                     ' projected ends against the cursor.
-                    If cSapDataStructures.ws(ipw).Display.Orthoview = OrthoView.View13 Then
+                    If cSapDataStructures.ws(ipw).Display.Orthoview = SAP2000Form.eOrthoView.Pers Then
 
                         If cSnap.FindLineSnapClick(X, Y, x11, y11, X1, y1, zfar, PerpX, StandardPixelSnapSize, True) Then
                             OwnerId = .OwnerId
@@ -1013,11 +1013,11 @@ Public Class cDraftingHandles
         If child Is Nothing Then
             Exit Function
         End If
-        If child.CurrentGraphics = GraphicType.DirectX AndAlso child.dx Is Nothing Then
+        If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX AndAlso child.dx Is Nothing Then
             Exit Function
         End If
 
-        If child.CurrentGraphics = GraphicType.DirectX Then
+        If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
             StandardPixelSnapSize = cSapDataStructures.Dimensions.PixelSnapSize
         Else
             StandardPixelSnapSize = cSapDataStructures.Dimensions.PixelSnapSize / child.DllDrawPw.PixelsPerUnit
@@ -1031,10 +1031,10 @@ Public Class cDraftingHandles
             With DraftingHandles.Points(i)
                 x11 = .XProj
                 y11 = .YProj
-                If child.CurrentGraphics = GraphicType.DirectX Then
+                If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
                     Dim ws1 As WINDOWSTATEARRAY
                     ws1 = cSapDataStructures.OneWs(ipw)
-                    If ws1.Display.Orthoview = OrthoView.NotOrthoView Then
+                    If ws1.Display.Orthoview = SAP2000Form.eOrthoView.ViewNone Then
                         c2D.SetProjectedCoor(ipw, DraftingHandles.Points(i).Xreal, _
                         DraftingHandles.Points(i).Yreal, DraftingHandles.Points(i).Zreal, x11, _
                         y11, z1, zJack, ws)
@@ -1136,7 +1136,7 @@ Public Class cDraftingHandles
         If child Is Nothing Then
             Exit Function
         End If
-        If child.CurrentGraphics = GraphicType.DirectX AndAlso child.dx Is Nothing Then
+        If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX AndAlso child.dx Is Nothing Then
             Exit Function
         End If
 
@@ -1173,11 +1173,11 @@ Public Class cDraftingHandles
         Dim Lx1, Lx2, zStart, Ly1, Ly2, zend, zone, z2 As Double
         ' Under DirectX the neighbours are moved to screen space to match the cursor coordinates.
         ' Under GDI+ they are projected to drawing coordinates.
-        If child.CurrentGraphics = GraphicType.DirectX Then
+        If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
             BlinkColor = cSapDataStructures.ac.AreaEdges
             Dim ws1 As WINDOWSTATEARRAY
             ws1 = cSapDataStructures.OneWs(ipw)
-            If ws1.Display.Orthoview = OrthoView.NotOrthoView Then
+            If ws1.Display.Orthoview = SAP2000Form.eOrthoView.ViewNone Then
                 c2D.SetProjectedCoor(ipw, ptjx(previousPoint), ptjy(previousPoint), ptjz(previousPoint), Lx1, Ly1, zStart, zone, ws)
                 c2D.SetProjectedCoor(ipw, ptjx(objectPoints), ptjy(objectPoints), ptjz(objectPoints), Lx2, Ly2, zend, z2, ws)
                 c2D.SetProjectedCoor(ipw, ptjx(after), ptjy(after), ptjz(after), X4, Y4, z4, z1, ws)
@@ -1226,7 +1226,7 @@ Public Class cDraftingHandles
         If child Is Nothing Then
             Exit Function
         End If
-        If child.CurrentGraphics = GraphicType.DirectX AndAlso child.dx Is Nothing Then
+        If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX AndAlso child.dx Is Nothing Then
             Exit Function
         End If
 
@@ -1256,10 +1256,10 @@ Public Class cDraftingHandles
                 Y4 = cSapDataStructures.PointObjects(pointTwo).gy
                 z4 = cSapDataStructures.PointObjects(pointTwo).gz
 
-                If child.CurrentGraphics = GraphicType.DirectX Then
+                If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
                     Dim ws1 As WINDOWSTATEARRAY
                     ws1 = cSapDataStructures.OneWs(ipw)
-                    If ws1.Display.Orthoview = OrthoView.NotOrthoView Then
+                    If ws1.Display.Orthoview = SAP2000Form.eOrthoView.ViewNone Then
                         c2D.SetProjectedCoor(ipw, X4, Y4, z4, incrementX1, incrementY1, incrementZ2, z1, ws)
                         child.dx.TransformRealToScreen(incrementX1, incrementY1, incrementZ2, incrementX1, incrementY1, incrementZ2)
                     Else
@@ -1282,10 +1282,10 @@ Public Class cDraftingHandles
                 y11 = cSapDataStructures.PointObjects(PointOne).gy
                 z11 = cSapDataStructures.PointObjects(PointOne).gz
 
-                If child.CurrentGraphics = GraphicType.DirectX Then
+                If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
                     Dim ws1 As WINDOWSTATEARRAY
                     ws1 = cSapDataStructures.OneWs(ipw)
-                    If ws1.Display.Orthoview = OrthoView.NotOrthoView Then
+                    If ws1.Display.Orthoview = SAP2000Form.eOrthoView.ViewNone Then
                         c2D.SetProjectedCoor(ipw, x11, y11, z11, LowerX1, LowerY1, LowerZ1, z1, ws)
                         child.dx.TransformRealToScreen(LowerX1, LowerY1, LowerZ1, LowerX1, LowerY1, LowerZ1)
                     Else
@@ -1325,10 +1325,10 @@ Public Class cDraftingHandles
         If child Is Nothing Then
             Exit Function
         End If
-        If child.CurrentGraphics = GraphicType.DirectX AndAlso child.dx Is Nothing Then
+        If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX AndAlso child.dx Is Nothing Then
             Exit Function
         End If
-        If child.CurrentGraphics = GraphicType.DirectX Then
+        If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
             ' The DirectX temporary and blinker lists are emptied on every move. Without this, the
             ' guide lines from every earlier cursor position would stay drawn.
             child.dx.DXInitializeTempLinesAndTexts()
@@ -1367,7 +1367,7 @@ Public Class cDraftingHandles
         If child Is Nothing Then
             Exit Function
         End If
-        If child.CurrentGraphics = GraphicType.DirectX AndAlso child.dx Is Nothing Then
+        If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX AndAlso child.dx Is Nothing Then
             Exit Function
         End If
 
@@ -1383,7 +1383,7 @@ Public Class cDraftingHandles
 
         ' Emptying the DirectX handle, temporary and blinker lists here leaves no drag geometry
         ' queued after release.
-        If child.CurrentGraphics = GraphicType.DirectX Then
+        If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
             child.dx.DXInitializeHandleLinesAndTexts()
             child.dx.DXInitializeTempLinesAndTexts()
             child.dx.DXInitializeBlinkerLines()

@@ -285,7 +285,7 @@ Public Class cDraw
 
 		' Light shading applies only when Orthoview is ViewNone. Other views keep the plain front
 		' or back color.
-		If ws(i).Display.Orthoview = eOrthoView.ViewNone Then
+		If ws(i).Display.Orthoview = SAP2000Form.eOrthoView.ViewNone Then
 			ChangeColorForLight(i, FillColor, PositiveShowing)
 		End If
 
@@ -319,7 +319,7 @@ Public Class cDraw
 			NS = ws(ipw).ObjectList(j).SolidFace
 
 			Select Case t
-				Case ePointElement
+				Case eObjectType.PointElement
 
 					If PlotDeformed Then
 						ObjDraw.DrawOnePointObject(ipw, L, ac.Points, "DOT", 1, curWs)
@@ -329,7 +329,7 @@ Public Class cDraw
 						ObjDraw.DrawOnePointObject(ipw, L, ac.Points, "DOT", eDeformed.Undeformed, curWs)
 					End If
 
-				Case eLineElement
+				Case eObjectType.LineElement
 					Dim sLineObject As DorveVo.SAP2000Form.S_LINEOBJECTS = xApplication.CallBackObject.GetLineObject(L)
 
 					Select Case sLineObject.LineType
@@ -348,7 +348,7 @@ Public Class cDraw
 					If PlotUnDeformed Then
 						ObjDraw.DrawOneLineObject(ipw, L, StoryNumberBelow, color, eDeformed.Undeformed, ac.LineTransparency, curWs)
 					End If
-				Case eAreaElement
+				Case eObjectType.AreaElement
 					If PlotDeformed Then
 						ObjDraw.DrawOneAreaObject(ipw, L, ac.AreaEdges, ac.AreaFillsPos, ac.AreaFillsNeg, eDeformed.Deformed, ac.AreaTransparency, curWs)
 					End If
@@ -356,7 +356,7 @@ Public Class cDraw
 					If PlotUnDeformed Then
 						ObjDraw.DrawOneAreaObject(ipw, L, ac.AreaEdges, ac.AreaFillsPos, ac.AreaFillsNeg, eDeformed.Undeformed, ac.AreaTransparency, curWs)
 					End If
-				Case eSolidElement
+				Case eObjectType.SolidElement
 					If PlotDeformed Then
 						ObjDraw.DrawOneSolidObject(ipw, L, NS, ac.SolidEdges, ac.SolidFills, eDeformed.Deformed, ac.SolidTransparency, curWs)
 					End If
@@ -365,7 +365,7 @@ Public Class cDraw
 						ObjDraw.DrawOneSolidObject(ipw, L, NS, ac.SolidEdges, ac.SolidFills, eDeformed.Undeformed, ac.SolidTransparency, curWs)
 					End If
 
-				Case eLinkElement
+				Case eObjectType.LinkElement
 					If PlotDeformed Then
 						ObjDraw.DrawOneNLLinkObject(ipw, L, ac.NLLinks, eDeformed.Deformed, curWs)
 					End If
@@ -393,7 +393,7 @@ ErrorHandler:
 
 		' Non-GDI drawing in a perspective window gets the raw global coordinates with h = 1.
 		' Every other case is projected by c2D.
-		If Not isGDI And ws.Display.Orthoview = eOrthoView.ViewNone Then
+		If Not isGDI And ws.Display.Orthoview = SAP2000Form.eOrthoView.ViewNone Then
 			x = PointObjects(R).gx
 			y = PointObjects(R).gy
 			z = PointObjects(R).gz
@@ -424,7 +424,7 @@ ErrorHandler:
 
 		Select Case ObjectType
 
-			Case ePointElement
+			Case eObjectType.PointElement
 				GetProjectedPointCoordinates(i, r, xa, ya, za, Ha, itag, ws, isGDI)
 				cSapDataStructures.xa = xa
 				cSapDataStructures.ya = ya
@@ -435,7 +435,7 @@ ErrorHandler:
 				With PointObjects(r)
 
 
-					If ws.Display.Orthoview = eOrthoView.ViewNone Then
+					If ws.Display.Orthoview = SAP2000Form.eOrthoView.ViewNone Then
 
 						gx(1) = .gx
 						gy(1) = .gy
@@ -450,7 +450,7 @@ ErrorHandler:
 
 				End With
 
-			Case eLineElement
+			Case eObjectType.LineElement
 
 				GetProjectedPointCoordinates(i, LineObjects(r).Point(1), xa, ya, za, Ha, itag, ws, isGDI)
 				GetProjectedPointCoordinates(i, LineObjects(r).Point(2), xb, yb, zb, Hb, itag, ws, isGDI)
@@ -484,7 +484,7 @@ ErrorHandler:
 
 				End If
 
-			Case eAreaElement
+			Case eObjectType.AreaElement
 				GetProjectedPointCoordinates(i, AreaObjects(r).Point(1), xa, ya, za, Ha, itag, ws, isGDI)
 				GetProjectedPointCoordinates(i, AreaObjects(r).Point(2), xb, yb, zb, Hb, itag, ws, isGDI)
 				GetProjectedPointCoordinates(i, AreaObjects(r).Point(3), xc, yc, zc, Hc, itag, ws, isGDI)
@@ -536,7 +536,7 @@ ErrorHandler:
 
 				End If
 
-			Case eLinkElement
+			Case eObjectType.LinkElement
 
 				GetProjectedPointCoordinates(i, NLLinkObjects(r).Point(1), xa, ya, za, Ha, itag, ws, isGDI)
 				GetProjectedPointCoordinates(i, NLLinkObjects(r).Point(2), xb, yb, zb, Hb, itag, ws, isGDI)
@@ -700,7 +700,7 @@ ErrorHandler:
 
 		' The test reads the shared window state for i, not the ws argument, which is used only by
 		' c2D.
-		If cSapDataStructures.ws(i).Display.Orthoview = eOrthoView.ViewNone Then
+		If cSapDataStructures.ws(i).Display.Orthoview = SAP2000Form.eOrthoView.ViewNone Then
 			xp = x
 			yp = y
 			Zp = z

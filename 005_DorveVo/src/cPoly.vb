@@ -41,9 +41,9 @@ Public Class cPoly
         Dim n As Integer
         '-------------------------------------------------------------------
         NumberPolyTriangles = 0
-        ' Errors are trapped only when xGlobal.ProgramForRelease is set; otherwise they propagate
+        ' Errors are trapped only when xApplication.ProgramForRelease is set; otherwise they propagate
         ' to the caller.
-        If xGlobal.ProgramForRelease Then On Error GoTo L0
+        If xApplication.ProgramForRelease Then On Error GoTo L0
         ' pp is the working list of remaining vertex numbers. It starts as 1..np and loses one
         ' entry per clipped ear.
         ReDim pp(np)

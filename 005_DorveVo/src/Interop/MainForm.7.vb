@@ -145,7 +145,7 @@ Namespace Interop
 			Try
 				Dim frm As ChildForm = xMdi.GetChildForm(ipw)
 				If frm Is Nothing Then Exit Sub
-				If frm.CurrentGraphics = enGraphics.GDIPlus Then
+				If frm.CurrentGraphics = SAP2000Form.DISPLAYTYPE.GDI Then
 					' The draw area is made current for this window before its image is rebuilt
 					' from the dummy picture and shown.
 					cGdiPlus.SetCurrentDA(ipw)
