@@ -652,6 +652,7 @@ Public Class Ribbon
             If Not it.Visible Then Continue For
             If TypeOf it Is RibbonSeparator Then
                 target.Add(New ToolStripSeparator())
+                If Not String.IsNullOrEmpty(it.Text) Then target.Add(New ToolStripLabel(it.Text) With {.Font = New Font(Font, FontStyle.Bold)})
             ElseIf TypeOf it Is RibbonButtonList Then
                 AddMenuItems(target, DirectCast(it, RibbonButtonList).Buttons)
             ElseIf TypeOf it Is RibbonItemGroup Then
