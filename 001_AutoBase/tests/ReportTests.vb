@@ -18,6 +18,7 @@ Public Class ReportTests
                    Assert.False(IO.File.Exists(path))
                    f.Connection.SAPModelling = results
 
+                   f.txtP.Text = "500"
                    f.TabControl1.SelectedTab = f.TabPage2
                    f.Button3.PerformClick()
                    f.TabControl1.SelectedTab = f.TabPage5
@@ -25,6 +26,7 @@ Public Class ReportTests
                    Using doc As WordprocessingDocument = WordprocessingDocument.Open(path, False)
                        Dim text As String = doc.MainDocumentPart.Document.Body.InnerText
                        Assert.Contains(Format(f.Connection.SAPModelling.BaseStress.Ratio11_max, "###0.00"), text)
+                       Assert.Contains(Format(f.Connection.SAPModelling.BaseStress.FpMax_Ratio, "###0.00"), text)
                        Assert.Contains(f.Connection.SAPModelling.BaseStress.FpMax_PointName, text)
                        Assert.Contains(f.BtnCol.Text, text)
                    End Using

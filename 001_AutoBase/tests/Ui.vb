@@ -8,7 +8,7 @@ Imports Auto_Base
 Module Ui
     Private Host As Control
     Private ReadOnly Started As New ManualResetEvent(False)
-    ''' <summary>Captions of the modal windows closed so far, in order.</summary>
+    ''' <summary>Type, caption and message of each modal window closed so far, in order.</summary>
     Public ReadOnly Closed As New List(Of String)
     ''' <summary>Called with each modal window instead of cancelling it, when set.</summary>
     Public Answer As Func(Of Form, Boolean)
@@ -49,8 +49,10 @@ Module Ui
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             If f.Modal AndAlso f.Visible Then
                 If Answer IsNot Nothing AndAlso Answer(f) Then Continue For
-                Closed.Add(f.GetType().Name & ":" & f.Text)
-                f.DialogResult = DialogResult.Cancel
+                Dim text = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                Closed.Add(f.GetType().Name & ":" & f.Text & ":" & If(text?.GetValue(f), ""))
+                ' A message box is answered with its OK button, any other dialog with Cancel.
+                f.DialogResult = If(text Is Nothing, DialogResult.Cancel, DialogResult.OK)
             End If
         Next
     End Sub
