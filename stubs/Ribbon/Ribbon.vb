@@ -660,7 +660,7 @@ Public Class Ribbon
             Else
                 Dim text As String = If(String.IsNullOrEmpty(it.Text), it.Name, it.Text)
                 If TypeOf it Is RibbonDescriptionMenuItem AndAlso Not String.IsNullOrEmpty(it.Description) Then text &= vbCrLf & it.Description
-                Dim mi As New ToolStripMenuItem(text, If(it.SmallImage, it.Image))
+                Dim mi As New ToolStripMenuItem(text, If(it.SmallImage, it.Image)) With {.Tag = it}
                 mi.Enabled = it.Enabled
                 mi.Checked = it.Checked
                 mi.ToolTipText = it.ToolTip
