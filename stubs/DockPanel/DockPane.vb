@@ -232,9 +232,11 @@ Public Class VS2005DockPaneStrip
                 e.Graphics.DrawIcon(c.DockHandler.Icon, New Rectangle(r.X + 4, r.Y + (r.Height - 16) \ 2, 16, 16))
                 textRect = New Rectangle(r.X + 18, r.Y, r.Width - 18, r.Height)
             End If
-            Dim f As Font = DockPane.DockPanel.Font
-            If c Is DockPane.ActiveContent AndAlso DockPane.IsActivated Then f = New Font(f, FontStyle.Bold)
-            TextRenderer.DrawText(e.Graphics, c.DockHandler.TabText, f, textRect, tg.TextColor, TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter)
+            ' The front tab of the active pane is written in bold.
+            Dim bold As Boolean = c Is DockPane.ActiveContent AndAlso DockPane.IsActivated
+            Using f As New Font(DockPane.DockPanel.Font, If(bold, FontStyle.Bold, FontStyle.Regular))
+                TextRenderer.DrawText(e.Graphics, c.DockHandler.TabText, f, textRect, tg.TextColor, TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter)
+            End Using
             Using p As New Pen(tg.ImageForeColor)
                 e.Graphics.DrawRectangle(p, r.X, r.Y, r.Width - 1, r.Height)
             End Using

@@ -159,11 +159,13 @@ Public Class DockPanel
         PerformLayout()
     End Sub
 
+    ' An empty pane leaves the panel and is disposed.
     Friend Sub RemovePane(ByVal pane As DockPane)
         m_Panes.Remove(pane)
         Controls.Remove(pane)
         m_Root = RemoveLeaf(m_Root, pane)
         If m_ActivePane Is pane Then m_ActivePane = If(m_Panes.Count > 0, m_Panes(0), Nothing)
+        pane.Dispose()
         PerformLayout()
         Invalidate()
         RefreshActiveDocument()
