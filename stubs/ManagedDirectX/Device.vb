@@ -226,6 +226,19 @@ Namespace Microsoft.DirectX.Direct3D
             Me.New(adapter, deviceType, If(renderWindow Is Nothing, IntPtr.Zero, renderWindow.Handle), behaviorFlags, presentationParameters)
             _Target = renderWindow
             SetDefaultViewport()
+            If s_IsUsingEventHandlers AndAlso renderWindow IsNot Nothing Then AddHandler renderWindow.Resize, AddressOf RenderWindowResized
+        End Sub
+
+        ' With event handlers on, a resized window resizes the back buffer through a reset
+        ' (DeviceResizing may cancel it).
+        Private Sub RenderWindowResized(ByVal sender As Object, ByVal e As EventArgs)
+            If m_Disposed OrElse _Target.ClientSize.Width <= 0 OrElse _Target.ClientSize.Height <= 0 Then Return
+            Dim c As New System.ComponentModel.CancelEventArgs()
+            RaiseEvent DeviceResizing(Me, c)
+            If c.Cancel Then Return
+            m_PresentParameters.BackBufferWidth = _Target.ClientSize.Width
+            m_PresentParameters.BackBufferHeight = _Target.ClientSize.Height
+            Reset(m_PresentParameters)
         End Sub
 
         Public Sub New(ByVal adapter As Integer, ByVal deviceType As DeviceType, ByVal renderWindowHandle As IntPtr, ByVal behaviorFlags As CreateFlags, ByVal ParamArray presentationParameters As PresentParameters())
@@ -300,6 +313,16 @@ Namespace Microsoft.DirectX.Direct3D
             If presentationParameters IsNot Nothing AndAlso presentationParameters.Length > 0 Then m_PresentParameters = presentationParameters(0)
             SetDefaultViewport()
             RaiseEvent DeviceReset(Me, EventArgs.Empty)
+            For Each vb As VertexBuffer In m_DefaultPoolBuffers.ToArray()
+                If Not vb.Disposed Then vb.RaiseCreated()
+            Next
+        End Sub
+
+        ' Pool.Default buffers made while event handlers are on: they hear Created again after a reset.
+        Private ReadOnly m_DefaultPoolBuffers As New List(Of VertexBuffer)
+
+        Friend Sub TrackDefaultPool(ByVal vb As VertexBuffer)
+            If s_IsUsingEventHandlers Then m_DefaultPoolBuffers.Add(vb)
         End Sub
 
         Public Sub SetStreamSource(ByVal streamNumber As Integer, ByVal streamData As VertexBuffer, ByVal offsetInBytes As Integer)

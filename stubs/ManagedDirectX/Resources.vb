@@ -296,6 +296,7 @@ Namespace Microsoft.DirectX.Direct3D
         Public Sub New(ByVal typeVertexType As Type, ByVal numVerts As Integer, ByVal device As Device, ByVal usage As Usage, ByVal vertexFormat As VertexFormats, ByVal pool As Pool)
             MyBase.New(typeVertexType, numVerts, device, usage, pool)
             _VertexFormat = vertexFormat
+            If device IsNot Nothing AndAlso pool = Pool.Default Then device.TrackDefaultPool(Me)
         End Sub
 
         ''' <summary>A buffer sized in bytes; its elements are the vertex struct of the format where one is known.</summary>
