@@ -42,6 +42,12 @@ Public Class ChildForm
             If F = 0 Then Throw New ArgumentException("Frame 0 cannot be unloaded")
             If m_Frames.ContainsKey(F) Then m_Frames(F).Dispose() : m_Frames.Remove(F)
         End Sub
+        ''' <summary>Number of frames loaded, frame 0 included.</summary>
+        Public ReadOnly Property Count() As Integer
+            Get
+                Return m_Frames.Count + 1
+            End Get
+        End Property
         Default Public ReadOnly Property Item(ByVal F As Integer) As PictureBox
             Get
                 If F = 0 Then Return m_Owner.pic
@@ -57,7 +63,7 @@ Public Class ChildForm
 
     Public dx As GraphicsDX
     Public DrawObjectModel As IDrawObjectModel
-    ''' <summary>0 = GDI+ (pic), 1 = DirectX (picDX and dx); see SAP2000Form.DISPLAYTYPE.</summary>
+    ''' <summary>0 = GDI+ (pic), 1 = DirectX (picDX and dx); see GraphicType.</summary>
     Public CurrentGraphics As Integer
     Public wsVB6 As SAP2000Form.WINDOWSTATEARRAY
     Public ws As SAP2000Form.WINDOWSTATEARRAY
@@ -119,7 +125,6 @@ Public Class ChildForm
 
     Public Sub New()
         Me.Text = "Model"
-        Me.DockAreas = DockAreas.Document
         pic = New PictureBox
         pic.Dock = DockStyle.Fill
         pic.BackColor = Color.Black
@@ -143,9 +148,9 @@ Public Class ChildForm
     ''' <summary>
     ''' Adds line segments (1-based arrays) to the window's drawing through cGdiPlus.
     ''' </summary>
-    Public Sub AddLines(ByVal ipw As Integer, ByVal TotalLines As Integer, ByVal x1() As Double, ByVal y1() As Double, ByVal x2() As Double, ByVal y2() As Double, ByVal width As Single, ByVal color As Integer)
+    Public Sub AddLines(ByVal ipw As Integer, ByVal TotalLines As Integer, ByVal x1() As Double, ByVal y1() As Double, ByVal x2() As Double, ByVal y2() As Double, ByVal width() As Double, ByVal color() As Integer)
         For i As Integer = 1 To TotalLines
-            cGdiPlus.DrawLine(ipw, x1(i), y1(i), x2(i), y2(i), color, width, False, 255, False, 0, False)
+            cGdiPlus.DrawLine(ipw, x1(i), y1(i), x2(i), y2(i), color(i), CSng(width(i)), False, 255, False, 0, False)
         Next
     End Sub
 
@@ -166,7 +171,7 @@ Public Class ChildForm
     ''' Repaints the window's drawing surface: one DirectX frame, or the GDI+ buffer.
     ''' </summary>
     Public Sub ModelDrawAreaPaintByForce(ByVal DXOneFrameRender As Boolean)
-        If CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
+        If CurrentGraphics = GraphicType.DirectX Then
             If dx IsNot Nothing Then
                 If DXOneFrameRender Then dx.oneFrameRender() Else picDX.Invalidate()
             End If
@@ -179,7 +184,7 @@ Public Class ChildForm
     ''' Resizes the DirectX view to the window and draws one frame.
     ''' </summary>
     Public Sub ProcessDXResize()
-        If CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX AndAlso dx IsNot Nothing Then
+        If CurrentGraphics = GraphicType.DirectX AndAlso dx IsNot Nothing Then
             dx.oneFrameRender()
         End If
     End Sub
@@ -260,7 +265,7 @@ Public Class ChildForm
 
     Private Sub ChildForm_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Resize
         UpdateViewRequired = True
-        If CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then ProcessDXResize()
+        If CurrentGraphics = GraphicType.DirectX Then ProcessDXResize()
     End Sub
 
     ''' <summary>

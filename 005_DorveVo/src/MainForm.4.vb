@@ -374,7 +374,7 @@ Partial Public Class MainForm
                 CFI = CInt(ChildForm.Tag)
                 cAnimate.StopAnimation(CFI)
                 ' Only views currently drawing with DirectX are rendered.
-                If ChildForm.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
+                If ChildForm.CurrentGraphics = GraphicType.DirectX Then
                     ChildForm.dx.oneFrameRender()
                 End If
             End If

@@ -372,7 +372,7 @@ Partial Public Class MainForm
         System.Windows.Forms.Application.DoEvents()
         For i As Integer = 0 To dockPanel.Contents.Count - 1
             Dim cf As ChildForm = TryCast(dockPanel.Contents(i), ChildForm)
-            If cf IsNot Nothing AndAlso cf.CurrentGraphics <> SAP2000Form.DISPLAYTYPE.GDI Then
+            If cf IsNot Nothing AndAlso cf.CurrentGraphics <> GraphicType.GDI Then
                 If cf.dx IsNot Nothing Then
                     cf.dx.oneFrameRender()
                 End If

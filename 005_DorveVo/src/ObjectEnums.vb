@@ -2,6 +2,14 @@ Option Strict Off
 Option Explicit On
 
 ''' <summary>
+''' How a model window draws: ChildForm.CurrentGraphics holds one of these (0 = GDI+, 1 = DirectX).
+''' </summary>
+Public Enum GraphicType
+    GDI = 0
+    DirectX = 1
+End Enum
+
+''' <summary>
 ''' Object type codes of the window object list (ObjectList().ObjectType) and of the coordinate
 ''' routines: 1 point, 2 line, 3 area, 4 solid, 5 link, 14 cable.
 ''' </summary>

@@ -96,7 +96,7 @@ Public Class cAnimate
         ChForm = GetChildForm(i)
         If ChForm Is Nothing Then Exit Sub
 
-        If ChForm.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
+        If ChForm.CurrentGraphics = GraphicType.DirectX Then
             If ChForm.dx Is Nothing Then Exit Sub
             UseDirectX = True
         End If
@@ -124,7 +124,7 @@ Public Class cAnimate
         If midideviceopen <= 0 Then
             ' If the device fails to open, the count stays at 0 and no notes play for this
             ' animation.
-            If MidiAnimationStart() Then
+            If cMidi.MidiAnimationStart() Then
                 midideviceopen = 1
             Else
                 midideviceopen = 0
@@ -166,7 +166,7 @@ Public Class cAnimate
 
             ' Timer is in seconds and is stored in an Integer, so the time for frame 1 is measured
             ' in whole seconds only.
-            t1 = Timer
+            t1 = Microsoft.VisualBasic.Timer
 
             F = 1
 
@@ -261,13 +261,13 @@ DontSaveFile:
             'C--------------------------------------------------------------------
 
             If midideviceopen > 0 And MiscOptions.Sound = True Then
-                If Not MidiNoteOn(9, 35, 127) Then
+                If Not cMidi.MidiNoteOn(9, 35, 127) Then
                     F = F
                 End If
             End If
 
 
-            t2 = Timer
+            t2 = Microsoft.VisualBasic.Timer
 
             ' Frame 1 is the timing sample. Under one second keeps all 9 frames; otherwise only 5
             ' are drawn and frames 6 to 9 are unloaded again.
@@ -370,7 +370,7 @@ DontSaveFile2:
                 'C--------------------------------------------------------------------
 
                 If midideviceopen > 0 And MiscOptions.Sound = True Then
-                    If Not MidiNoteOn(9, 35, 127) Then
+                    If Not cMidi.MidiNoteOn(9, 35, 127) Then
                         F = F
                     End If
                 End If
@@ -473,7 +473,7 @@ DontSaveFile2:
             If midideviceopen = 1 Then
 
                 'Close MIDI sound device
-                If MidiAnimationStop() Then
+                If cMidi.MidiAnimationStop() Then
                     midideviceopen = 0
                 Else
                     midideviceopen = 0

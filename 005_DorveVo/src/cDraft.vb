@@ -16,7 +16,7 @@ Friend Class cDraft
             Case 0
 
                 PixPerUnit = ModelPixelsPerUnitPW
-                If Not FindGuideLineIntersection(pw, a, B, x, y, z, PixPerUnit, ws) Then
+                If Not cGridLine.FindGuideLineIntersection(pw, a, B, x, y, z, PixPerUnit, ws) Then
                     Exit Sub
                 End If
             Case SAP2000Form.eOrthoView.Pers
@@ -27,7 +27,7 @@ Friend Class cDraft
                 z = ws.Display.planez
 
                 If ws.Display.IsViewReverse Then
-                    SetProjectedCoor(pw, x, y, z, x2d, y2d, xz, zz, ws)
+                    c2D.SetProjectedCoor(pw, x, y, z, x2d, y2d, xz, zz, ws)
                     x = x2d
                     y = y2d
                     z = xz
@@ -35,7 +35,7 @@ Friend Class cDraft
 
             Case SAP2000Form.eOrthoView.Section
                 ' In section view, a alone gives x and y, and B is used as z.
-                If Not GetXYFromDevOrd(pw, a, x, y, ws) Then Exit Sub
+                If Not c2D.GetXYFromDevOrd(pw, a, x, y, ws) Then Exit Sub
                 z = B
         End Select
 

@@ -2,111 +2,6 @@ Imports DorveVo.SAP2000Form
 
 Public Class cDraftingHandles
 
-#Region " DataStructures "
-    Structure strDraftingLine
-        Dim OwnerId As Integer
-        Dim x1 As Double
-        Dim y1 As Double
-        Dim z1 As Double
-        Dim x2 As Double
-        Dim y2 As Double
-        Dim z2 As Double
-        Dim clr As Integer
-        Dim alpha As Integer
-        Dim IsDotted As Boolean
-        Dim width As Double
-    End Structure
-    ''' <summary>
-    ''' x, y and z are sized 0..Numpt. Only 1..Numpt carry vertices, stored as Single.
-    ''' </summary>
-    Structure strDraftingArea
-        Dim OwnerId As Integer
-        Dim Numpt As Integer
-        Dim x() As Single
-        Dim y() As Single
-        Dim z() As Single
-        Dim clr As Integer
-        Dim alpha As Integer
-    End Structure
-    Structure strDraftingPoint
-        Dim OwnerId As Integer
-        Dim clr As Integer
-        Dim alpha As Integer
-        ''' <summary>
-        ''' The projected values are filled once, when the point is added, from the window state
-        ''' passed in at that time.
-        ''' </summary>
-        Dim XProj, YProj, ZProj, HProj As Double
-        Dim Xreal, Yreal, Zreal As Double
-    End Structure
-    ''' <summary>
-    ''' An owner is one draggable handle. dx and dy give its drawn size: screen pixels under
-    ''' DirectX, and drawing units under GDI+.
-    ''' </summary>
-    Structure strDraftingOwner
-        Dim Info As String
-        Dim X As Double
-        Dim Y As Double
-        Dim Z As Double
-        Dim dx As Double
-        Dim dy As Double
-        Dim PerformSpecialMouseUpAction As Boolean
-    End Structure
-    Structure strDraftingText
-        Dim OwnerId As Integer
-        Dim Info As String
-        Dim angle As Double
-        Dim size As Double
-        Dim X As Double
-        Dim Y As Double
-        Dim Z As Double
-        Dim clr As Integer
-        Dim alpha As Integer
-    End Structure
-    ''' <summary>
-    ''' Holds the one active handle session: what is drawn, which owner each piece belongs to, and
-    ''' the mouse-down state of a drag.
-    ''' </summary>
-    Structure strDraftingHandles
-        Dim Active As Boolean
-        Dim MouseDown As Boolean
-        Dim MouseDownForHandle As Boolean
-        Dim MouseDownHandleOwnerNo As Integer
-        Dim MouseDownX As Double
-        Dim MouseDownY As Double
-        Dim PerformSpecialMouseUpAction As Boolean
-
-        Dim ipw As Integer
-        Dim HighlitedObjectNumber As Integer
-        Dim HighlitedObjectType As String
-
-        ''' <summary>
-        ''' Each Number field is the last used 1-based index in the matching array, not its length.
-        ''' </summary>
-        Dim NumberLines As Integer
-        Dim lines() As strDraftingLine
-        Dim NumberAreas As Integer
-        Dim Areas() As strDraftingArea
-        Dim NumberPoints As Integer
-        Dim Points() As strDraftingPoint
-        Dim NumberOwners As Integer
-        Dim Owners() As strDraftingOwner
-        Dim NumberTexts As Integer
-        Dim Texts() As strDraftingText
-        Dim type As String
-
-        ''' <summary>
-        ''' This reallocates the arrays but leaves the counts as they were.
-        ''' </summary>
-        Public Sub Initialize()
-            ReDim lines(1000)
-            ReDim Points(1000)
-            ReDim Owners(1000)
-            ReDim Texts(1000)
-            ReDim Areas(1000)
-        End Sub
-    End Structure
-#End Region
     ''' <summary>
     ''' There is a single handle set for the whole program. ipw records which child window owns it,
     ''' and every mouse routine checks or uses that window.
@@ -414,14 +309,14 @@ Public Class cDraftingHandles
         End If
         ' DirectX drawing needs the child's device object. Without it nothing is drawn and False
         ' is returned.
-        If Child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX AndAlso Child.dx Is Nothing Then
+        If Child.CurrentGraphics = GraphicType.DirectX AndAlso Child.dx Is Nothing Then
             Return False
         End If
 
         Dim i As Integer
         Dim iz(24) As Single
         Dim LineX(24), LineY(24) As Single
-        If Child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
+        If Child.CurrentGraphics = GraphicType.DirectX Then
             Dim zero, zone As Double
             Dim Xstart, Ystart, Xend, Yend As Double
             Dim x9, y9 As Double
@@ -495,7 +390,7 @@ Public Class cDraftingHandles
             End If
         End If
         If isFilled Then
-            If Child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
+            If Child.CurrentGraphics = GraphicType.DirectX Then
                 Child.dx.DXAddOneHandleArea(clr, 128, 24, True, LineX, LineY, iz)
             Else
                 Dim ws1 As WINDOWSTATEARRAY
@@ -520,7 +415,7 @@ Public Class cDraftingHandles
         Dim PixelX, PixelY As Double
         ' DirectX draws handles in screen pixels, so one pixel is 1. GDI+ needs drawing units. For
         ' example, at 2 pixels per unit a 5-pixel handle is 2.5 units.
-        If Child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
+        If Child.CurrentGraphics = GraphicType.DirectX Then
             PixelX = 1.0#
             PixelY = 1.0#
         Else
@@ -563,13 +458,13 @@ Public Class cDraftingHandles
         If child Is Nothing Then
             Exit Function
         End If
-        If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX AndAlso child.dx Is Nothing Then
+        If child.CurrentGraphics = GraphicType.DirectX AndAlso child.dx Is Nothing Then
             Exit Function
         End If
 
         ' The DirectX handle list is rebuilt on every call, so emptying it first keeps handles
         ' from being queued twice.
-        If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
+        If child.CurrentGraphics = GraphicType.DirectX Then
             child.dx.DXInitializeHandleLinesAndTexts()
         End If
         Dim xx, xOffset As Double
@@ -593,7 +488,7 @@ Public Class cDraftingHandles
         For i = 1 To DraftingHandles.NumberLines
             With DraftingHandles.lines(i)
                 If (Not HighlitedOwnerID = 0) And (.OwnerId = HighlitedOwnerID) Then
-                    If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
+                    If child.CurrentGraphics = GraphicType.DirectX Then
                         child.dx.DXAddOneHandleLine(.x1, .y1, .z1, .x2, .y2, .z2, .clr Xor cSapDataStructures.ac.BackGround, False)
                     Else
                         ' In View13 the line coordinates are used directly. Other views project
@@ -608,7 +503,7 @@ Public Class cDraftingHandles
                         End If
                     End If
                 Else
-                    If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
+                    If child.CurrentGraphics = GraphicType.DirectX Then
                         child.dx.DXAddOneHandleLine(.x1, .y1, .z1, .x2, .y2, .z2, .clr, False)
                     Else
                         If cSapDataStructures.OneWs(ipw).Display.Orthoview = SAP2000Form.eOrthoView.Pers Then
@@ -627,14 +522,14 @@ Public Class cDraftingHandles
 
             With DraftingHandles.Areas(i)
                 If (Not HighlitedOwnerID = 0) And (.OwnerId = HighlitedOwnerID) Then
-                    If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
+                    If child.CurrentGraphics = GraphicType.DirectX Then
 
                         child.dx.DXAddOneHandleArea(.clr Xor cSapDataStructures.ac.BackGround, .alpha, .Numpt, False, .x, .y, .z)
                     Else
                         cGdiPlus.DrawnSided3D(ipw, .x, .y, .z, .Numpt, .clr Xor cSapDataStructures.ac.BackGround, .clr Xor cSapDataStructures.ac.BackGround, .alpha, False, ws)
                     End If
                 Else
-                    If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
+                    If child.CurrentGraphics = GraphicType.DirectX Then
                         child.dx.DXAddOneHandleArea(.clr, .alpha, .Numpt, False, .x, .y, .z)
                     Else
                         cGdiPlus.DrawnSided3D(ipw, .x, .y, .z, .Numpt, .clr, .clr, .alpha, False, ws)
@@ -649,7 +544,7 @@ Public Class cDraftingHandles
                 c2D.SetProjectedCoor(ipw, .X, .Y, .Z, xx1, xx2, yy1, yy2, ws)
                 If (Not HighlitedOwnerID = 0) And (.OwnerId = HighlitedOwnerID) Then
 
-                    If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
+                    If child.CurrentGraphics = GraphicType.DirectX Then
                         ' The DirectX text is placed along a baseline 10 units either side of the
                         ' anchor at the text angle. At 0 degrees it runs from X-10 to X+10 at
                         ' height Y.
@@ -666,7 +561,7 @@ Public Class cDraftingHandles
                         xFonts.DrawStickFontNewForSnap(ipw, .Info, xx1, xx2, .size, 1, .angle, "C", .clr)
                     End If
                 Else
-                    If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
+                    If child.CurrentGraphics = GraphicType.DirectX Then
                         upperleft = .X - 10 * Math.Cos(.angle * Math.PI / 180)
                         downleft = .Y - 10 * Math.Sin(.angle * Math.PI / 180)
                         upperright = .X + 10 * Math.Cos(.angle * Math.PI / 180)
@@ -737,7 +632,7 @@ Public Class cDraftingHandles
         Dim PixelX, PixelY As Double
         Dim Child As ChildForm
         Child = xMdi.GetChildForm(ipw)
-        If Child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
+        If Child.CurrentGraphics = GraphicType.DirectX Then
             PixelX = 1.0#
             PixelY = 1.0#
         Else
@@ -780,7 +675,7 @@ Public Class cDraftingHandles
         Dim Child As ChildForm
         Child = xMdi.GetChildForm(ipw)
         Dim PixelX, PixelY As Double
-        If Child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
+        If Child.CurrentGraphics = GraphicType.DirectX Then
             PixelX = 1.0#
             PixelY = 1.0#
         Else
@@ -858,7 +753,7 @@ Public Class cDraftingHandles
         If child Is Nothing Then
             Exit Function
         End If
-        If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX AndAlso child.dx Is Nothing Then
+        If child.CurrentGraphics = GraphicType.DirectX AndAlso child.dx Is Nothing Then
             Exit Function
         End If
 
@@ -884,7 +779,7 @@ Public Class cDraftingHandles
 
         Else
             Dim x9, y9 As Double, z9 As Double
-            If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
+            If child.CurrentGraphics = GraphicType.DirectX Then
                 StandardPixelSnapSize = cSapDataStructures.Dimensions.PixelSnapSize
             Else
                 ' In DirectX the handles are compared in screen pixels after
@@ -900,7 +795,7 @@ Public Class cDraftingHandles
                     ' changes, the handles must be added again for hit testing to follow.
                     x9 = .XProj
                     y9 = .YProj
-                    If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
+                    If child.CurrentGraphics = GraphicType.DirectX Then
                         Dim ws1 As WINDOWSTATEARRAY
                         ws1 = cSapDataStructures.OneWs(ipw)
                         If ws1.Display.Orthoview = SAP2000Form.eOrthoView.ViewNone Then
@@ -1013,11 +908,11 @@ Public Class cDraftingHandles
         If child Is Nothing Then
             Exit Function
         End If
-        If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX AndAlso child.dx Is Nothing Then
+        If child.CurrentGraphics = GraphicType.DirectX AndAlso child.dx Is Nothing Then
             Exit Function
         End If
 
-        If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
+        If child.CurrentGraphics = GraphicType.DirectX Then
             StandardPixelSnapSize = cSapDataStructures.Dimensions.PixelSnapSize
         Else
             StandardPixelSnapSize = cSapDataStructures.Dimensions.PixelSnapSize / child.DllDrawPw.PixelsPerUnit
@@ -1031,7 +926,7 @@ Public Class cDraftingHandles
             With DraftingHandles.Points(i)
                 x11 = .XProj
                 y11 = .YProj
-                If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
+                If child.CurrentGraphics = GraphicType.DirectX Then
                     Dim ws1 As WINDOWSTATEARRAY
                     ws1 = cSapDataStructures.OneWs(ipw)
                     If ws1.Display.Orthoview = SAP2000Form.eOrthoView.ViewNone Then
@@ -1136,7 +1031,7 @@ Public Class cDraftingHandles
         If child Is Nothing Then
             Exit Function
         End If
-        If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX AndAlso child.dx Is Nothing Then
+        If child.CurrentGraphics = GraphicType.DirectX AndAlso child.dx Is Nothing Then
             Exit Function
         End If
 
@@ -1173,7 +1068,7 @@ Public Class cDraftingHandles
         Dim Lx1, Lx2, zStart, Ly1, Ly2, zend, zone, z2 As Double
         ' Under DirectX the neighbours are moved to screen space to match the cursor coordinates.
         ' Under GDI+ they are projected to drawing coordinates.
-        If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
+        If child.CurrentGraphics = GraphicType.DirectX Then
             BlinkColor = cSapDataStructures.ac.AreaEdges
             Dim ws1 As WINDOWSTATEARRAY
             ws1 = cSapDataStructures.OneWs(ipw)
@@ -1226,7 +1121,7 @@ Public Class cDraftingHandles
         If child Is Nothing Then
             Exit Function
         End If
-        If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX AndAlso child.dx Is Nothing Then
+        If child.CurrentGraphics = GraphicType.DirectX AndAlso child.dx Is Nothing Then
             Exit Function
         End If
 
@@ -1256,7 +1151,7 @@ Public Class cDraftingHandles
                 Y4 = cSapDataStructures.PointObjects(pointTwo).gy
                 z4 = cSapDataStructures.PointObjects(pointTwo).gz
 
-                If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
+                If child.CurrentGraphics = GraphicType.DirectX Then
                     Dim ws1 As WINDOWSTATEARRAY
                     ws1 = cSapDataStructures.OneWs(ipw)
                     If ws1.Display.Orthoview = SAP2000Form.eOrthoView.ViewNone Then
@@ -1282,7 +1177,7 @@ Public Class cDraftingHandles
                 y11 = cSapDataStructures.PointObjects(PointOne).gy
                 z11 = cSapDataStructures.PointObjects(PointOne).gz
 
-                If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
+                If child.CurrentGraphics = GraphicType.DirectX Then
                     Dim ws1 As WINDOWSTATEARRAY
                     ws1 = cSapDataStructures.OneWs(ipw)
                     If ws1.Display.Orthoview = SAP2000Form.eOrthoView.ViewNone Then
@@ -1325,10 +1220,10 @@ Public Class cDraftingHandles
         If child Is Nothing Then
             Exit Function
         End If
-        If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX AndAlso child.dx Is Nothing Then
+        If child.CurrentGraphics = GraphicType.DirectX AndAlso child.dx Is Nothing Then
             Exit Function
         End If
-        If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
+        If child.CurrentGraphics = GraphicType.DirectX Then
             ' The DirectX temporary and blinker lists are emptied on every move. Without this, the
             ' guide lines from every earlier cursor position would stay drawn.
             child.dx.DXInitializeTempLinesAndTexts()
@@ -1367,7 +1262,7 @@ Public Class cDraftingHandles
         If child Is Nothing Then
             Exit Function
         End If
-        If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX AndAlso child.dx Is Nothing Then
+        If child.CurrentGraphics = GraphicType.DirectX AndAlso child.dx Is Nothing Then
             Exit Function
         End If
 
@@ -1383,7 +1278,7 @@ Public Class cDraftingHandles
 
         ' Emptying the DirectX handle, temporary and blinker lists here leaves no drag geometry
         ' queued after release.
-        If child.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
+        If child.CurrentGraphics = GraphicType.DirectX Then
             child.dx.DXInitializeHandleLinesAndTexts()
             child.dx.DXInitializeTempLinesAndTexts()
             child.dx.DXInitializeBlinkerLines()

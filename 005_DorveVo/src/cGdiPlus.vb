@@ -324,6 +324,27 @@ Partial Public Class cGdiPlus
 
 
     ''' <summary>
+    ''' Fills grap over Pic's client area with the window background: one colour, or a blend of the
+    ''' four corner colours (upper left BackGround, then lower left, lower right, upper right; OLE
+    ''' colours) when they differ.
+    ''' </summary>
+    Private Shared Sub FillCurrentGraphicsBufferForBackGround(ByVal i As Integer, ByVal Pic As System.Windows.Forms.PictureBox, ByVal grap As System.Drawing.Graphics, _
+                                ByVal BackGround As Integer, ByVal BackGroundLowerLeft As Integer, ByVal BackGroundLowerRight As Integer, ByVal BackGroundUpperRight As Integer)
+        Dim w As Integer = Pic.ClientSize.Width, h As Integer = Pic.ClientSize.Height
+        grap.Clear(ColorTranslator.FromOle(BackGround))
+        If (BackGroundLowerLeft = BackGround And BackGroundLowerRight = BackGround And BackGroundUpperRight = BackGround) OrElse w = 0 OrElse h = 0 Then Exit Sub
+        Dim pts() As PointF = {New PointF(0, 0), New PointF(0, h), New PointF(w, h), New PointF(w, 0)}
+        Using br As New System.Drawing.Drawing2D.PathGradientBrush(pts)
+            br.SurroundColors = New Color() {ColorTranslator.FromOle(BackGround), ColorTranslator.FromOle(BackGroundLowerLeft), _
+                                             ColorTranslator.FromOle(BackGroundLowerRight), ColorTranslator.FromOle(BackGroundUpperRight)}
+            br.CenterColor = Color.FromArgb((CInt(br.SurroundColors(0).R) + br.SurroundColors(1).R + br.SurroundColors(2).R + br.SurroundColors(3).R) \ 4, _
+                                            (CInt(br.SurroundColors(0).G) + br.SurroundColors(1).G + br.SurroundColors(2).G + br.SurroundColors(3).G) \ 4, _
+                                            (CInt(br.SurroundColors(0).B) + br.SurroundColors(1).B + br.SurroundColors(2).B + br.SurroundColors(3).B) \ 4)
+            grap.FillRectangle(br, 0, 0, w, h)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Fills the dummy buffer's background. Does nothing when Printing.
     ''' </summary>
     Public Shared Sub DrawDummy(ByVal i As Integer, _

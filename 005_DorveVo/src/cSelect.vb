@@ -1382,7 +1382,7 @@ Public Class cSelect
         Dim xn() As Double
         Dim yn() As Double
         Dim zn() As Double
-        Dim id() As Integer
+        Dim id() As Double
         Dim x1 As Double, y1 As Double, y2 As Double, x2 As Double, x3 As Double, y3 As Double
         Dim Distance As Double
         Dim shrinkOffset As Double

@@ -97,7 +97,7 @@ Partial Public Class xMdi
 					If (cf IsNot Nothing) Then
 						' In GDI mode DirectX is disabled and GDIPlus enabled. Any other mode
 						' reverses this.
-						If (cf.CurrentGraphics = SAP2000Form.DISPLAYTYPE.GDI) Then
+						If (cf.CurrentGraphics = GraphicType.GDI) Then
 							.DropDown.Items.Item("miDirectX").Enabled = False
 							i = .DropDown.Items("miDirectX")
 

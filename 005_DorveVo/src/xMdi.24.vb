@@ -240,7 +240,7 @@ Partial Public Class xMdi
         Dim ipw As Integer = xApplication.PresentWindow
         Dim frm As ChildForm = GetChildForm(ipw)
         If frm Is Nothing Then Return
-        If frm.CurrentGraphics = SAP2000Form.DISPLAYTYPE.GDI Then
+        If frm.CurrentGraphics = GraphicType.GDI Then
             cGdiPlus.CreateNewImageForModelWindowFromPicDummySnap(ipw)
         End If
         cGdiPlus.RefreshModelWindowDrawArea(ipw)
@@ -293,7 +293,7 @@ Partial Public Class xMdi
     Public Shared Sub QuicklyDrawCurrentSnap(ByVal ipw As Integer)
         Dim frm As ChildForm = GetChildForm(ipw)
         If frm Is Nothing Then Return
-        If frm.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
+        If frm.CurrentGraphics = GraphicType.DirectX Then
             If frm.dx IsNot Nothing Then frm.dx.oneFrameRender()
         ElseIf frm.ShowingSnap AndAlso frm.GlobalSnapType <> "" Then
             ShowSnapDotRefresh(ipw, frm.GlobalSnapXp, frm.GlobalSnapYp, 0, frm.GlobalSnapType)

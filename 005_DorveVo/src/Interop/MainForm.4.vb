@@ -300,7 +300,7 @@ Partial Public Class MainForm
         Try
             ' Outside the 3D view the text goes straight to lblXY. In 3D view it is stored in
             ' MDIMe.CurrentLblText instead.
-            If currentgraphicsmode <> SAP2000Form.DISPLAYTYPE.DirectX Then
+            If currentgraphicsmode <> GraphicType.DirectX Then
                 Dim g As DorveVo.MainForm
                 g = CType(FormInstance, DorveVo.MainForm)
 

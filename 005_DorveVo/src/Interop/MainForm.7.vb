@@ -145,11 +145,11 @@ Namespace Interop
 			Try
 				Dim frm As ChildForm = xMdi.GetChildForm(ipw)
 				If frm Is Nothing Then Exit Sub
-				If frm.CurrentGraphics = SAP2000Form.DISPLAYTYPE.GDI Then
+				If frm.CurrentGraphics = GraphicType.GDI Then
 					' The draw area is made current for this window before its image is rebuilt
 					' from the dummy picture and shown.
-					cGdiPlus.SetCurrentDA(ipw)
-					cGdiPlus.CreateNewImageForModelWindowFromPicDummy(ipw)
+					cGdiPlus.SetCurrentDA(ipw, cSapDataStructures.ac.BackGround)
+					cGdiPlus.CreateNewImageForModelWindowFromPicDummy(ipw, cSapDataStructures.ac.BackGround)
 					cGdiPlus.RefreshModelWindowDrawArea(ipw)
 				Else
 					If Not frm.dx Is Nothing Then
@@ -282,7 +282,7 @@ Namespace Interop
 				' is showing or not.
 				If frm.ShowingSnap = True AndAlso frm.CurrentGraphics = 0 Then
 					If frm.CurrentGraphics = 0 Then
-						cGdiPlus.CreateNewImageForModelWindowFromPicDummy(ipw)
+						cGdiPlus.CreateNewImageForModelWindowFromPicDummy(ipw, cSapDataStructures.ac.BackGround)
 						frm.ShowingSnap = False
 					End If
 				ElseIf frm.CurrentGraphics = 1 Then

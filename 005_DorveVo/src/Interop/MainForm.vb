@@ -435,8 +435,8 @@ Partial Public Class MainForm
             xww = CType(ww.DrawObjectModel, DirectXDraw)
             ' Both corners are converted from the present coordinate system, then projected in
             ' place into the current view before drawing.
-            Call CoordinatesGet2(gx1, gy1, gz1, xApplication.CallBackObject.PresentCoordSystem, 0, 0, gx51, gy51, gz51)
-            Call CoordinatesGet2(gx2, gy2, gz2, xApplication.CallBackObject.PresentCoordSystem, 0, 0, gx61, gy61, gz61)
+            Call xMath.CoordinatesGet2(gx1, gy1, gz1, xApplication.CallBackObject.PresentCoordSystem, 0, 0, gx51, gy51, gz51)
+            Call xMath.CoordinatesGet2(gx2, gy2, gz2, xApplication.CallBackObject.PresentCoordSystem, 0, 0, gx61, gy61, gz61)
             Call SetProjectedCoor(ipw, gx51, gy51, gz51, gx51, gy51, gz51, ipCount1, ww.wsVB6)
             Call SetProjectedCoor(ipw, gx61, gy61, gz61, gx61, gy61, gz61, ipCount2, ww.wsVB6)
             ' Text height comes from PerFontDim, which DXInitializeObjectModel sets, so that call

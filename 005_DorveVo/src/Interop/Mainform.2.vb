@@ -19,7 +19,7 @@ Namespace Interop
                 ' There is no Nothing check on db here. An unknown ipw raises inside the Try, and
                 ' nothing is drawn.
                 Dim db As ChildForm = xMdi.GetChildForm(ipw)
-                db.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX
+                db.CurrentGraphics = GraphicType.DirectX
                 Dim D3D = CType(db.DrawObjectModel, DirectXDraw)
                 Dim nx, ny, nz, GlobalZ As Double
                 Dim NumPnts As Integer = 4
@@ -147,7 +147,7 @@ Namespace Interop
         Public Overridable Sub DXDrawOneTri(ByVal ipw As Integer, ByVal x1 As Double, ByVal y1 As Double, ByVal z1 As Double, ByVal x2 As Double, ByVal y2 As Double, ByVal z2 As Double, ByVal x3 As Double, ByVal y3 As Double, ByVal z3 As Double, ByVal FillColor As Integer, ByVal Trans As Integer, Optional ByVal N As Double = 0)
             Try
                 Dim db As ChildForm = xMdi.GetChildForm(ipw)
-                db.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX
+                db.CurrentGraphics = GraphicType.DirectX
                 Dim D3D = CType(db.DrawObjectModel, DirectXDraw)
                 Dim nx, ny, nz As Double
                 Dim NumPnts As Integer = 3
@@ -252,7 +252,7 @@ Namespace Interop
         Public Overridable Sub DxTinyDraw(ByVal ipw As Integer, ByVal NN As Integer, ByRef xc() As Double, ByRef yc() As Double, ByRef zc() As Double, ByVal NE As Integer, ByRef IC() As Integer, ByRef JC() As Integer, ByRef LC() As Integer, ByRef KC() As Integer, ByRef FColor() As Integer, ByRef IJEdge() As Boolean, ByRef IKEdge() As Boolean, ByRef JLEdge() As Boolean, ByRef KLEdge() As Boolean, ByVal refineorder As Integer, ByVal contours As Integer, ByVal edgeColor As Integer, ByVal TFactor As Integer, ByVal SuitableThickness As Single)
             Try
                 Dim db As ChildForm = xMdi.GetChildForm(ipw)
-                db.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX
+                db.CurrentGraphics = GraphicType.DirectX
                 Dim DXD = CType(db.DrawObjectModel, DirectXDraw)
                 ' TinyDraw3D receives only the counts NN and NE, not the node and element arrays,
                 ' so FillTinyDraw has to run first.
@@ -268,7 +268,7 @@ Namespace Interop
         Public Overridable Sub DXDrawOneNSided(ByVal ipw As Integer, ByVal NumPnts As Integer, ByRef x() As Double, ByRef y() As Double, ByRef z() As Double, ByVal FillColor As Integer, ByVal Trans As Integer, Optional ByVal SamePlane As Boolean = False)
             Try
                 Dim db As ChildForm = xMdi.GetChildForm(ipw)
-                db.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX
+                db.CurrentGraphics = GraphicType.DirectX
                 Dim D3D = CType(db.DrawObjectModel, DirectXDraw)
                 Dim i As Integer
                 If (db.wsVB6.Display.Orthoview <> 0) Then
@@ -306,7 +306,7 @@ Namespace Interop
                 Dim db As ChildForm = xMdi.GetChildForm(ipw)
                 If db IsNot Nothing Then
 
-                    db.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX
+                    db.CurrentGraphics = GraphicType.DirectX
                     Dim D3D = CType(db.DrawObjectModel, DirectXDraw)
                     Dim dimf As Single
                     Dim dx As GraphicsDX = db.dx
@@ -339,7 +339,7 @@ Namespace Interop
             Try
                 Dim db As ChildForm = xMdi.GetChildForm(ipw)
                 If db IsNot Nothing Then
-                    db.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX
+                    db.CurrentGraphics = GraphicType.DirectX
                     Dim D3D = CType(db.DrawObjectModel, DirectXDraw)
                     ' tzviewcorrectt stays True for both symbol calls and is set back to False
                     ' once they finish.
@@ -377,7 +377,7 @@ Namespace Interop
             Try
                 Dim db As ChildForm = xMdi.GetChildForm(ipw)
                 If db IsNot Nothing Then
-                    db.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX
+                    db.CurrentGraphics = GraphicType.DirectX
                     Dim D3D = CType(db.DrawObjectModel, DirectXDraw)
                     ' The host passes six scalars. They are packed into a 1-based 3 by 2 array, so
                     ' row 0 and column 0 are unused.
@@ -401,7 +401,7 @@ Namespace Interop
             Try
                 Dim db As ChildForm = xMdi.GetChildForm(ipw)
                 If db IsNot Nothing Then
-                    db.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX
+                    db.CurrentGraphics = GraphicType.DirectX
                     Dim D3D = CType(db.DrawObjectModel, DirectXDraw)
                     Dim FontDC(3, 2) As Double
                     FontDC(1, 1) = FontDC11
@@ -425,7 +425,7 @@ Namespace Interop
             Try
                 Dim db As ChildForm = xMdi.GetChildForm(ipw)
                 If db IsNot Nothing Then
-                    db.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX
+                    db.CurrentGraphics = GraphicType.DirectX
                     Dim D3D = CType(db.DrawObjectModel, DirectXDraw)
                     ' Unlike the symbol calls, these values go into the shared xFonts.FontDC. They
                     ' remain there after this call and are seen by any later xFonts call that
@@ -449,7 +449,7 @@ Namespace Interop
             Try
                 Dim db As ChildForm = xMdi.GetChildForm(ipw)
                 If db IsNot Nothing Then
-                    db.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX
+                    db.CurrentGraphics = GraphicType.DirectX
                     Dim D3D = CType(db.DrawObjectModel, DirectXDraw)
                     xFonts.FontDC(1, 1) = FontDC11
                     xFonts.FontDC(1, 2) = FontDC12
@@ -470,7 +470,7 @@ Namespace Interop
             Try
                 Dim db As ChildForm = xMdi.GetChildForm(ipw)
                 If db IsNot Nothing Then
-                    db.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX
+                    db.CurrentGraphics = GraphicType.DirectX
                     Dim D3D = CType(db.DrawObjectModel, DirectXDraw)
                     If db.dx IsNot Nothing Then
                         Dim dimfx As Double = db.dx.SuitableDimForSymbols
@@ -495,7 +495,7 @@ Namespace Interop
         Public Overridable Sub DXUpdateWindowFromVB6(ByRef ipw As Integer, ByVal KeepExistingLimits As Boolean, ByVal BubbleSize As Double, ByVal MarginFact As Double, ByVal FocusPointx As Double, ByVal FocusPointY As Double)
             Try
                 Dim db As ChildForm = xMdi.GetChildForm(ipw)
-                db.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX
+                db.CurrentGraphics = GraphicType.DirectX
                 ' A new DirectXDraw is built here instead of reusing db.DrawObjectModel.
                 ' InitializeObjectModel, UpdateObjects and FinalizeObjectModel then run on it in
                 ' that order.
@@ -515,7 +515,7 @@ Namespace Interop
         Public Overridable Sub DXDrawOneLineObject(ByVal ipw As Integer, ByVal obj As Integer, ByVal seg As Integer, ByVal lcolor As Integer, ByVal itag As Integer, ByVal Transparency As Double)
             Try
                 Dim db As ChildForm = xMdi.GetChildForm(ipw)
-                db.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX
+                db.CurrentGraphics = GraphicType.DirectX
                 Dim D3D = CType(db.DrawObjectModel, DirectXDraw)
                 Dim W As SAP2000Form.WINDOWSTATEARRAY = OneWs(ipw)
                 D3D.DrawOneLineObject(ipw, obj, seg, lcolor, itag, Transparency, W)
@@ -589,7 +589,7 @@ Namespace Interop
                 If db Is Nothing Then Exit Sub
                 ' Nothing happens unless the window is already in DirectX mode; the draw methods
                 ' above set that mode.
-                If db.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX AndAlso db.dx IsNot Nothing Then
+                If db.CurrentGraphics = GraphicType.DirectX AndAlso db.dx IsNot Nothing Then
                     db.dx.DXZoomInOrOut(db.picDX.Width, db.picDX.Height, ZoomFactor)
                     ' The sorted list is rebuilt after the zoom and the limits are stored last.
                     ' DXZoomWindow does these two steps in the opposite order.
@@ -616,7 +616,7 @@ Namespace Interop
                 Dim db As ChildForm = xMdi.GetChildForm(ipw)
                 If db Is Nothing Then Exit Sub
                 ' This is the same DirectX-mode guard as in DXZoomInOut.
-                If db.CurrentGraphics = SAP2000Form.DISPLAYTYPE.DirectX Then
+                If db.CurrentGraphics = GraphicType.DirectX Then
                     If Not db.dx Is Nothing Then
                         ' The window corners are held in db.dx only for PerformZoomWindow and are
                         ' reset to 0 straight after it.

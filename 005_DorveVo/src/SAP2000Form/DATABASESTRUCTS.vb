@@ -425,7 +425,7 @@ Public Structure S_NLLINKOBJECTS
     <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)> Dim PlVect As TYVectorSpecification
     'for GetT()
     Dim T() As Double
-    Dim tg() As Double
+    Dim tg(,) As Double
 
     <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VariantBool)> Dim AutoBridgeNLLink As Boolean
     ''' <summary>

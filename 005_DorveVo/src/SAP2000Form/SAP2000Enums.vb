@@ -86,13 +86,6 @@ End Enum
 End Enum
 
 ''' <summary>
-''' How a model window draws: ChildForm.CurrentGraphics holds one of these (0 = GDI+, 1 = DirectX).
-''' </summary>
-<Runtime.InteropServices.ComVisible(True)> Public Enum DISPLAYTYPE
-    GDI = 0
-    DirectX = 1
-End Enum
-''' <summary>
 ''' WINDOWSTATEARRAY.Display.Orthoview: 0 = 3-D view, 1 = along X, 2 = along Y,
 ''' 3 = plan (the plane z = planez), 4 = developed elevation.
 ''' </summary>

@@ -272,7 +272,7 @@ Namespace SAP2000Form
         Dim T() As Double
 
         ' * Global translations vector
-        Dim tg() As Double
+        Dim tg(,) As Double
 
         Dim csysdef As Integer
 

@@ -686,7 +686,7 @@ Public Structure S_SOLIDOBJECTS
     <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)> Dim plvect As TYVectorSpecification        ' User Y vector for the 1-2 plane, determines 2 axis direction
 
     Dim T() As Double        ' transformation matrix treating the 3x4 Cartesian coordinates
-    Dim tg() As Double        ' transformation matrix treating the all 12 degrees of freedom
+    Dim tg(,) As Double        ' transformation matrix treating the all 12 degrees of freedom
     ' as a six component tensor.
 
     <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VariantBool)> Dim alive As Boolean
