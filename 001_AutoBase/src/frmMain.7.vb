@@ -92,9 +92,10 @@ Partial Public Class frmMain
 
     Private Sub DocTable(ByVal body As W.Body, ByVal head() As String, ByVal rows(,) As Object)
         Dim table As New W.Table(New W.TableProperties(New W.BiDiVisual(), New W.TableBorders(
-            New W.TopBorder With {.Val = W.BorderValues.Single, .Size = 4}, New W.BottomBorder With {.Val = W.BorderValues.Single, .Size = 4},
-            New W.LeftBorder With {.Val = W.BorderValues.Single, .Size = 4}, New W.RightBorder With {.Val = W.BorderValues.Single, .Size = 4},
-            New W.InsideHorizontalBorder With {.Val = W.BorderValues.Single, .Size = 4}, New W.InsideVerticalBorder With {.Val = W.BorderValues.Single, .Size = 4})))
+            New W.TopBorder With {.Val = W.BorderValues.Single, .Size = 4}, New W.LeftBorder With {.Val = W.BorderValues.Single, .Size = 4},
+            New W.BottomBorder With {.Val = W.BorderValues.Single, .Size = 4}, New W.RightBorder With {.Val = W.BorderValues.Single, .Size = 4},
+            New W.InsideHorizontalBorder With {.Val = W.BorderValues.Single, .Size = 4}, New W.InsideVerticalBorder With {.Val = W.BorderValues.Single, .Size = 4})),
+            New W.TableGrid(head.Select(Function(h) New W.GridColumn())))
         Dim tr As New W.TableRow
         For Each h As String In head
             tr.AppendChild(New W.TableCell(New W.Paragraph(New W.Run(New W.RunProperties(New W.Bold()), New W.Text(h)))))

@@ -24,6 +24,8 @@ Public Class StartTests
                    Assert.True(f.DataGridBolt.Rows.Count > 0)
                    Assert.True(f.DataGridFp.Rows.Count > 0)
                    Assert.Equal(1, f.ListBox1.Items.Count)
+                   Assert.Equal(0, f.ListBox1.SelectedIndex)
+                   Assert.Equal(f.Connection.SAPModelling.BaseStress.SupportedPointNumber, f.Z1.GraphPane.CurveList.Count)
                End Sub)
     End Sub
 End Class
