@@ -107,6 +107,43 @@ NotChanged:
         End With
         Return OrthoHasChanged
     End Function
+    ''' <summary>
+    ''' Call this before the objects of window ipw are drawn. With KeepExistingLimits, and a view
+    ''' and limits that still match the window state, the present dx is kept and only emptied.
+    ''' Otherwise a new dx is built: the focus at the centre of the structure, the eye at the
+    ''' window's camera distance along its plan and elevation angles (straight above for a plan or
+    ''' elevation view). A first model is then opened for drawing and Refreshing is set until
+    ''' FinalizeObjectModel. It returns False when the window is missing.
+    ''' </summary>
+    Public Function InitializeObjectModel(ByVal ipw As Integer, ByVal KeepExistingLimits As Boolean, ByVal Bubblesize As Double, ByVal MarginFact As Double, ByVal FontName As String, ByVal UseTransparency As Boolean, ByVal UseAntiAliasing As Boolean, ByVal UseNPatchTesselation As Boolean, ByVal FocusPointX As Double, ByVal FocusPointY As Double) As Boolean Implements IDrawObjectModel.InitializeObjectModel
+        Dim frm As ChildForm = xMdi.GetChildForm(ipw)
+        If frm Is Nothing Then Return False
+        Dim w As SAP2000Form.WINDOWSTATEARRAY = OneWs(ipw)
+        If Not frm.dx Is Nothing AndAlso KeepExistingLimits AndAlso KeepExistingLimitsCheck(frm, w) AndAlso Not WindowLimitsChanged(frm, w) Then
+            frm.dx.ClearGraphicsObjects()
+        Else
+            Dim s As SAP2000Form.STRUCTUREARRAY = cSapDataStructures.StructureSize
+            Dim dist As Double = w.Display.CameraDistance
+            If dist <= 0 Then dist = 2 * s.GetDiagonal()
+            If dist <= 0 Then dist = 1
+            Dim focus As New Vector3(CSng((s.xMax + s.xMin) / 2), CSng((s.yMax + s.yMin) / 2), CSng((s.zMax + s.zMin) / 2))
+            Dim p As Double = w.Display.PlanAngle * Math.PI / 180
+            Dim e As Double = w.Display.ElevAngle * Math.PI / 180
+            Dim aper As Double = w.Display.AperAngle * Math.PI / 180
+            Dim dir As New Vector3(CSng(Math.Cos(e) * Math.Cos(p)), CSng(Math.Cos(e) * Math.Sin(p)), CSng(Math.Sin(e)))
+            If w.Display.Orthoview <> 0 Then
+                dir = New Vector3(0, 0, 1)
+                aper = 0
+            End If
+            Dim eye As New Vector3(CSng(focus.X + dir.X * dist), CSng(focus.Y + dir.Y * dist), CSng(focus.Z + dir.Z * dist))
+            DefineNewDX(ipw, frm.dx, frm.picDX, w, eye, focus, dist, s, Bubblesize, aper, _
+                        w.Display.XPmin, w.Display.XPmax, w.Display.YPmin, w.Display.YPmax, MarginFact, _
+                        w.Display.XMmin, w.Display.XMmax, w.Display.YMmin, w.Display.YMmax, _
+                        FocusPointX, FocusPointY, FontName, UseTransparency, UseAntiAliasing, UseNPatchTesselation, p)
+        End If
+        frm.dx.Refreshing = True
+        Return SetOneGraphicsModel(ipw, "Model" & ipw)
+    End Function
     Public Function DefineNewDX(ByVal ipw As Integer, ByRef dx As GraphicsDX, ByRef picdx As PictureBox, ByVal ws As SAP2000Form.WINDOWSTATEARRAY, ByVal eye As Microsoft.DirectX.Vector3, ByVal focus As Microsoft.DirectX.Vector3, ByVal InitialDistance As Double, ByVal StructureSize As SAP2000Form.STRUCTUREARRAY, ByVal bubblesize As Double, ByVal aper As Double, ByVal dXmin As Double, ByVal dXmax As Double, ByVal dYmin As Double, ByVal dYmax As Double, ByVal marginFact As Double, ByVal mXmin As Double, ByVal mXmax As Double, ByVal mYmin As Double, ByVal mYmax As Double, ByVal FocusPointX As Double, ByVal FocusPointY As Double, ByVal FontName As String, ByVal UseTransparency As Boolean, ByVal UseAntiAliasing As Boolean, ByVal UseNPatchTesselation As Boolean, ByVal PlanAngle As Double) As Boolean
 
         ' The old GraphicsDX is disposed and cleared before the new one is built. If construction
@@ -291,7 +328,7 @@ NotChanged:
             dj1 = LineObjects(obj).cpoint(seg).x
             dj2 = LineObjects(obj).cpoint(seg).y
             yje = LineObjects(obj).cpoint(seg).z
-            CoordinatesGet2(dj1, dj2, yje, PresentCoordSystem, 0, 0, cX1, cy1, cZ1)
+            cDraw.CoordinatesGet2(dj1, dj2, yje, PresentCoordSystem, 0, 0, cX1, cy1, cZ1)
             If itag = 1 Then
                 If cableflag > 0 Then
                     dj1 = LineObjects(obj).cpoint(seg).x
@@ -306,7 +343,7 @@ NotChanged:
                     dj1 = dj1 + ResponseDisps(1, 1).x * ScaleFactor
                     dj2 = dj2 + ResponseDisps(1, 1).y * ScaleFactor
                     yje = yje + ResponseDisps(1, 1).z * ScaleFactor
-                    CoordinatesGet2(dj1, dj2, yje, PresentCoordSystem, 0, 0, cX1, cy1, cZ1)
+                    cDraw.CoordinatesGet2(dj1, dj2, yje, PresentCoordSystem, 0, 0, cX1, cy1, cZ1)
                 Else
                     ' For non-cable segments, the scaled joint displacement of the line element's
                     ' end point is added after conversion to the present coordinates.
@@ -320,7 +357,7 @@ NotChanged:
             dj1 = LineObjects(obj).cpoint(seg + 1).x
             dj2 = LineObjects(obj).cpoint(seg + 1).y
             yje = LineObjects(obj).cpoint(seg + 1).z
-            CoordinatesGet2(dj1, dj2, yje, PresentCoordSystem, 0, 0, cX2, cy2, cZ2)
+            cDraw.CoordinatesGet2(dj1, dj2, yje, PresentCoordSystem, 0, 0, cX2, cy2, cZ2)
             If itag = 1 Then
                 If cableflag > 0 Then
                     dj1 = LineObjects(obj).cpoint(seg + 1).x
@@ -331,7 +368,7 @@ NotChanged:
                     dj1 = dj1 + ResponseDisps(1, 1).x * ScaleFactor
                     dj2 = dj2 + ResponseDisps(1, 1).y * ScaleFactor
                     yje = yje + ResponseDisps(1, 1).z * ScaleFactor
-                    CoordinatesGet2(dj1, dj2, yje, PresentCoordSystem, 0, 0, cX2, cy2, cZ2)
+                    cDraw.CoordinatesGet2(dj1, dj2, yje, PresentCoordSystem, 0, 0, cX2, cy2, cZ2)
                 Else
                     elmno = LineElement(LineObjects(obj).elm1 + seg - 1).point(2)
                     cX2 = cX2 + Vect(elmno).x * ScaleFactor
@@ -380,7 +417,7 @@ NotChanged:
                 'accomodate lines that are not visible ...
                 cSapDataStructures.TinyColor = icolor
                 If LineObjects(obj).LineType = 0 Then
-                    ExtrudeLineObject(ws, ipw, obj, seg, icolor, TrueTransparency, False)
+                    cTinySect.ExtrudeLineObject(ws, ipw, obj, seg, icolor, TrueTransparency, False)
 
                 Else
                     If DrawingWithThickLinePossible = False Then
@@ -400,7 +437,7 @@ NotChanged:
         tzviewcorrectt = True
         'draw line object
         If Not DrawSelectedObjects Then
-            If cSapDataStructures.ws(ipw).DisplayMode = 12 Then DisplayStuff(12, ipw, obj, seg)
+            If cSapDataStructures.ws(ipw).DisplayMode = 12 Then cDisplay.DisplayStuff(12, ipw, obj, seg)
             ' With PlotType 11, a force diagram is only drawn when the saved state savws was a
             ' force plot (PlotType 2).
             If ((cSapDataStructures.ws(ipw).PlotType = 2) Or (cSapDataStructures.ws(ipw).PlotType = 11 And savws.PlotType = 2)) And cSapDataStructures.ws(ipw).MemberForce.Element = 1 Then
@@ -415,27 +452,27 @@ NotChanged:
                 LineContours(ipw, obj)
                 DrawEnergyValues(ipw, obj, "LineObject")
             End If
-            If cSapDataStructures.ws(ipw).DisplayMode = 202 Then DisplayStuff(202, ipw, obj, 0)
-            If cSapDataStructures.ws(ipw).DisplayMode = 203 Or cSapDataStructures.ws(ipw).ItemShow.LinePins Then DisplayStuff(203, ipw, obj, 0)
+            If cSapDataStructures.ws(ipw).DisplayMode = 202 Then cDisplay.DisplayStuff(202, ipw, obj, 0)
+            If cSapDataStructures.ws(ipw).DisplayMode = 203 Or cSapDataStructures.ws(ipw).ItemShow.LinePins Then cDisplay.DisplayStuff(203, ipw, obj, 0)
             If cSapDataStructures.ws(ipw).DisplayMode = 225 Then DrawHinges(ipw, obj)
-            If cSapDataStructures.ws(ipw).DisplayMode = 217 Then DisplayStuff(217, ipw, obj, 0)
-            If cSapDataStructures.ws(ipw).DisplayMode = 218 Then DisplayStuff(218, ipw, obj, 0)
-            If cSapDataStructures.ws(ipw).DisplayMode = 211 Then DisplayStuff(211, ipw, obj, 0)
-            If cSapDataStructures.ws(ipw).DisplayMode = 222 Then DisplayStuff(222, ipw, obj, 0)
-            If cSapDataStructures.ws(ipw).DisplayMode = 209 Then DisplayStuff(209, ipw, obj, 0)
-            If cSapDataStructures.ws(ipw).DisplayMode = 213 Then DisplayStuff(213, ipw, obj, 0)
-            If cSapDataStructures.ws(ipw).DisplayMode = 214 Then DisplayStuff(214, ipw, obj, 0)
-            If cSapDataStructures.ws(ipw).DisplayMode = 216 Then DisplayStuff(216, ipw, obj, 0)
-            If cSapDataStructures.ws(ipw).DisplayMode = 219 Then DisplayStuff(219, ipw, obj, 0)
-            If cSapDataStructures.ws(ipw).DisplayMode = 220 Then DisplayStuff(220, ipw, obj, 0)
-            If cSapDataStructures.ws(ipw).DisplayMode = 223 Then DisplayStuff(223, ipw, obj, 0)
-            If cSapDataStructures.ws(ipw).DisplayMode = 224 Then DisplayStuff(224, ipw, obj, 0)
-            If cSapDataStructures.ws(ipw).DisplayMode = 226 Then DisplayStuff(226, ipw, obj, 0)
-            If cSapDataStructures.ws(ipw).DisplayMode = 227 Then DisplayStuff(227, ipw, obj, 0)
-            If cSapDataStructures.ws(ipw).DisplayMode = 901 Then DisplayStuff(901, ipw, obj, 0)
-            If cSapDataStructures.ws(ipw).DisplayMode = 903 Then DisplayStuff(903, ipw, obj, 0)
-            If cSapDataStructures.ws(ipw).DisplayMode = 904 Then DisplayStuff(904, ipw, obj, 0)
-            If cSapDataStructures.ws(ipw).DisplayMode = 902 Then DisplayStuff(902, ipw, obj, 0)
+            If cSapDataStructures.ws(ipw).DisplayMode = 217 Then cDisplay.DisplayStuff(217, ipw, obj, 0)
+            If cSapDataStructures.ws(ipw).DisplayMode = 218 Then cDisplay.DisplayStuff(218, ipw, obj, 0)
+            If cSapDataStructures.ws(ipw).DisplayMode = 211 Then cDisplay.DisplayStuff(211, ipw, obj, 0)
+            If cSapDataStructures.ws(ipw).DisplayMode = 222 Then cDisplay.DisplayStuff(222, ipw, obj, 0)
+            If cSapDataStructures.ws(ipw).DisplayMode = 209 Then cDisplay.DisplayStuff(209, ipw, obj, 0)
+            If cSapDataStructures.ws(ipw).DisplayMode = 213 Then cDisplay.DisplayStuff(213, ipw, obj, 0)
+            If cSapDataStructures.ws(ipw).DisplayMode = 214 Then cDisplay.DisplayStuff(214, ipw, obj, 0)
+            If cSapDataStructures.ws(ipw).DisplayMode = 216 Then cDisplay.DisplayStuff(216, ipw, obj, 0)
+            If cSapDataStructures.ws(ipw).DisplayMode = 219 Then cDisplay.DisplayStuff(219, ipw, obj, 0)
+            If cSapDataStructures.ws(ipw).DisplayMode = 220 Then cDisplay.DisplayStuff(220, ipw, obj, 0)
+            If cSapDataStructures.ws(ipw).DisplayMode = 223 Then cDisplay.DisplayStuff(223, ipw, obj, 0)
+            If cSapDataStructures.ws(ipw).DisplayMode = 224 Then cDisplay.DisplayStuff(224, ipw, obj, 0)
+            If cSapDataStructures.ws(ipw).DisplayMode = 226 Then cDisplay.DisplayStuff(226, ipw, obj, 0)
+            If cSapDataStructures.ws(ipw).DisplayMode = 227 Then cDisplay.DisplayStuff(227, ipw, obj, 0)
+            If cSapDataStructures.ws(ipw).DisplayMode = 901 Then cDisplay.DisplayStuff(901, ipw, obj, 0)
+            If cSapDataStructures.ws(ipw).DisplayMode = 903 Then cDisplay.DisplayStuff(903, ipw, obj, 0)
+            If cSapDataStructures.ws(ipw).DisplayMode = 904 Then cDisplay.DisplayStuff(904, ipw, obj, 0)
+            If cSapDataStructures.ws(ipw).DisplayMode = 902 Then cDisplay.DisplayStuff(902, ipw, obj, 0)
 
         End If
         ' While line contours are shown, neither the object line nor the hinges are drawn here.
@@ -461,18 +498,18 @@ NotChanged:
         'draw element identification in elements mode only
         If Not DrawSelectedObjects Then
             ' LineSections alone turns on 201, 251 and 252 together.
-            If cSapDataStructures.ws(ipw).ItemShow.LineIDs Then DisplayStuff(52, ipw, obj, 0)
+            If cSapDataStructures.ws(ipw).ItemShow.LineIDs Then cDisplay.DisplayStuff(52, ipw, obj, 0)
             'draw frame object's section name
-            If cSapDataStructures.ws(ipw).ItemShow.LineSections Or cSapDataStructures.ws(ipw).DisplayMode = 201 Then DisplayStuff(201, ipw, obj, 0)
+            If cSapDataStructures.ws(ipw).ItemShow.LineSections Or cSapDataStructures.ws(ipw).DisplayMode = 201 Then cDisplay.DisplayStuff(201, ipw, obj, 0)
             'display SAP2000 design section
-            If cSapDataStructures.ws(ipw).ItemShow.LineSections Or cSapDataStructures.ws(ipw).DisplayMode = 251 Then DisplayStuff(251, ipw, obj, 0)
-            If cSapDataStructures.ws(ipw).ItemShow.LineSections Or cSapDataStructures.ws(ipw).DisplayMode = 252 Then DisplayStuff(252, ipw, obj, 0) 'used to be line section (invalid specs)
+            If cSapDataStructures.ws(ipw).ItemShow.LineSections Or cSapDataStructures.ws(ipw).DisplayMode = 251 Then cDisplay.DisplayStuff(251, ipw, obj, 0)
+            If cSapDataStructures.ws(ipw).ItemShow.LineSections Or cSapDataStructures.ws(ipw).DisplayMode = 252 Then cDisplay.DisplayStuff(252, ipw, obj, 0) 'used to be line section (invalid specs)
             'draw line axes if needed
-            If cSapDataStructures.ws(ipw).ItemShow.LineAxes Or cSapDataStructures.ws(ipw).DisplayMode = 204 Then DisplayStuff(204, ipw, obj, 0)
+            If cSapDataStructures.ws(ipw).ItemShow.LineAxes Or cSapDataStructures.ws(ipw).DisplayMode = 204 Then cDisplay.DisplayStuff(204, ipw, obj, 0)
             'draw line offsets
-            If cSapDataStructures.ws(ipw).ItemShow.LineRigidEnds Or cSapDataStructures.ws(ipw).DisplayMode = 205 Then DisplayStuff(205, ipw, obj, 0)
+            If cSapDataStructures.ws(ipw).ItemShow.LineRigidEnds Or cSapDataStructures.ws(ipw).DisplayMode = 205 Then cDisplay.DisplayStuff(205, ipw, obj, 0)
             'Draw line segment divisions
-            If cSapDataStructures.ws(ipw).ItemShow.LineSegments Or cSapDataStructures.ws(ipw).DisplayMode = 207 Then DisplayStuff(207, ipw, obj, 0)
+            If cSapDataStructures.ws(ipw).ItemShow.LineSegments Or cSapDataStructures.ws(ipw).DisplayMode = 207 Then cDisplay.DisplayStuff(207, ipw, obj, 0)
         End If
         tzviewcorrectt = False
 GeneralExit:
@@ -538,34 +575,34 @@ GeneralExit:
         If Not DrawSelectedObjects Then
             If cSapDataStructures.ws(ipw).ItemShow.pointIDs Then
                 'display object IDs
-                DisplayStuff(51, ipw, r, 0)
+                cDisplay.DisplayStuff(51, ipw, r, 0)
             End If
             'DrawPoint displays
-            If cSapDataStructures.ws(ipw).ItemShow.pointConstraints Or cSapDataStructures.ws(ipw).DisplayMode = 102 Then DisplayStuff(102, ipw, r, 0)
-            If cSapDataStructures.ws(ipw).ItemShow.pointMasses Or cSapDataStructures.ws(ipw).DisplayMode = 104 Then DisplayStuff(104, ipw, r, 0)
-            If cSapDataStructures.ws(ipw).ItemShow.pointMasses Or cSapDataStructures.ws(ipw).DisplayMode = 106 Then DisplayStuff(106, ipw, r, 0)
-            If cSapDataStructures.ws(ipw).ItemShow.pointAxes Or cSapDataStructures.ws(ipw).DisplayMode = 105 Then DisplayStuff(105, ipw, r, 0)
-            If cSapDataStructures.ws(ipw).DisplayMode = 108 Then DisplayStuff(108, ipw, r, 0)
-            If cSapDataStructures.ws(ipw).DisplayMode = 109 Then DisplayStuff(109, ipw, r, 0)
-            If cSapDataStructures.ws(ipw).DisplayMode = 11 Then DisplayStuff(11, ipw, r, 0)
-            If cSapDataStructures.ws(ipw).DisplayMode = 30 Then DisplayStuff(30, ipw, r, 0)
+            If cSapDataStructures.ws(ipw).ItemShow.pointConstraints Or cSapDataStructures.ws(ipw).DisplayMode = 102 Then cDisplay.DisplayStuff(102, ipw, r, 0)
+            If cSapDataStructures.ws(ipw).ItemShow.pointMasses Or cSapDataStructures.ws(ipw).DisplayMode = 104 Then cDisplay.DisplayStuff(104, ipw, r, 0)
+            If cSapDataStructures.ws(ipw).ItemShow.pointMasses Or cSapDataStructures.ws(ipw).DisplayMode = 106 Then cDisplay.DisplayStuff(106, ipw, r, 0)
+            If cSapDataStructures.ws(ipw).ItemShow.pointAxes Or cSapDataStructures.ws(ipw).DisplayMode = 105 Then cDisplay.DisplayStuff(105, ipw, r, 0)
+            If cSapDataStructures.ws(ipw).DisplayMode = 108 Then cDisplay.DisplayStuff(108, ipw, r, 0)
+            If cSapDataStructures.ws(ipw).DisplayMode = 109 Then cDisplay.DisplayStuff(109, ipw, r, 0)
+            If cSapDataStructures.ws(ipw).DisplayMode = 11 Then cDisplay.DisplayStuff(11, ipw, r, 0)
+            If cSapDataStructures.ws(ipw).DisplayMode = 30 Then cDisplay.DisplayStuff(30, ipw, r, 0)
             'draw joint loads
             If cSapDataStructures.ws(ipw).DisplayMode = 12 And cSapDataStructures.ws(ipw).DisplayInteger(3) Then
                 If cSapDataStructures.ws(ipw).DisplayInteger(2) <> 4 Then
                     If JFLoadAsmbld(r, 1).LoadExists Then
-                        DrawJointLoads(ipw, JFLoadAsmbld(r, 1).F, r, ac.Texts, 1, 1)
+                        cDraw.DrawJointLoads(ipw, JFLoadAsmbld(r, 1).F, r, ac.Texts, 1, 1)
                     End If
                 Else
                     For lc = 1 To NumberCoordSystems + 1
                         If JFLoadAsmbld(r, lc).LoadExists Then
-                            DrawJointLoads(ipw, JFLoadAsmbld(r, lc).F, r, ac.Texts, 1, lc)
+                            cDraw.DrawJointLoads(ipw, JFLoadAsmbld(r, lc).F, r, ac.Texts, 1, lc)
                         End If
                     Next lc
                 End If
             ElseIf cSapDataStructures.ws(ipw).DisplayMode = 12 And cSapDataStructures.ws(ipw).DisplayType = 9 Then
                 If NumberJFLoadShUFs > 0 Then
                     If JFLoadAsmbld(r, 1).LoadExists Then
-                        DrawJointLoads(ipw, JFLoadAsmbld(r, 1).F, r, ac.Texts, 1, 1)
+                        cDraw.DrawJointLoads(ipw, JFLoadAsmbld(r, 1).F, r, ac.Texts, 1, 1)
                     End If
                 End If
             End If
@@ -578,9 +615,9 @@ GeneralExit:
             End If
         End If
         If Not DrawSelectedObjects Then
-            If cSapDataStructures.ws(ipw).ItemShow.pointRestraints Or cSapDataStructures.ws(ipw).DisplayMode = 101 Then DisplayStuff(101, ipw, r, 0)
+            If cSapDataStructures.ws(ipw).ItemShow.pointRestraints Or cSapDataStructures.ws(ipw).DisplayMode = 101 Then cDisplay.DisplayStuff(101, ipw, r, 0)
             'draw point springs
-            If cSapDataStructures.ws(ipw).ItemShow.pointSprings Or cSapDataStructures.ws(ipw).DisplayMode = 103 Then DisplayStuff(103, ipw, r, 0)
+            If cSapDataStructures.ws(ipw).ItemShow.pointSprings Or cSapDataStructures.ws(ipw).DisplayMode = 103 Then cDisplay.DisplayStuff(103, ipw, r, 0)
         End If
         tzviewcorrectt = False
     End Function
@@ -635,7 +672,7 @@ GeneralExit:
             End If
 
             If (infill) Then
-                AreaObjectFillColor(ipw, r, iColorPos, iColorNeg, draft, PositiveShowing)
+                AreaObjectFillColor(ipw, r, iColorPos, iColorNeg, draft, cSapDataStructures.PositiveShowing)
                 ' Any nonzero setting converts to True.
                 outedge = CType(cSapDataStructures.ws(ipw).ItemShow.AreaEdge, Boolean)
                 inp = CType(cSapDataStructures.ws(ipw).ItemShow.AreaFill, Boolean)
@@ -643,22 +680,22 @@ GeneralExit:
             End If
             tzviewcorrectt = True
             If Not DrawSelectedObjects Then
-                If cSapDataStructures.ws(ipw).DisplayMode = 13 Then DisplayStuff(13, ipw, r, 0)
-                If (cSapDataStructures.ws(ipw).DisplayMode = 302) Then DisplayStuff(302, ipw, r, 0)
-                If (cSapDataStructures.ws(ipw).DisplayMode = 304) Then DisplayStuff(304, ipw, r, 0)
-                If (cSapDataStructures.ws(ipw).DisplayMode = 305) Then DisplayStuff(305, ipw, r, 0)
-                If (cSapDataStructures.ws(ipw).DisplayMode = 306) Then DisplayStuff(306, ipw, r, 0)
-                If (cSapDataStructures.ws(ipw).DisplayMode = 307) Then DisplayStuff(307, ipw, r, 0)
-                If (cSapDataStructures.ws(ipw).DisplayMode = 308) Then DisplayStuff(308, ipw, r, 0)
-                If (cSapDataStructures.ws(ipw).DisplayMode = 310) Then DisplayStuff(310, ipw, r, 0)
-                If (cSapDataStructures.ws(ipw).DisplayMode = 311) Then DisplayStuff(311, ipw, r, 0)
-                If (cSapDataStructures.ws(ipw).DisplayMode = 312) Then DisplayStuff(312, ipw, r, 0)
-                If (cSapDataStructures.ws(ipw).DisplayMode = 313) Then DisplayStuff(313, ipw, r, 0)
+                If cSapDataStructures.ws(ipw).DisplayMode = 13 Then cDisplay.DisplayStuff(13, ipw, r, 0)
+                If (cSapDataStructures.ws(ipw).DisplayMode = 302) Then cDisplay.DisplayStuff(302, ipw, r, 0)
+                If (cSapDataStructures.ws(ipw).DisplayMode = 304) Then cDisplay.DisplayStuff(304, ipw, r, 0)
+                If (cSapDataStructures.ws(ipw).DisplayMode = 305) Then cDisplay.DisplayStuff(305, ipw, r, 0)
+                If (cSapDataStructures.ws(ipw).DisplayMode = 306) Then cDisplay.DisplayStuff(306, ipw, r, 0)
+                If (cSapDataStructures.ws(ipw).DisplayMode = 307) Then cDisplay.DisplayStuff(307, ipw, r, 0)
+                If (cSapDataStructures.ws(ipw).DisplayMode = 308) Then cDisplay.DisplayStuff(308, ipw, r, 0)
+                If (cSapDataStructures.ws(ipw).DisplayMode = 310) Then cDisplay.DisplayStuff(310, ipw, r, 0)
+                If (cSapDataStructures.ws(ipw).DisplayMode = 311) Then cDisplay.DisplayStuff(311, ipw, r, 0)
+                If (cSapDataStructures.ws(ipw).DisplayMode = 312) Then cDisplay.DisplayStuff(312, ipw, r, 0)
+                If (cSapDataStructures.ws(ipw).DisplayMode = 313) Then cDisplay.DisplayStuff(313, ipw, r, 0)
             End If
             If Not DrawSelectedObjects Then
-                If cSapDataStructures.ws(ipw).ItemShow.AreaIDs Then DisplayStuff(53, ipw, r, 0)
-                If cSapDataStructures.ws(ipw).ItemShow.AreaThicks Or cSapDataStructures.ws(ipw).DisplayMode = 301 Then DisplayStuff(301, ipw, r, 0)
-                If cSapDataStructures.ws(ipw).ItemShow.AreaAxes Or cSapDataStructures.ws(ipw).DisplayMode = 303 Then DisplayStuff(303, ipw, r, 0)
+                If cSapDataStructures.ws(ipw).ItemShow.AreaIDs Then cDisplay.DisplayStuff(53, ipw, r, 0)
+                If cSapDataStructures.ws(ipw).ItemShow.AreaThicks Or cSapDataStructures.ws(ipw).DisplayMode = 301 Then cDisplay.DisplayStuff(301, ipw, r, 0)
+                If cSapDataStructures.ws(ipw).ItemShow.AreaAxes Or cSapDataStructures.ws(ipw).DisplayMode = 303 Then cDisplay.DisplayStuff(303, ipw, r, 0)
             End If
             tzviewcorrectt = False
         End If
@@ -876,7 +913,7 @@ GeneralExit:
                 meshIndex = .Meshes.AddOneMesh(NumVertex, NumTriangles, triangleInput, _
                     vx, vy, vZ, _
                     tcolor, c.ToArgb, True)
-                CType(.Meshes.Item(meshIndex), Microsoft.DirectX.Direct3D.BaseMesh).ComputeNormals()
+                CType(.Meshes.CurrentMesh(meshIndex), Microsoft.DirectX.Direct3D.BaseMesh).ComputeNormals()
                 Dim oMaterial As New Microsoft.DirectX.Direct3D.Material
 
                 ' Diffuse alpha is fixed at 128 whatever Trans is. Specular halves each channel:
@@ -1315,7 +1352,7 @@ GeneralExit:
                     ix, iy, iz, tcolor, TinyColor.ToArgb, True)
                 ' The material is a fixed grey. The visible fill comes from the per-vertex colours
                 ' in tcolor.
-                CType(.Meshes.Item(meshIndex), Microsoft.DirectX.Direct3D.BaseMesh).ComputeNormals()
+                CType(.Meshes.CurrentMesh(meshIndex), Microsoft.DirectX.Direct3D.BaseMesh).ComputeNormals()
                 Dim oMaterial As New Microsoft.DirectX.Direct3D.Material
 
                 oMaterial.Ambient = Color.FromArgb(255, 128, 128, 128)

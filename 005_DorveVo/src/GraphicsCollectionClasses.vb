@@ -5,7 +5,6 @@ Imports System.Collections.Generic
 Imports System.IO
 Imports Microsoft.DirectX
 Imports Microsoft.DirectX.Direct3D
-Imports System.Drawing.Drawing2D
 Imports System.Math
 
 Public Class GraphicsMeshCollection
@@ -15,10 +14,14 @@ Public Class GraphicsMeshCollection
     ''' m_Matrix and m_Materials receive one entry for every mesh added, in the same order as the
     ''' keys are assigned.
     ''' </summary>
-    Private m_Matrix As List(Of Matrix)
-    Private m_Materials As List(Of Material)
+    Private m_Matrix As New List(Of Matrix)
+    Private m_Materials As New List(Of Material)
     Private m_CurrentIndex As Integer
     Private m_D3DDev As Device
+
+    Public Sub New(ByVal CurrentD3DDev As Device)
+        m_D3DDev = CurrentD3DDev
+    End Sub
 
 #Region "Frame1"
     Default Public ReadOnly Property CurrentMesh(ByVal index As Integer) As Mesh
@@ -394,6 +397,20 @@ Public Class GraphicsMeshCollection
             End If
         Next
         PerformHitTest = Success
+    End Function
+
+    ''' <summary>
+    ''' Box pick: True when the origin of a mesh (the translation of its matrix) projects inside
+    ''' the screen rectangle given by the two corners.
+    ''' </summary>
+    Public Function PerformHitTest(ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer) As Boolean
+        Dim rect As New Rectangle(Math.Min(x1, x2), Math.Min(y1, y2), Math.Abs(x2 - x1), Math.Abs(y2 - y1))
+        For I As Integer = 0 To m_Matrix.Count - 1
+            Dim w As New Vector3(m_Matrix(I).M41, m_Matrix(I).M42, m_Matrix(I).M43)
+            w.Project(m_D3DDev.Viewport, m_D3DDev.Transform.Projection, m_D3DDev.Transform.View, m_D3DDev.Transform.World)
+            If rect.Contains(CInt(w.X), CInt(w.Y)) Then Return True
+        Next
+        Return False
     End Function
 
     Public Function RemoveMesh(ByVal Index As Integer) As Boolean

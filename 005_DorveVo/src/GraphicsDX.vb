@@ -680,7 +680,7 @@ Partial Public Class GraphicsDX
         ' If no transformation is found within the 0.000001 tolerance, the identity orientation is
         ' used so the end symbols are still drawn. Only indices 1 to 3 are used; row and column 0
         ' stay unused.
-        Dim FTransformMonitor As Boolean = FindTMatrix2(x1, y1, z1, x2, y2, z2, 0.0, monitor, 0.000001)
+        Dim FTransformMonitor As Boolean = xTransform.FindTMatrix2(x1, y1, z1, x2, y2, z2, 0.0, monitor, 0.000001)
         If FTransformMonitor = False Then
             monitor(1, 1) = 1.0 : monitor(2, 1) = 0.0 : monitor(3, 1) = 0.0
             monitor(1, 2) = 0.0 : monitor(2, 2) = 1.0 : monitor(3, 2) = 0.0
@@ -713,9 +713,9 @@ Partial Public Class GraphicsDX
         ' DXDrawingIn3D only selects between the two symbol routines; both get the same position,
         ' orientation and size.
         If DXDrawingIn3D Then
-            Me.DXDrawPersStickSymbol(1, x31, y31, z31, FontDC, fontSizeScreen / 3.0, 0.0, clr3, False, False)
+            Me.DXDrawPersStickSymbol(1, x31, y31, z31, xFonts.FontDC, fontSizeScreen / 3.0, 0.0, clr3, False, False)
         Else
-            Me.DXDrawPersStickSymbolTempLines(1, x31, y31, z31, FontDC, fontSizeScreen / 3.0, 0.0, clr3, False)
+            Me.DXDrawPersStickSymbolTempLines(1, x31, y31, z31, xFonts.FontDC, fontSizeScreen / 3.0, 0.0, clr3, False)
         End If
 
 
@@ -728,9 +728,9 @@ Partial Public Class GraphicsDX
         y31 = (y21 + y22) / 2
         z31 = z1
         If DXDrawingIn3D Then
-            Me.DXDrawPersStickSymbol(1, x31, y31, z31, FontDC, fontSizeScreen / 3.0, 0.0, clr3, False, False)
+            Me.DXDrawPersStickSymbol(1, x31, y31, z31, xFonts.FontDC, fontSizeScreen / 3.0, 0.0, clr3, False, False)
         Else
-            Me.DXDrawPersStickSymbolTempLines(1, x31, y31, z31, FontDC, fontSizeScreen / 3.0, 0.0, clr3, False)
+            Me.DXDrawPersStickSymbolTempLines(1, x31, y31, z31, xFonts.FontDC, fontSizeScreen / 3.0, 0.0, clr3, False)
         End If
 
         displayedAngle = CalCulateAngle(x12 - x11, y12 - y11) * 180.0 / PI

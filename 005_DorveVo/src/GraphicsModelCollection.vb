@@ -39,7 +39,7 @@ Public Class GraphicsModelCollection
             For i = 0 To totalModels - 1
                 ' This is the straight-line distance from the viewpoint to the model's Item(1..3)
                 ' coordinates. For example, a viewpoint at (0,0,0) and a model at (3,4,0) give 5.
-                distArray(i) = Math.Sqrt((Inx - Me.m_Models.Item(i).Item(1)) ^ 2 + (inY - Me.m_Models.Item(i).Item(2)) ^ 2 + (InZ - Me.m_Models.Item(i).Item(3)) ^ 2)
+                distArray(i) = Math.Sqrt((Inx - Me.m_Models.Item(i).Centroid(1)) ^ 2 + (inY - Me.m_Models.Item(i).Centroid(2)) ^ 2 + (InZ - Me.m_Models.Item(i).Centroid(3)) ^ 2)
                 SortedList(i) = i
             Next
 
