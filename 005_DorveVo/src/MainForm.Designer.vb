@@ -111,7 +111,7 @@ Partial Class MainForm
         '
         'imageList
         '
-        Me.imageList.ImageStream = CType(resources.GetObject("imageList.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.imageList.Images.AddStrip(CType(resources.GetObject("imageList.ImageStrip"), System.Drawing.Image))
         Me.imageList.TransparentColor = System.Drawing.Color.Transparent
         Me.imageList.Images.SetKeyName(0, "")
         Me.imageList.Images.SetKeyName(1, "")
