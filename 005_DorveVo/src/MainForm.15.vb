@@ -464,7 +464,7 @@ Partial Public Class MainForm
             Call xMdi.SetToolBarFirstTimeForFloatingToolbars()
             With tsMain
                 ' The first time, Lock is shown and Unlock is hidden.
-                .Items("miUnlockModel").Visible = False
+                .Items("miUnLockModel").Visible = False
                 .Items("miLockModel").Visible = True
             End With
         End If

@@ -565,17 +565,11 @@ Public Class xForm
 
     Public Shared Function InitializeDPIScale() As Boolean
 
-        Dim dc As Integer
-
-        Const LOGPIXELSX = 88                               ' Constant for pixels / inch
-        Const LOGPIXELSY = 90
-
-        dc = GetDC(0)                                       ' retrieve DC of Desk Top
-        ' 96 dpi is the layout the dialogs are designed at, so a 96 dpi screen gives 1.0. The
-        ' desktop DC (window 0) is released right after.
-        m_dpi_ScaleX = GetDeviceCaps(dc, LOGPIXELSX) / 96   ' 120/96 = 1.25
-        m_dpi_ScaleY = GetDeviceCaps(dc, LOGPIXELSY) / 96   ' 120/96 = 1.25
-        ReleaseDC(0, dc)
+        Using dc As Graphics = Graphics.FromHwnd(IntPtr.Zero)  ' the desktop's pixels per inch
+            ' 96 dpi is the layout the dialogs are designed at, so a 96 dpi screen gives 1.0.
+            m_dpi_ScaleX = dc.DpiX / 96   ' 120/96 = 1.25
+            m_dpi_ScaleY = dc.DpiY / 96   ' 120/96 = 1.25
+        End Using
 
     End Function
 

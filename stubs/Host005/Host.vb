@@ -1,0 +1,78 @@
+' Stands in for the analysis program that hosts DorveVo through COM: its start creates the form
+' proxy (DorveVo.Interop.MainForm), hands it the callback objects, names the edition, opens one
+' model window, draws the model in it and prints every event the form raises.
+' Command line: Host005.exe [SAP2000|ZenleLixBridge] [model file]
+Imports DorveVo
+
+Public Module Host
+
+    Public Proxy As DorveVo.Interop.MainForm
+    Public Model As HostModel
+
+    Private Sub Print(ByVal text As String)
+        Console.WriteLine(text)
+    End Sub
+
+    ''' <summary>
+    ''' Creates the proxy, wires its events to the console and gives it the host's settings.
+    ''' </summary>
+    Public Function StartHost(ByVal edition As String, ByVal modelFile As String) As DorveVo.Interop.MainForm
+        Model = New HostModel
+        Model.Load(modelFile)
+        Proxy = New DorveVo.Interop.MainForm
+        AddHandler Proxy.MainMenuClicked, Sub(name) Print("MainMenuClicked " & name)
+        AddHandler Proxy.StatusBarAction, Sub(action, value) Print("StatusBarAction " & action & " " & value)
+        AddHandler Proxy.MdiFormClosing, Sub(ByRef cancel As Boolean) Print("MdiFormClosing")
+        AddHandler Proxy.MdiFormDisposed, Sub() Print("MdiFormDisposed")
+        AddHandler Proxy.ChildFormMouseDown, Sub(ipw, b, s, x, y) Print("ChildFormMouseDown " & ipw & " " & b & " " & x & " " & y)
+        AddHandler Proxy.ChildFormMouseUp, Sub(ipw, b, s, x, y) Print("ChildFormMouseUp " & ipw & " " & b & " " & x & " " & y)
+        AddHandler Proxy.ChildFormMouseDblClick, Sub(ipw, b, s, x, y) Print("ChildFormMouseDblClick " & ipw)
+        AddHandler Proxy.ChildFormClicked, Sub(ipw) Print("ChildFormClicked " & ipw)
+        AddHandler Proxy.ChildFormClosed, Sub(ByRef pn As Integer, ByRef pt() As String, ByRef n As Integer, ByRef t() As String) Print("ChildFormClosed " & pn & " -> " & n)
+        AddHandler Proxy.ChildFormMouseWheel, Sub(ipw, s, x, y, d) Print("ChildFormMouseWheel " & ipw & " " & d)
+        AddHandler Proxy.ChildFormKeyDown, Sub(ipw, k, s) Print("ChildFormKeyDown " & ipw & " " & k)
+        AddHandler Proxy.CboUnitsSelectedIndexChanged, Sub(i) Print("CboUnitsSelectedIndexChanged " & i)
+        AddHandler Proxy.CboCsysSelectedIndexChanged, Sub(i) Print("CboCsysSelectedIndexChanged " & i)
+        AddHandler Proxy.CmdAnimationClicked, Sub() Print("CmdAnimationClicked")
+        AddHandler Proxy.CmdVectorUpClicked, Sub() Print("CmdVectorUpClicked")
+        AddHandler Proxy.CmdVectorDownClicked, Sub() Print("CmdVectorDownClicked")
+        AddHandler Proxy.CmdRunCancelClicked, Sub() Print("CmdRunCancelClicked")
+        Proxy.SetCallBackObject(Model)
+        Proxy.SetCallBackObjectRibbon(Model)
+        Proxy.SetProgramNameFromVB6(edition)
+        Proxy.SetResourcePathFromVB6(AppDomain.CurrentDomain.BaseDirectory)
+        Proxy.SetProgramForReleaseFromVB6(True)
+        Proxy.SetMdiFormSizeAndLocationFromVB6(700, 1000, 0, 0)
+        Return Proxy
+    End Function
+
+    ''' <summary>
+    ''' Opens model window 1 and draws the model's frames and areas in it through the DirectX calls.
+    ''' </summary>
+    Public Function OpenModelWindow() As Integer
+        Dim n As Integer
+        Proxy.AddOneChildFormFromVB6("Model", n)
+        Dim ppu As Single
+        Proxy.DXInitializeObjectModel(n, False, 0, 0.1, "Arial", False, False, False, 0, 0, ppu)
+        For i As Integer = 1 To Model.NumberLineObjects
+            Dim l As SAP2000Form.S_LINEOBJECTS = Model.GetLineObject(i)
+            Dim a As SAP2000Form.S_POINTOBJECTS = Model.GetPointObject(l.point(1))
+            Dim b As SAP2000Form.S_POINTOBJECTS = Model.GetPointObject(l.point(2))
+            Proxy.DXDrawOneLine(n, a.gx, a.gy, a.gz, b.gx, b.gy, b.gz, &HFFFF, 1)
+        Next
+        Proxy.DXFinalizeObjectModel(n)
+        Return n
+    End Function
+
+    <STAThread>
+    Public Sub Main(ByVal args() As String)
+        Dim edition As String = If(args.Length > 0, args(0), "SAP2000")
+        Dim modelFile As String = If(args.Length > 1, args(1), IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "model.txt"))
+        Application.EnableVisualStyles()
+        StartHost(edition, modelFile)
+        Proxy.Show()
+        OpenModelWindow()
+        Application.Run(xApplication.MDIMe)
+    End Sub
+
+End Module

@@ -1,0 +1,327 @@
+' Stands in for the host program's model and its two callback objects (IComCallBack and
+' IComCallBackRibbon): a small model read from a text file (points, frames, areas, sections), the
+' window states the drawing code asks for, and the host's answers to the ribbon and menu queries.
+' Every action the form asks of the host is printed on the console.
+Imports DorveVo
+Imports DorveVo.SAP2000Form
+
+Partial Public Class HostModel
+    Implements IComCallBack, IComCallBackRibbon
+
+    Private ReadOnly m_Store As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
+    Public ReadOnly SectionNames As New List(Of String)
+    Public ModelLoaded As Boolean
+
+    Private Shared Function K(ByVal name As String, ByVal ParamArray index() As Object) As String
+        Return name & "|" & String.Join("|", index)
+    End Function
+
+    Private Function GetV(Of T)(ByVal key As String) As T
+        Dim v As Object = Nothing
+        If m_Store.TryGetValue(key, v) AndAlso v IsNot Nothing Then Return CType(v, T)
+        Return Nothing
+    End Function
+
+    Private Sub SetV(ByVal key As String, ByVal value As Object)
+        m_Store(key) = value
+    End Sub
+
+    Private Shared Sub Log(ByVal text As String)
+        Console.WriteLine(text)
+    End Sub
+
+#Region " Model file "
+    ''' <summary>
+    ''' Reads the model file: P name x y z, F name p1 p2 section, A name p1 p2 p3 [p4], S name.
+    ''' </summary>
+    Public Sub Load(ByVal fileName As String)
+        Dim points As New List(Of S_POINTOBJECTS)
+        Dim lines As New List(Of S_LINEOBJECTS)
+        Dim areas As New List(Of S_AREAOBJECTS)
+        Dim pointIndex As New Dictionary(Of String, Integer)
+        Dim inv As Globalization.CultureInfo = Globalization.CultureInfo.InvariantCulture
+        For Each raw As String In IO.File.ReadAllLines(fileName)
+            Dim t() As String = raw.Split(New Char() {" "c, ControlChars.Tab}, StringSplitOptions.RemoveEmptyEntries)
+            If t.Length = 0 OrElse t(0).StartsWith("#") Then Continue For
+            Select Case t(0).ToUpperInvariant()
+                Case "S"
+                    SectionNames.Add(t(1))
+                Case "P"
+                    Dim p As New S_POINTOBJECTS
+                    p.Name = t(1)
+                    p.gx = Double.Parse(t(2), inv) : p.gy = Double.Parse(t(3), inv) : p.gz = Double.Parse(t(4), inv)
+                    p.x = p.gx : p.y = p.gy : p.z = p.gz
+                    p.alive = True
+                    points.Add(p)
+                    pointIndex(t(1)) = points.Count
+                Case "F"
+                    Dim l As New S_LINEOBJECTS
+                    l.name = t(1)
+                    ReDim l.point(2)
+                    l.point(1) = pointIndex(t(2)) : l.point(2) = pointIndex(t(3))
+                    l.s = If(t.Length > 4, SectionNames.IndexOf(t(4)) + 1, 0)
+                    l.sanalysis = l.s
+                    l.alive = True
+                    lines.Add(l)
+                Case "A"
+                    Dim a As New S_AREAOBJECTS
+                    a.name = t(1)
+                    a.numpnts = t.Length - 2
+                    ReDim a.point(a.numpnts)
+                    For i As Integer = 1 To a.numpnts
+                        a.point(i) = pointIndex(t(i + 1))
+                    Next
+                    a.alive = True
+                    areas.Add(a)
+            End Select
+        Next
+        NumberPointObjects = points.Count
+        For i As Integer = 1 To points.Count
+            SetPointObject(i, points(i - 1))
+        Next
+        NumberLineObjects = lines.Count
+        For i As Integer = 1 To lines.Count
+            SetLineObject(i, lines(i - 1))
+        Next
+        NumberAreaObjects = areas.Count
+        For i As Integer = 1 To areas.Count
+            SetAreaObject(i, areas(i - 1))
+        Next
+        Dim size As New STRUCTUREARRAY
+        If points.Count > 0 Then
+            size.xMin = points.Min(Function(p) p.gx) : size.xMax = points.Max(Function(p) p.gx)
+            size.yMin = points.Min(Function(p) p.gy) : size.yMax = points.Max(Function(p) p.gy)
+            size.zMin = points.Min(Function(p) p.gz) : size.zMax = points.Max(Function(p) p.gz)
+        End If
+        SetStructureSize(size)
+        ' Window states 1 to 4: a 3-D view of the whole model.
+        Dim ws(4) As WINDOWSTATEARRAY
+        For i As Integer = 1 To 4
+            ws(i).Loaded = 1
+            ws(i).Display.Orthoview = 0
+            ws(i).Display.PlanAngle = 30
+            ws(i).Display.ElevAngle = 25
+            ws(i).Display.AperAngle = 60
+            ReDim ws(i).Display.CT(3) : ReDim ws(i).Display.st(3) : ReDim ws(i).Display.ht(3)
+            ReDim ws(i).Display.F(3) : ReDim ws(i).Display.FocusPoint(3) : ReDim ws(i).Display.LightDir(3)
+            ws(i).Display.XMmin = size.xMin : ws(i).Display.XMmax = size.xMax
+            ws(i).Display.YMmin = size.yMin : ws(i).Display.YMmax = size.yMax
+            ws(i).speed = 50
+        Next
+        SetWs(ws)
+        PresentCoordSystem = 1
+        ModelLoaded = True
+    End Sub
+#End Region
+
+#Region " Window states "
+    Public Function GetWs() As WINDOWSTATEARRAY() Implements IComCallBack.GetWs
+        Return GetV(Of WINDOWSTATEARRAY())("Ws")
+    End Function
+    Public Sub SetWs(ByVal Value As WINDOWSTATEARRAY()) Implements IComCallBack.SetWs
+        SetV("Ws", Value)
+    End Sub
+    Public Function GetOneWs(ByVal i As Integer) As WINDOWSTATEARRAY Implements IComCallBack.GetOneWs
+        Dim ws() As WINDOWSTATEARRAY = GetWs()
+        If ws Is Nothing OrElse i < 0 OrElse i > UBound(ws) Then Return Nothing
+        Return ws(i)
+    End Function
+    Public Sub SetOneWs(ByVal i As Integer, ByVal Value As WINDOWSTATEARRAY) Implements IComCallBack.SetOneWs
+        Dim ws() As WINDOWSTATEARRAY = GetWs()
+        If ws Is Nothing OrElse i > UBound(ws) Then ReDim Preserve ws(i)
+        ws(i) = Value
+        SetWs(ws)
+    End Sub
+    Public Function GetSections() As SECTIONARRAY() Implements IComCallBack.GetSections
+        Dim s(SectionNames.Count) As SECTIONARRAY
+        For i As Integer = 1 To SectionNames.Count
+            s(i).sname = SectionNames(i - 1)
+        Next
+        Return s
+    End Function
+    Public Sub SetSections(ByVal Value As SECTIONARRAY()) Implements IComCallBack.SetSections
+        SectionNames.Clear()
+        If Value Is Nothing Then Return
+        For i As Integer = 1 To UBound(Value)
+            SectionNames.Add(Value(i).sname)
+        Next
+    End Sub
+    Public Function GetSection(ByVal i As Integer) As SECTIONARRAY Implements IComCallBack.GetSection
+        Dim s() As SECTIONARRAY = GetSections()
+        If i < 1 OrElse i > UBound(s) Then Return Nothing
+        Return s(i)
+    End Function
+    Public Sub SetSection(ByVal i As Integer, ByVal Value As SECTIONARRAY) Implements IComCallBack.SetSection
+        While SectionNames.Count < i
+            SectionNames.Add("")
+        End While
+        SectionNames(i - 1) = Value.sname
+    End Sub
+    Public Function DevElev(ByVal i As Integer) As DEVELEVARRAY Implements IComCallBack.DevElev
+        Return GetV(Of DEVELEVARRAY)(K("develev", i))
+    End Function
+#End Region
+
+#Region " Host actions "
+    ''' <summary>
+    ''' Whether any live object of a kind exists ("Frames", "Points", "Areas", "Objects" ...).
+    ''' </summary>
+    Public Function CheckAnyAlive(ByVal inString As String) As Boolean Implements IComCallBack.CheckAnyAlive
+        Select Case inString.ToLowerInvariant()
+            Case "points", "pointobjects", "joints" : Return NumberPointObjects > 0
+            Case "frames", "lines", "lineobjects" : Return NumberLineObjects > 0
+            Case "areas", "shells", "areaobjects" : Return NumberAreaObjects > 0
+            Case "objects", "any" : Return NumberPointObjects + NumberLineObjects + NumberAreaObjects > 0
+        End Select
+        Return False
+    End Function
+    Public Function AllowReShapeButton(ByVal ipw As Integer) As Boolean Implements IComCallBack.AllowReShapeButton
+        Return ModelLoaded
+    End Function
+    Public Function AllowDraftingButton(ByVal instring As String, ByVal pw As Integer) As Boolean Implements IComCallBack.AllowDraftingButton
+        Return ModelLoaded
+    End Function
+    Public Sub GetBoundingBoxLimits(ByRef x As Double(), ByRef y As Double(), ByRef z As Double()) Implements IComCallBack.GetBoundingBoxLimits
+        Dim s As STRUCTUREARRAY = GetStructureSize()
+        x = New Double() {0, s.xMin, s.xMax}
+        y = New Double() {0, s.yMin, s.yMax}
+        z = New Double() {0, s.zMin, s.zMax}
+    End Sub
+    Public Sub GetOnePointObjectCoordinates(ByVal i As Integer, ByRef X As Double, ByRef Y As Double, ByRef Z As Double) Implements IComCallBack.GetOnePointObjectCoordinates
+        Dim p As S_POINTOBJECTS = GetPointObject(i)
+        X = p.gx : Y = p.gy : Z = p.gz
+    End Sub
+    Public Sub FMassIndex(ByVal obj As Integer, ByVal a As Boolean) Implements IComCallBack.FMassIndex
+    End Sub
+    Public Function RestraintIndex(ByVal jn As Integer, ByVal LocateOnly As Integer) As Integer Implements IComCallBack.RestraintIndex
+        Return 0
+    End Function
+    Public Sub CheckMemoryPreserve(ByRef Arrayname As String, ByRef size As Integer, ByRef num As Integer, ByRef MaxNum As Integer) Implements IComCallBack.CheckMemoryPreserve
+        If num > MaxNum Then MaxNum = num
+        If size < MaxNum Then size = MaxNum
+    End Sub
+    Public Sub CheckMemoryClear(ByVal Arrayname As String, ByRef size As Integer, ByRef MaxNum As Integer, Optional ByVal v_bShareMem As Boolean = False, Optional ByVal v_pSrc As Integer = 0) Implements IComCallBack.CheckMemoryClear
+        size = 0 : MaxNum = 0
+    End Sub
+    Public Sub GetVectors(ByVal ipw As Integer, ByRef lRet As Boolean) Implements IComCallBack.GetVectors
+        lRet = False
+    End Sub
+    Public Sub AssembleSpring(ByVal ipw As Integer) Implements IComCallBack.AssembleSpring
+        Log("AssembleSpring " & ipw)
+    End Sub
+    Public Sub UpdatePaintOrder(ByVal ipw As Integer) Implements IComCallBack.UpdatePaintOrder
+        Log("UpdatePaintOrder " & ipw)
+    End Sub
+    Public Sub FrameDispTrans(ByVal ipw As Integer, ByVal ScaleFactor As Double) Implements IComCallBack.FrameDispTrans
+        Log("FrameDispTrans " & ipw & " " & ScaleFactor)
+    End Sub
+    Public Sub UpdateAniObjects(ByVal ipw As Integer) Implements IComCallBack.UpdateAniObjects
+        Log("UpdateAniObjects " & ipw)
+    End Sub
+    Public Sub CleanHouse(ByVal reason As Integer) Implements IComCallBack.CleanHouse
+        Log("CleanHouse " & reason)
+    End Sub
+    Public Sub DrawAxisPers(ByVal ipw As Integer, ByVal color As Integer) Implements IComCallBack.DrawAxisPers
+        Log("DrawAxisPers " & ipw)
+    End Sub
+    Public Sub DrawAxis2D(ByVal ipw As Integer, ByVal color As Integer) Implements IComCallBack.DrawAxis2D
+        Log("DrawAxis2D " & ipw)
+    End Sub
+    Public Sub DrawLegend(ByVal ipw As Integer) Implements IComCallBack.DrawLegend
+        Log("DrawLegend " & ipw)
+    End Sub
+    Public Sub GetPointObjectOnPlane(ByVal i As Integer, ByVal j As Integer) Implements IComCallBack.GetPointObjectOnPlane
+    End Sub
+    Public Sub HiliteObjectAtClick(ByVal i As Integer) Implements IComCallBack.HiliteObjectAtClick
+        Log("HiliteObjectAtClick " & i & " " & HighlitedObjectType & " point " & HighlitedPointObject & " line " & HighlitedLineObject & " area " & HighlitedAreaObject)
+    End Sub
+    Public Sub HideObjectNodes(ByVal i As Integer) Implements IComCallBack.HideObjectNodes
+        Log("HideObjectNodes " & i)
+    End Sub
+    Public Function ArrangeWindow(ByVal RequiredNumberWindows As Integer) As Boolean Implements IComCallBack.ArrangeWindow
+        Log("ArrangeWindow " & RequiredNumberWindows)
+        Return True
+    End Function
+    Public Function UpdateView2(ByVal ipw As Integer, ByVal SkipSetMenuItems As Boolean) As Boolean Implements IComCallBack.UpdateView2
+        Log("UpdateView " & ipw)
+        Return True
+    End Function
+    Public Function UpdateView(ByVal ipw As Integer) As Boolean Implements IComCallBack.UpdateView
+        Log("UpdateView " & ipw)
+        Return True
+    End Function
+    Public Function UpdateWindow(ByVal ipw As Integer, Optional ByVal UpdateView2 As Boolean = False) As Boolean Implements IComCallBack.UpdateWindow
+        Log("UpdateWindow " & ipw)
+        Return True
+    End Function
+    Public Function ConstrainSet(ByVal T As Integer) As Boolean Implements IComCallBack.ConstrainSet
+        Return False
+    End Function
+    ''' <summary>
+    ''' A number as typed in a box: True when Text reads as a number (negative only if allowed).
+    ''' </summary>
+    Public Function CheckNum(ByVal Text As String, ByVal AllowNegative As Boolean) As Boolean Implements IComCallBack.CheckNum
+        Dim v As Double
+        If Not Double.TryParse(Text, Globalization.NumberStyles.Float, Globalization.CultureInfo.CurrentCulture, v) Then Return False
+        Return AllowNegative OrElse v >= 0
+    End Function
+#End Region
+
+#Region " Ribbon callbacks (IComCallBackRibbon) "
+    Public Sub RibbonButtonClicked(ByVal TabName As String, ByVal PanelName As String, ByVal ButtonName As String) Implements IComCallBackRibbon.RibbonButtonClicked
+        Log("RibbonButtonClicked " & TabName & " " & PanelName & " " & ButtonName)
+    End Sub
+    Public Sub HelpRequestedClicked(ByVal HelpContextID As Integer) Implements IComCallBackRibbon.HelpRequestedClicked
+        Log("HelpRequestedClicked " & HelpContextID)
+    End Sub
+    ''' <summary>
+    ''' Lists for the ribbon's pickers: frame sections from the model file; other lists are empty.
+    ''' </summary>
+    Public Sub RibbonCallBackStringArray(ByVal CurrentType As String, ByRef NumberItems As Integer, ByRef Item() As String) Implements IComCallBackRibbon.RibbonCallBackStringArray
+        Dim names As New List(Of String)
+        Select Case CurrentType
+            Case "FrameProperties" : names.AddRange(SectionNames)
+            Case "PlugIn"
+                Dim plugIns As List(Of String) = GetV(Of List(Of String))("PlugIns")
+                If plugIns IsNot Nothing Then names.AddRange(plugIns)
+        End Select
+        NumberItems = names.Count
+        ReDim Item(NumberItems)
+        For i As Integer = 1 To NumberItems
+            Item(i) = names(i - 1)
+        Next
+    End Sub
+    ''' <summary>
+    ''' The host's state flags: initialised, idle (not active), a model open and unlocked; the
+    ''' bridge-rating licence is not held. Any other flag is False.
+    ''' </summary>
+    Public Sub RibbonCallBackBoolean(ByVal CurrentType As String, ByRef Item As Boolean) Implements IComCallBackRibbon.RibbonCallBackBoolean
+        Select Case CurrentType
+            Case "GetProgramInitialized" : Item = True
+            Case "GetProgramActive" : Item = False
+            Case "GetModelOpen", "GetModelIsUnlocked", "GetAnalysisModelReady" : Item = ModelLoaded
+            Case "GetBridgeRatingLicenseAvailable" : Item = False
+            Case Else : Item = GetV(Of Boolean)(CurrentType)
+        End Select
+    End Sub
+    Public Sub RibbonCallBackBoolean2(ByVal CurrentType As String, ByVal pw As Integer, ByRef Item As Boolean) Implements IComCallBackRibbon.RibbonCallBackBoolean2
+        Item = GetV(Of Boolean)(K(CurrentType, pw))
+    End Sub
+    Public Sub RibbonCallBackBoolean3(ByVal CurrentType As String, ByVal CurrentSubType As String, ByVal pw As Integer, ByRef Item As Boolean) Implements IComCallBackRibbon.RibbonCallBackBoolean3
+        Item = GetV(Of Boolean)(K(CurrentType, CurrentSubType, pw))
+    End Sub
+    Public Sub RibbonCallBackInteger(ByVal CurrentType As String, ByRef Item As Integer) Implements IComCallBackRibbon.RibbonCallBackInteger
+        Select Case CurrentType
+            Case "GetCurrentGraphicsMode" : Item = GraphicType.DirectX
+            Case Else : Item = GetV(Of Integer)(CurrentType)
+        End Select
+    End Sub
+    Public Sub RibbonCallBackInteger2(ByVal CurrentType As String, ByVal pw As Integer, ByRef Item As Integer) Implements IComCallBackRibbon.RibbonCallBackInteger2
+        Item = GetV(Of Integer)(K(CurrentType, pw))
+    End Sub
+    Public Sub RibbonCallBackInteger3(ByVal CurrentType As String, ByVal CurrentString As String, ByRef Item As Integer) Implements IComCallBackRibbon.RibbonCallBackInteger3
+        Item = GetV(Of Integer)(K(CurrentType, CurrentString))
+    End Sub
+#End Region
+
+End Class
