@@ -118,6 +118,9 @@ NotChanged:
     Public Function InitializeObjectModel(ByVal ipw As Integer, ByVal KeepExistingLimits As Boolean, ByVal Bubblesize As Double, ByVal MarginFact As Double, ByVal FontName As String, ByVal UseTransparency As Boolean, ByVal UseAntiAliasing As Boolean, ByVal UseNPatchTesselation As Boolean, ByVal FocusPointX As Double, ByVal FocusPointY As Double) As Boolean Implements IDrawObjectModel.InitializeObjectModel
         Dim frm As ChildForm = xMdi.GetChildForm(ipw)
         If frm Is Nothing Then Return False
+        ' The drawing routines read the window states from the local copy, which
+        ' FinalizeObjectModel hands back to the host.
+        cSapDataStructures.GetWs()
         Dim w As SAP2000Form.WINDOWSTATEARRAY = OneWs(ipw)
         If Not frm.dx Is Nothing AndAlso KeepExistingLimits AndAlso KeepExistingLimitsCheck(frm, w) AndAlso Not WindowLimitsChanged(frm, w) Then
             frm.dx.ClearGraphicsObjects()
