@@ -75,6 +75,11 @@ Friend Class Body
         For Each a In M.Areas
             For Each p In a.Points : OnBody.Add(p) : Next
         Next
+        For Each l In M.Links
+            For Each n In {l.PointI, l.PointJ}
+                If M.Areas.Any(Function(a) Lies(M.FindPoint(n), a)) Then OnBody.Add(n)
+            Next
+        Next
         If OnBody.Count > 0 Then
             Xc = OnBody.Average(Function(n) M.FindPoint(n).X)
             Yc = OnBody.Average(Function(n) M.FindPoint(n).Y)
@@ -98,6 +103,32 @@ Friend Class Body
             SKind.Add(If(M.LinkProps(l.Prop)(1).ToUpperInvariant() = "HOOK", 2, 0))
         Next
     End Sub
+
+    ' True when point p lies on the face of the four-cornered area a.
+    Private Function Lies(p As ModelPoint, a As ModelArea) As Boolean
+        If a.Points.Length <> 4 Then Return False
+        Dim c = a.Points.Select(Function(n) M.FindPoint(n)).ToArray()
+        For Each t In {New Integer() {0, 1, 2}, New Integer() {0, 2, 3}}
+            Dim v = {c(t(0)), c(t(1)), c(t(2))}
+            Dim ok = True
+            Dim nrm = Cross(v(0), v(1), v(0), v(2))
+            If Math.Abs(Dot(nrm, p.X - v(0).X, p.Y - v(0).Y, p.Z - v(0).Z)) > 0.000001 * Math.Sqrt(Dot(nrm, nrm(0), nrm(1), nrm(2))) Then Continue For
+            For k = 0 To 2
+                If Dot(Cross(v(k), v((k + 1) Mod 3), v(k), p), nrm(0), nrm(1), nrm(2)) < 0 Then ok = False
+            Next
+            If ok Then Return True
+        Next
+        Return False
+    End Function
+
+    Private Shared Function Cross(a As ModelPoint, b As ModelPoint, c As ModelPoint, d As ModelPoint) As Double()
+        Dim ux = b.X - a.X, uy = b.Y - a.Y, uz = b.Z - a.Z, vx = d.X - c.X, vy = d.Y - c.Y, vz = d.Z - c.Z
+        Return {uy * vz - uz * vy, uz * vx - ux * vz, ux * vy - uy * vx}
+    End Function
+
+    Private Shared Function Dot(u() As Double, x As Double, y As Double, z As Double) As Double
+        Return u(0) * x + u(1) * y + u(2) * z
+    End Function
 
     Friend Function AreaOf(a As ModelArea) As Double
         Dim p = a.Points.Select(Function(n) M.FindPoint(n)).ToArray()

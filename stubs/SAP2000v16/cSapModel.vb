@@ -8,13 +8,13 @@
 ' spring and modifiers (mesh type and size limits are not looked at).
 '
 ' Analysis rule (RunAnalysis), the same for every case:
-'   All points that belong to an area move together as one rigid body that only lifts and tilts
-'   (w = w0 + rx·(y - yc) - ry·(x - xc), yc/xc the mean of the body points); every other point is
-'   fixed. The body rests on the area springs (each area corner takes k·A/4; spring type 2 acts in
-'   compression only) and on the links that join it to a fixed point (an axial spring of the link
-'   property's stiffness; a hook link acts in tension only). Point loads F3, M1, M2 on body points
-'   are balanced by the supports in action, found by repeating the solution until the set of
-'   supports in action no longer changes.
+'   All points that belong to an area, or lie on one, move together as one rigid body that only
+'   lifts and tilts: w = w0 + rx·(y - yc) - ry·(x - xc), xc/yc the mean of the body points. Every
+'   other point is fixed. The body rests on the area springs (each area corner takes k·A/4; spring
+'   type 2 acts in compression only) and on the links that join it to a fixed point (an axial
+'   spring of the link property's stiffness; a hook link acts in tension only). Point loads F3, M1,
+'   M2 on body points are balanced by the supports in action, found by repeating the solution
+'   until the set of supports in action no longer changes.
 '   - static case: one step with its load patterns times their scale factors;
 '   - history case: steps 0..n at t = i·dt, the loads times scale times the case function at t;
 '   - modal case: for lift, tilt about X and tilt about Y taken one at a time, the period
@@ -34,8 +34,6 @@
 '   PATTERN name                        LOAD point pattern F1 F2 F3 M1 M2 M3
 '   FUNC name t1 v1 t2 v2 …             CASE name STATIC pattern scale [pattern scale …]
 '   CASE name MODAL modes               CASE name HISTORY dt steps function pattern scale […]
-Imports System.Globalization
-Imports System.IO
 
 Friend Class ModelPoint
     Public Name As String
