@@ -294,26 +294,26 @@ Partial Public Class MainForm
 
     End Function
 
-    Private Sub cboUnits_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboUnits_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboUnits.GotFocus
         FocuspresentChildForm()
     End Sub
 
-    Private Sub cboUnits_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboUnits_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboUnits.MouseLeave
         FocuspresentChildForm()
     End Sub
 
 
-    Private Sub cboCSys_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboCSys_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboCSys.MouseLeave
         FocuspresentChildForm()
     End Sub
 
-    Private Sub cboUnits_SelectedIndexChanged1(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboUnits_SelectedIndexChanged1(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboUnits.SelectedIndexChanged
         ' The event is raised before focus goes back to the child form.
         RaiseEvent CboUnitsSelectedIndexChanged(cboUnits.SelectedIndex)
         FocuspresentChildForm()
     End Sub
 
-    Private Sub cboCSys_SelectedIndexChanged1(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboCSys_SelectedIndexChanged1(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboCSys.SelectedIndexChanged
         RaiseEvent CboCSysSelectedIndexChanged(cboCSys.SelectedIndex)
         FocuspresentChildForm()
     End Sub
@@ -342,7 +342,7 @@ Partial Public Class MainForm
         'Dont need this right now
     End Sub
 
-    Private Sub cmdAnimation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdAnimation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAnimation.Click
         RaiseEvent cmdAnimationClicked()
 
         If ProgramName = ProgramName_ZENLELIXBridge Then
@@ -354,7 +354,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub cmdVectorDown_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdVectorDown_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdVectorDown.Click
         RaiseEvent cmdVectorDownClicked()
 
         If ProgramName = ProgramName_ZENLELIXBridge Then
@@ -364,7 +364,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub cmdVectorUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdVectorUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdVectorUp.Click
         RaiseEvent cmdVectorUpClicked()
 
         If ProgramName = ProgramName_ZENLELIXBridge Then
@@ -374,7 +374,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub cmdRunCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdRunCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRunCancel.Click
         RaiseEvent cmdRunCancelClicked()
 
         If ProgramName = ProgramName_ZENLELIXBridge Then
@@ -383,7 +383,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub hsbSpeed_Scroll(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ScrollEventArgs)
+    Private Sub hsbSpeed_Scroll(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles hsbSpeed.Scroll
         Dim Ipw As Integer
         Dim OneWs As SAP2000Form.WINDOWSTATEARRAY
         Dim HldChlMDI As ChildForm
@@ -478,7 +478,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub cmdRunDetails_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdRunDetails_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRunDetails.Click
         'toggles
         xApplication.CallBackObject.AnalysisFormVisible = Not xApplication.CallBackObject.AnalysisFormVisible
     End Sub
@@ -671,7 +671,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub tmrToolbarClick_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tmrToolbarClick_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrToolbarClick.Tick
         If xApplication.ApplicationClosing Then Exit Sub
         Try
             ' The timer is stopped first so each toolbar click is handled once per start of the
@@ -689,9 +689,12 @@ Partial Public Class MainForm
 
             End If
 
-            If m_ClickedItemName <> "" Then
+            ' An item whose own Click handler (MenuItemOnClick_General) already told the host is
+            ' not raised again.
+            If m_ClickedItemName <> "" AndAlso m_ClickedItemName <> m_ItemClickRaised Then
                 RaiseEvent_MainMenuClicked(m_ClickedItemName)
             End If
+            m_ItemClickRaised = ""
 
 
             ' Checked again because the event raised above runs other code before this line.

@@ -61,6 +61,8 @@ Partial Public Class MainForm
     ''' <summary>Dock pane that receives the next model window.</summary>
     Public CurrentDockPane As DockPane
     Public AddingChildWindow As Boolean
+    ''' <summary>Item the host was just told of by its own Click handler (MenuItemOnClick_General).</summary>
+    Private m_ItemClickRaised As String = ""
 #End Region
 
 #Region " Host setters and getters "

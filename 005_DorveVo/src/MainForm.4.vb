@@ -555,6 +555,7 @@ Partial Public Class MainForm
             'Ok nothing to worry about
         End Try
         RaiseEvent MainMenuClicked(String.Format(CStr(sender.Name)))
+        m_ItemClickRaised = CStr(sender.Name)
     End Sub
 
     Private Sub MenuItemOnButtonClick_GeneralDesign(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -566,6 +567,7 @@ Partial Public Class MainForm
             'Ok don't worry.
         End Try
         RaiseEvent MainMenuClicked(String.Format(CStr(sender.Name)))
+        m_ItemClickRaised = CStr(sender.Name)
     End Sub
 
     Private Sub MenuItemOnDropDownClosed_DropDown1(ByVal sender As Object, ByVal e As System.EventArgs)

@@ -111,7 +111,8 @@ Partial Public Class MainForm
             Case "miAutoRunAnalysis"
                 mnuAnalyze.HideDropDown()
         End Select
-        RaiseEvent MainMenuClicked(String.Format(e.ClickedItem.Name))
+        If e.ClickedItem.Name <> m_ItemClickRaised Then RaiseEvent MainMenuClicked(String.Format(e.ClickedItem.Name))
+        m_ItemClickRaised = ""
         ' The analysis form is raised only after MainMenuClicked has returned, so anything the
         ' listeners open is already there.
         Select Case e.ClickedItem.Name
@@ -139,7 +140,8 @@ Partial Public Class MainForm
             tmrToolbarClick.Start()
         End If
 
-        RaiseEvent MainMenuClicked(String.Format(e.ClickedItem.Name))
+        If e.ClickedItem.Name <> m_ItemClickRaised Then RaiseEvent MainMenuClicked(String.Format(e.ClickedItem.Name))
+        m_ItemClickRaised = ""
 
     End Sub
 
@@ -155,7 +157,8 @@ Partial Public Class MainForm
         tmrToolbarClick.Enabled = True
         tmrToolbarClick.Start()
 
-        RaiseEvent MainMenuClicked(String.Format(e.ClickedItem.Name))
+        If e.ClickedItem.Name <> m_ItemClickRaised Then RaiseEvent MainMenuClicked(String.Format(e.ClickedItem.Name))
+        m_ItemClickRaised = ""
 
     End Sub
 
@@ -169,7 +172,8 @@ Partial Public Class MainForm
         'do work for tsTools
         ok = xMdi.MenuTools(Me, e.ClickedItem.Name)
 
-        RaiseEvent MainMenuClicked(String.Format(e.ClickedItem.Name))
+        If e.ClickedItem.Name <> m_ItemClickRaised Then RaiseEvent MainMenuClicked(String.Format(e.ClickedItem.Name))
+        m_ItemClickRaised = ""
     End Sub
 
     Private Sub mnuOptions_DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles mnuOptions.DropDownItemClicked
@@ -214,7 +218,8 @@ Partial Public Class MainForm
 
         InCheckingForUpdate = False
 
-        RaiseEvent MainMenuClicked(String.Format(e.ClickedItem.Name))
+        If e.ClickedItem.Name <> m_ItemClickRaised Then RaiseEvent MainMenuClicked(String.Format(e.ClickedItem.Name))
+        m_ItemClickRaised = ""
     End Sub
 
     Private Sub tsMain_ItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles tsMain.ItemClicked
@@ -225,7 +230,7 @@ Partial Public Class MainForm
         Dim m As Boolean = True
     End Sub
 
-    Private Sub tsDraw_ItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub tsDraw_ItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles tsDraw.ItemClicked
         Dim statectl As Boolean
         Dim flag As Short
         statectl = False
@@ -301,7 +306,7 @@ Partial Public Class MainForm
         Dim m As Boolean = True
     End Sub
 
-    Private Sub tsSelect_ItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub tsSelect_ItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles tsSelect.ItemClicked
         'get clicked item
         m_ClickedItemName = e.ClickedItem.Name
         tmrToolbarClick.Enabled = True
@@ -316,7 +321,7 @@ Partial Public Class MainForm
         Dim m As Boolean = True
     End Sub
 
-    Private Sub tsView_ItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub tsView_ItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles tsView.ItemClicked
         'get clicked item
         m_ClickedItemName = e.ClickedItem.Name
         tmrToolbarClick.Enabled = True
@@ -324,7 +329,7 @@ Partial Public Class MainForm
         Dim m As Boolean = True
     End Sub
 
-    Private Sub tsSnap_ItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub tsSnap_ItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles tsSnap.ItemClicked
         'get clicked item
         m_ClickedItemName = e.ClickedItem.Name
         tmrToolbarClick.Enabled = True
@@ -332,7 +337,7 @@ Partial Public Class MainForm
         Dim m As Boolean = True
     End Sub
 
-    Private Sub tsDisplay_ItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub tsDisplay_ItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles tsDisplay.ItemClicked
         ' This matches the Display menu rule: for this item the name is not recorded and the timer
         ' is not started.
         If e.ClickedItem.Name = "miShowElementForces/Stresses" Then
@@ -346,7 +351,7 @@ Partial Public Class MainForm
         Dim m As Boolean = True
     End Sub
 
-    Private Sub tsDefine_ItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub tsDefine_ItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles tsDefine.ItemClicked
         'get clicked item
         m_ClickedItemName = e.ClickedItem.Name
         tmrToolbarClick.Enabled = True
@@ -354,7 +359,7 @@ Partial Public Class MainForm
         Dim m As Boolean = True
     End Sub
 
-    Private Sub tsEdit_ItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub tsEdit_ItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles tsEdit.ItemClicked
         'get clicked item
         m_ClickedItemName = e.ClickedItem.Name
         tmrToolbarClick.Enabled = True

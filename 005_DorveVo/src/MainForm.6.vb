@@ -199,7 +199,7 @@ Partial Public Class MainForm
             End If
         End If
     End Sub
-    Public Sub cmdRunMoreLess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Public Sub cmdRunMoreLess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRunMoreLess.Click
         Dim New_Width As Long
         New_Width = 800
         m_IsLess = Not m_IsLess ' toggle state

@@ -1,0 +1,98 @@
+Imports Xunit
+Imports DorveVo
+
+' The host's jobs, driven through DorveVo.Interop.MainForm as the host stand-in calls it. The form
+' and its windows are shared state, so the jobs run one after another in this class.
+Public Class HostJobsTests
+
+    Private Shared ReadOnly ModelFile As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "model.txt")
+
+    Private Shared Function Start(ByVal edition As String) As DorveVo.Interop.MainForm
+        Dim p As DorveVo.Interop.MainForm = Host005.Host.StartHost(edition, ModelFile)
+        p.Show()
+        Application.DoEvents()
+        Return p
+    End Function
+
+    Private Shared Function Ctl(ByVal name As String) As Control
+        Return xApplication.MDIMe.Controls.Find(name, True)(0)
+    End Function
+
+    Private Shared Function Menu(ByVal name As String) As ToolStripMenuItem
+        Return CType(CType(Ctl("msMain"), MenuStrip).Items(name), ToolStripMenuItem)
+    End Function
+
+    Private Shared Sub Finish()
+        Dim f As MainForm = xApplication.MDIMe
+        If f IsNot Nothing AndAlso Not f.IsDisposed Then f.Close()
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub ClassicEditionOpensWithMenusAndFileExitClosesThroughTheHost()
+        Dim p As DorveVo.Interop.MainForm = Start("SAP2000")
+        Dim closing As Integer = 0
+        AddHandler p.MdiFormClosing, Sub(ByRef cancel As Boolean) closing += 1
+        Try
+            Dim f As MainForm = xApplication.MDIMe
+            Assert.True(f.Visible)
+            Assert.Equal("SAP2000", f.Text)
+            Assert.Empty(f.Controls.Find("Ribbon1", True))
+            Assert.True(Menu("mnuFile").DropDownItems.Count > 0)
+            Menu("mnuFile").DropDownItems("miExit").PerformClick()
+            Application.DoEvents()
+            Assert.Equal(1, closing)
+            Assert.True(f.IsDisposed OrElse Not f.Visible)
+        Finally
+            Finish()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub BridgeEditionOpensWithTheRibbon()
+        Start("ZenleLixBridge")
+        Try
+            Dim f As MainForm = xApplication.MDIMe
+            Assert.True(Ctl("Ribbon1").Visible)
+            Assert.False(Ctl("msMain").Visible)
+            Assert.Equal(8, CType(Ctl("Ribbon1"), ZENLELIXRibbon.Ribbon).Tabs.Count)
+        Finally
+            Finish()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub MenuItemsReachTheHostOnceByName()
+        Dim p As DorveVo.Interop.MainForm = Start("SAP2000")
+        Dim names As New List(Of String)
+        AddHandler p.MainMenuClicked, Sub(n) names.Add(n)
+        Try
+            Dim f As MainForm = xApplication.MDIMe
+            Menu("mnuFile").DropDownItems("miNewModel").PerformClick()
+            Menu("mnuAnalyze").DropDownItems("miRunAnalysis").PerformClick()
+            Dim until As Date = Date.Now.AddSeconds(2)
+            While names.Count < 2 AndAlso Date.Now < until
+                Application.DoEvents()
+            End While
+            Application.DoEvents()
+            Assert.Equal(New String() {"miNewModel", "miRunAnalysis"}, names.OrderBy(Function(n) n).ToArray())
+        Finally
+            Finish()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ModelWindowOpensAndDraws()
+        Start("SAP2000")
+        Try
+            Dim n As Integer = Host005.Host.OpenModelWindow()
+            Dim cf As ChildForm = xMdi.GetChildForm(n)
+            Assert.NotNull(cf)
+            Assert.Equal(GraphicType.DirectX, CType(cf.CurrentGraphics, GraphicType))
+            Assert.NotNull(cf.dx)
+        Finally
+            Finish()
+        End Try
+    End Sub
+
+End Class
