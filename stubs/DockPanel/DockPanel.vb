@@ -208,6 +208,29 @@ Public Class DockPanel
         End If
     End Sub
 
+    ' Documents live in the panel, not in the form's MDI client: the form's MdiClient (made when
+    ' the form becomes an MDI container) is kept hidden unless the style is SystemMdi.
+    Private m_Parent As Control
+
+    Protected Overrides Sub OnParentChanged(ByVal e As EventArgs)
+        MyBase.OnParentChanged(e)
+        If m_Parent IsNot Nothing Then RemoveHandler m_Parent.ControlAdded, AddressOf Parent_ControlAdded
+        m_Parent = Parent
+        If m_Parent Is Nothing Then Return
+        AddHandler m_Parent.ControlAdded, AddressOf Parent_ControlAdded
+        For Each c As Control In m_Parent.Controls
+            HideMdiClient(c)
+        Next
+    End Sub
+
+    Private Sub Parent_ControlAdded(ByVal sender As Object, ByVal e As ControlEventArgs)
+        HideMdiClient(e.Control)
+    End Sub
+
+    Private Sub HideMdiClient(ByVal c As Control)
+        If TypeOf c Is MdiClient AndAlso DocumentStyle <> DocumentStyle.SystemMdi Then c.Visible = False
+    End Sub
+
     Protected Overrides Sub OnLayout(ByVal levent As LayoutEventArgs)
         MyBase.OnLayout(levent)
         For Each p As DockPane In m_Panes
