@@ -454,6 +454,7 @@ Public Class Ribbon
                     g.FillRectangle(b, r)
                 End Using
             End If
+            DrawButtonFrame(g, ct, r)
             If it.Image IsNot Nothing Then DrawImage(g, it.Image, New Rectangle(r.X + (r.Width - 32) \ 2, r.Y + 2, 32, 32), enabled)
             Dim textR As New Rectangle(r.X, r.Y + 36, r.Width, r.Height - 36 - If(HasDropDown(it), 8, 0))
             DrawText(g, it.Text, textR, If(enabled, ct.PanelText, ct.DisabledText), True)
@@ -475,12 +476,20 @@ Public Class Ribbon
                 g.FillRectangle(b, r)
             End Using
         End If
+        DrawButtonFrame(g, ct, r)
         Dim img = If(it.SmallImage, it.Image)
         If img IsNot Nothing Then DrawImage(g, img, New Rectangle(r.X + 3, r.Y + 3, 16, 16), enabled)
         If withText AndAlso Not String.IsNullOrEmpty(it.Text) Then
             DrawText(g, it.Text, New Rectangle(r.X + 20, r.Y, r.Width - 20 - If(HasDropDown(it), 10, 0), r.Height), If(enabled, ct.PanelText, ct.DisabledText), False)
         End If
         If HasDropDown(it) Then DrawArrow(g, New Rectangle(r.Right - 10, r.Y, 10, r.Height), ct.PanelText)
+    End Sub
+
+    ''' <summary>A light outline, so that a button shows even when its image is blank.</summary>
+    Private Shared Sub DrawButtonFrame(ByVal g As Graphics, ByVal ct As RibbonProfesionalRendererColorTable, ByVal r As Rectangle)
+        Using p As New Pen(Color.FromArgb(90, ct.PanelDarkBorder))
+            g.DrawRectangle(p, r.X, r.Y, r.Width - 1, r.Height - 1)
+        End Using
     End Sub
 
     Private Shared Sub DrawImage(ByVal g As Graphics, ByVal img As Image, ByVal r As Rectangle, ByVal enabled As Boolean)
