@@ -648,7 +648,7 @@ DontSaveFile2:
     End Function
 
     ''' <summary>
-    ''' Copies through the window DC, so borders and title bar are included. tbh = 20 x dpi_ScaleY
+    ''' Copies the window's screen area, so borders and title bar are included. tbh = 20 x dpi_ScaleY
     ''' rows are dropped from the bottom; at 1.25 that is 25 pixels.
     ''' </summary>
     Public Shared Function GetDecoratedFormImage(ByVal InForm As System.Windows.Forms.Form) As System.Drawing.Bitmap
@@ -667,17 +667,9 @@ DontSaveFile2:
 
         bmp = New Bitmap(InForm.Width, InForm.Height - tbh, intoGraph)
         newgraph = Graphics.FromImage(bmp)
-        destDC = newgraph.GetHdc()
-
-        srcDC = GetWindowDC(InForm.Handle)
-
-
-        Const SRCCOPY As Integer = 13369376
-        Dim b As Boolean
-        b = BitBlt(destDC, 0, 0, InForm.Width, InForm.Height - tbh, srcDC, 0, 0, SRCCOPY)
-
-
-        newgraph.ReleaseHdc(destDC)
+        ' The window's area of the screen is copied from its top left corner.
+        Dim origin As Point = If(InForm.Parent Is Nothing, InForm.Location, InForm.Parent.PointToScreen(InForm.Location))
+        newgraph.CopyFromScreen(origin.X, origin.Y, 0, 0, New Size(InForm.Width, InForm.Height - tbh), CopyPixelOperation.SourceCopy)
         GetDecoratedFormImage = bmp
 
     End Function
@@ -700,16 +692,9 @@ DontSaveFile2:
 
         bmp = New Bitmap(InForm.Width, InForm.Height, intoGraph)
         newgraph = Graphics.FromImage(bmp)
-        destDC = newgraph.GetHdc()
-
-        srcDC = GetWindowDC(InForm.Handle)
-
-
-        Const SRCCOPY As Integer = 13369376
-        Dim b As Boolean
-        b = BitBlt(destDC, 0, 0, InForm.Width, InForm.Height, srcDC, 0, -tbh, SRCCOPY)
-
-        newgraph.ReleaseHdc(destDC)
+        ' The window's area of the screen is copied, starting tbh rows above its top left corner.
+        Dim origin As Point = If(InForm.Parent Is Nothing, InForm.Location, InForm.Parent.PointToScreen(InForm.Location))
+        newgraph.CopyFromScreen(origin.X, origin.Y - tbh, 0, 0, New Size(InForm.Width, InForm.Height), CopyPixelOperation.SourceCopy)
         GetDecoratedFormImageWithTitle = bmp
 
     End Function

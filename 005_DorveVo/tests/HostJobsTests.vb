@@ -10,6 +10,7 @@ Public Class HostJobsTests
     Private Shared Function Start(ByVal edition As String) As DorveVo.Interop.MainForm
         Dim p As DorveVo.Interop.MainForm = Host005.Host.StartHost(edition, ModelFile)
         p.Show()
+        p.ShowFromBannerForm()
         Application.DoEvents()
         Return p
     End Function
@@ -91,6 +92,87 @@ Public Class HostJobsTests
             Assert.Equal(GraphicType.DirectX, CType(cf.CurrentGraphics, GraphicType))
             Assert.NotNull(cf.dx)
         Finally
+            Finish()
+        End Try
+    End Sub
+
+    Private Shared Function HostOutput(ByVal job As Action) As String
+        Dim w As New IO.StringWriter
+        Dim old As IO.TextWriter = Console.Out
+        Console.SetOut(w)
+        Try
+            job()
+        Finally
+            Console.SetOut(old)
+        End Try
+        Return w.ToString()
+    End Function
+
+    <Fact>
+    Public Sub RibbonButtonClickReachesTheHost()
+        Start("ZenleLixBridge")
+        Try
+            Dim rb As ZENLELIXRibbon.Ribbon = CType(Ctl("Ribbon1"), ZENLELIXRibbon.Ribbon)
+            Dim target As ZENLELIXRibbon.RibbonButton = CType(rb.ActiveTab.Panels("View").Items("RestoreFullView"), ZENLELIXRibbon.RibbonButton)
+            rb.Refresh()
+            Application.DoEvents()
+            Dim c As Point = New Point(target.Bounds.X + target.Bounds.Width \ 2, target.Bounds.Y + target.Bounds.Height \ 2)
+            Dim click As Reflection.MethodInfo = GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            Dim text As String = HostOutput(Sub()
+                                                click.Invoke(rb, New Object() {New MouseEventArgs(MouseButtons.Left, 1, c.X, c.Y, 0)})
+                                                Application.DoEvents()
+                                            End Sub)
+            Assert.Contains("RibbonButtonClicked Home View RestoreFullView", text)
+        Finally
+            Finish()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub QuickAccessFlagAndColourSchemeFollowTheHost()
+        Dim p As DorveVo.Interop.MainForm = Start("ZenleLixBridge")
+        Try
+            Dim visible As Boolean
+            Assert.True(p.SetQuickAccessToolbarButtonVisibilityFlagFromVB6("Save", True))
+            p.GetQuickAccessToolbarButtonVisibilityFromVB6("QuickAccessDropDownSave", visible)
+            Assert.True(visible)
+            Assert.True(p.SetRibbonColorFromVB6("Silver"))
+            Dim colour As String = ""
+            p.GetRibbonColorFromVB6(colour)
+            Assert.Equal("Silver", colour)
+            Assert.Equal(Color.FromArgb(224, 228, 245).ToArgb(), Ctl("Ribbon1").BackColor.ToArgb())
+        Finally
+            p.SetQuickAccessToolbarButtonVisibilityFlagFromVB6("Save", False)
+            p.SetRibbonColorFromVB6("Blue")
+            Finish()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub StatusBarButtonsReachTheHostOnce()
+        Dim p As DorveVo.Interop.MainForm = Start("SAP2000")
+        Dim clicks As Integer = 0
+        AddHandler p.CmdAnimationClicked, Sub() clicks += 1
+        Try
+            CType(Ctl("cmdAnimation"), Button).PerformClick()
+            Application.DoEvents()
+            Assert.Equal(1, clicks)
+        Finally
+            Finish()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub PictureOfTheMainWindowIsSaved()
+        Dim p As DorveVo.Interop.MainForm = Start("SAP2000")
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "dorvevo_main_" & Guid.NewGuid().ToString("N"))
+        Try
+            Assert.True(p.SAveImageToFile(1, "miBitmapSAP2000", "png", file))
+            Using img As Image = Image.FromFile(file & ".png")
+                Assert.Equal(xApplication.MDIMe.Width, img.Width)
+            End Using
+        Finally
+            If IO.File.Exists(file & ".png") Then IO.File.Delete(file & ".png")
             Finish()
         End Try
     End Sub

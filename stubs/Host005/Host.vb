@@ -71,6 +71,7 @@ Public Module Host
         Application.EnableVisualStyles()
         StartHost(edition, modelFile)
         Proxy.Show()
+        Proxy.ShowFromBannerForm()
         OpenModelWindow()
         Application.Run(xApplication.MDIMe)
     End Sub

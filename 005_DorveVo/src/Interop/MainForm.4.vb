@@ -122,7 +122,7 @@ Partial Public Class MainForm
             Dim g As DorveVo.MainForm
             g = CType(FormInstance, DorveVo.MainForm)
 
-            g.SetQuickAccessToolbarButtonVisibilityFlagFromVB6(ButtonName, Visible)
+            Return g.SetQuickAccessToolbarButtonVisibilityFlagFromVB6(ButtonName, Visible)
         Catch e As System.Exception
             If xApplication.ProgramForRelease = False Then
                 xGlobal.PgmMsgBox(e)
@@ -135,7 +135,7 @@ Partial Public Class MainForm
             Dim g As DorveVo.MainForm
             g = CType(FormInstance, DorveVo.MainForm)
 
-            g.SetQuickAccessToolbarButtonVisibilityFromVB6()
+            Return g.SetQuickAccessToolbarButtonVisibilityFromVB6()
         Catch e As System.Exception
             If xApplication.ProgramForRelease = False Then
                 xGlobal.PgmMsgBox(e)
@@ -150,7 +150,7 @@ Partial Public Class MainForm
             g = CType(FormInstance, DorveVo.MainForm)
 
             ' Visible is ByRef, so the value the form sets goes back to the VB6 caller.
-            g.GetQuickAccessToolbarButtonVisibilityFromVB6(ButtonName, Visible)
+            Return g.GetQuickAccessToolbarButtonVisibilityFromVB6(ButtonName, Visible)
         Catch e As System.Exception
             If xApplication.ProgramForRelease = False Then
                 xGlobal.PgmMsgBox(e)
@@ -165,7 +165,7 @@ Partial Public Class MainForm
             g = CType(FormInstance, DorveVo.MainForm)
 
             ' RibbonColor is ByRef, so the colour the form writes goes back to the VB6 caller.
-            g.GetRibbonColorFromVB6(RibbonColor)
+            Return g.GetRibbonColorFromVB6(RibbonColor)
         Catch e As System.Exception
             If xApplication.ProgramForRelease = False Then
                 xGlobal.PgmMsgBox(e)
@@ -179,7 +179,7 @@ Partial Public Class MainForm
             Dim g As DorveVo.MainForm
             g = CType(FormInstance, DorveVo.MainForm)
 
-            g.SetRibbonColorFromVB6(RibbonColor)
+            Return g.SetRibbonColorFromVB6(RibbonColor)
         Catch e As System.Exception
             If xApplication.ProgramForRelease = False Then
                 xGlobal.PgmMsgBox(e)
