@@ -98,6 +98,30 @@ Public Class ToolBarManager
         Next
     End Sub
 
+    ' The size a strip needs for the items it shows, laid out along its own direction: the items'
+    ' lengths add up along it, the thickest item gives the thickness across it.
+    Friend Shared Function StripSize(ByVal ts As ToolStrip) As Size
+        Dim vertical As Boolean = (ts.LayoutStyle = ToolStripLayoutStyle.VerticalStackWithOverflow)
+        Dim along As Integer = 0, across As Integer = 0
+        For Each item As ToolStripItem In ts.Items
+            If Not item.Available Then Continue For
+            Dim sz As Size = item.GetPreferredSize(Size.Empty)
+            If vertical Then
+                along += sz.Height + item.Margin.Vertical
+                across = Math.Max(across, sz.Width + item.Margin.Horizontal)
+            Else
+                along += sz.Width + item.Margin.Horizontal
+                across = Math.Max(across, sz.Height + item.Margin.Vertical)
+            End If
+        Next
+        Dim grip As Integer = 0
+        If ts.GripStyle = ToolStripGripStyle.Visible Then grip = If(vertical, ts.GripRectangle.Height + ts.GripMargin.Vertical, ts.GripRectangle.Width + ts.GripMargin.Horizontal)
+        ' The strip's own measure of its length is kept when it is the longer.
+        Dim own As Size = ts.GetPreferredSize(Size.Empty)
+        If vertical Then Return New Size(across + ts.Padding.Horizontal, Math.Max(own.Height, along + grip + ts.Padding.Vertical))
+        Return New Size(Math.Max(own.Width, along + grip + ts.Padding.Horizontal), across + ts.Padding.Vertical)
+    End Function
+
     ' The edge of the dock area under a screen point (within a strip's height of it), or None.
     Friend Function AreaAt(ByVal screenPoint As Point) As ToolBarDockArea
         Dim r As Rectangle = m_DockArea.RectangleToScreen(m_DockArea.ClientRectangle)
@@ -136,7 +160,8 @@ Public Class ToolBarDockHolder
         m_Control = c
         m_Title = c.Text
         c.Dock = DockStyle.None
-        c.AutoSize = True
+        ' The manager sizes the strip itself (StripSize), on an edge or in its floating window.
+        c.AutoSize = False
         c.GripStyle = ToolStripGripStyle.Visible
         AddHandler c.MouseDown, AddressOf Strip_MouseDown
         AddHandler c.MouseMove, AddressOf Strip_MouseMove
@@ -221,7 +246,7 @@ Public Class ToolBarDockHolder
 
     ' Fits the strip (and its floating window) to the items it now shows.
     Public Sub AdjustSizeForToolStrip2()
-        m_Control.Size = m_Control.GetPreferredSize(Size.Empty)
+        m_Control.Size = ToolBarManager.StripSize(m_Control)
         If m_Area IsNot Nothing Then
             m_Area.PerformLayout()
         ElseIf m_FloatForm IsNot Nothing Then
@@ -289,7 +314,9 @@ Public Class ToolBarDockHolder
         m_Control.LayoutStyle = ToolStripLayoutStyle.HorizontalStackWithOverflow
         m_Control.Location = Point.Empty
         m_FloatForm.Controls.Add(m_Control)
-        m_FloatForm.ClientSize = m_Control.GetPreferredSize(Size.Empty)
+        m_Control.Size = ToolBarManager.StripSize(m_Control)
+        m_Control.PerformLayout()
+        m_FloatForm.ClientSize = m_Control.Size
         m_FloatForm.Location = screenPoint
         ApplyShown()
     End Sub
@@ -431,6 +458,7 @@ Friend Class ToolBarDockArea
         holder.SetArea(Me)
         holder.Control.LayoutStyle = If(Horizontal, ToolStripLayoutStyle.HorizontalStackWithOverflow, ToolStripLayoutStyle.VerticalStackWithOverflow)
         Controls.Add(holder.Control)
+        holder.Control.PerformLayout()
         PerformLayout()
     End Sub
 
@@ -458,7 +486,7 @@ Friend Class ToolBarDockArea
         Dim t As Integer = 0
         For Each h As ToolBarDockHolder In row
             If h.Shown Then
-                Dim s As Size = h.Control.GetPreferredSize(Size.Empty)
+                Dim s As Size = ToolBarManager.StripSize(h.Control)
                 t = Math.Max(t, If(Horizontal, s.Height, s.Width))
             End If
         Next
@@ -476,7 +504,7 @@ Friend Class ToolBarDockArea
             Dim along As Integer = 0
             For Each h As ToolBarDockHolder In row
                 If Not h.Shown Then Continue For
-                Dim s As Size = h.Control.GetPreferredSize(Size.Empty)
+                Dim s As Size = ToolBarManager.StripSize(h.Control)
                 If Horizontal Then
                     h.Control.Bounds = New Rectangle(along, rowStart, s.Width, thickness)
                     along += s.Width
