@@ -63,8 +63,20 @@ Public Class ChildForm
 
     Public dx As GraphicsDX
     Public DrawObjectModel As IDrawObjectModel
-    ''' <summary>0 = GDI+ (pic), 1 = DirectX (picDX and dx); see GraphicType.</summary>
-    Public CurrentGraphics As Integer
+    Private m_CurrentGraphics As Integer
+    ''' <summary>
+    ''' 0 = GDI+ (pic shown), 1 = DirectX (picDX shown, drawn by dx); see GraphicType.
+    ''' </summary>
+    Public Property CurrentGraphics() As Integer
+        Get
+            Return m_CurrentGraphics
+        End Get
+        Set(ByVal value As Integer)
+            m_CurrentGraphics = value
+            picDX.Visible = (value = GraphicType.DirectX)
+            pic.Visible = Not picDX.Visible
+        End Set
+    End Property
     Public wsVB6 As SAP2000Form.WINDOWSTATEARRAY
     Public ws As SAP2000Form.WINDOWSTATEARRAY
     Public orthoView As Integer

@@ -1107,11 +1107,13 @@ Public Class cSapDataStructures
         xApplication.CallBackObject.SetWs(_ws)
     End Sub
     ''' <summary>
-    ''' Reads and writes only the local snapshot, never the host. Call GetWs first to see the host's
-    ''' current states.
+    ''' Reads and writes the local snapshot, taken from the host on first read. Call GetWs again to
+    ''' see the host's current states.
     ''' </summary>
     Public Shared Property ws() As WINDOWSTATEARRAY()
         Get
+            ' The first read takes the host's window states.
+            If _ws Is Nothing Then GetWs()
             Return _ws
         End Get
         Set(ByVal Value As WINDOWSTATEARRAY())

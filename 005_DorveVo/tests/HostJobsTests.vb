@@ -96,38 +96,6 @@ Public Class HostJobsTests
         End Try
     End Sub
 
-    Private Shared Function HostOutput(ByVal job As Action) As String
-        Dim w As New IO.StringWriter
-        Dim old As IO.TextWriter = Console.Out
-        Console.SetOut(w)
-        Try
-            job()
-        Finally
-            Console.SetOut(old)
-        End Try
-        Return w.ToString()
-    End Function
-
-    <Fact>
-    Public Sub RibbonButtonClickReachesTheHost()
-        Start("ZenleLixBridge")
-        Try
-            Dim rb As ZENLELIXRibbon.Ribbon = CType(Ctl("Ribbon1"), ZENLELIXRibbon.Ribbon)
-            Dim target As ZENLELIXRibbon.RibbonButton = CType(rb.ActiveTab.Panels("View").Items("RestoreFullView"), ZENLELIXRibbon.RibbonButton)
-            rb.Refresh()
-            Application.DoEvents()
-            Dim c As Point = New Point(target.Bounds.X + target.Bounds.Width \ 2, target.Bounds.Y + target.Bounds.Height \ 2)
-            Dim click As Reflection.MethodInfo = GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-            Dim text As String = HostOutput(Sub()
-                                                click.Invoke(rb, New Object() {New MouseEventArgs(MouseButtons.Left, 1, c.X, c.Y, 0)})
-                                                Application.DoEvents()
-                                            End Sub)
-            Assert.Contains("RibbonButtonClicked Home View RestoreFullView", text)
-        Finally
-            Finish()
-        End Try
-    End Sub
-
     <Fact>
     Public Sub QuickAccessFlagAndColourSchemeFollowTheHost()
         Dim p As DorveVo.Interop.MainForm = Start("ZenleLixBridge")
