@@ -2,9 +2,6 @@ Imports System.Reflection
 Imports Xunit
 Imports ZENLELIXRibbon
 
-' MainForm, the host callback and the ribbon flags are shared (Shared) state, so no two tests run at once.
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
-
 ''' <summary>
 ''' The bridge edition's ribbon as xMDIBridge.LoadRibbon builds it on MainForm, and clicks on it reaching
 ''' MainForm's handlers and, through them, the host's ribbon callback.
