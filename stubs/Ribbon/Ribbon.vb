@@ -142,8 +142,14 @@ Public Class Ribbon
         MyBase.SetBoundsCore(x, y, width, height, specified)
     End Sub
 
+    ''' <summary>While updating is suspended, changes to tabs, panels and items do not repaint the ribbon.</summary>
     Public Sub SuspendUpdating()
         m_SuspendCount += 1
+    End Sub
+
+    ''' <summary>Repaints after a change to the ribbon's contents, unless updating is suspended.</summary>
+    Friend Sub RequestRepaint()
+        If m_SuspendCount = 0 Then Invalidate()
     End Sub
 
     Public Sub ResumeUpdating()
@@ -366,7 +372,6 @@ Public Class Ribbon
     ' ---------------------------------------------------------------- painting
 
     Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
-        If m_SuspendCount > 0 Then Return
         Dim g = e.Graphics
         Dim ct = If(m_Renderer IsNot Nothing, m_Renderer.ColorTable, New RibbonProfesionalRendererColorTable())
         g.Clear(ct.RibbonBackground)
@@ -628,7 +633,7 @@ Public Class Ribbon
 
     ''' <summary>Raises OrbClicked (so the menu can be brought up to date) and opens the orb menu:
     ''' commands, then recent files, then the option buttons.</summary>
-    Public Sub ShowOrbMenu()
+    Private Sub ShowOrbMenu()
         RaiseEvent OrbClicked(Me, EventArgs.Empty)
         Dim items As New List(Of RibbonItem)(m_OrbDropDown.MenuItems)
         If m_OrbDropDown.RecentItems.Count > 0 Then

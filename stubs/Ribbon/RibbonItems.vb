@@ -42,7 +42,7 @@ Public Class RibbonItem
         End Get
         Set(value As Boolean)
             m_Visible = value
-            If Owner IsNot Nothing Then Owner.Invalidate()
+            If Owner IsNot Nothing Then Owner.RequestRepaint()
         End Set
     End Property
 
@@ -226,7 +226,7 @@ Public Class RibbonItemCollection
         Dim r As Ribbon = m_Ribbon
         If r Is Nothing AndAlso m_OwnerItem IsNot Nothing Then r = m_OwnerItem.Owner
         If r Is Nothing AndAlso m_OwnerPanel IsNot Nothing AndAlso m_OwnerPanel.OwnerTab IsNot Nothing Then r = m_OwnerPanel.OwnerTab.Owner
-        If r IsNot Nothing Then r.Invalidate()
+        If r IsNot Nothing Then r.RequestRepaint()
     End Sub
 End Class
 
@@ -252,7 +252,7 @@ Public Class RibbonTab
         End Get
         Set(value As String)
             m_Text = value
-            If m_Owner IsNot Nothing Then m_Owner.Invalidate()
+            If m_Owner IsNot Nothing Then m_Owner.RequestRepaint()
         End Set
     End Property
 
@@ -322,13 +322,13 @@ Public Class RibbonTabCollection
         tab.m_Owner = m_Owner
         MyBase.Add(tab)
         If m_Owner.ActiveTab Is Nothing Then m_Owner.ActiveTab = tab
-        m_Owner.Invalidate()
+        m_Owner.RequestRepaint()
     End Sub
 
     Public Overloads Sub Clear()
         MyBase.Clear()
         m_Owner.ActiveTab = Nothing
-        m_Owner.Invalidate()
+        m_Owner.RequestRepaint()
     End Sub
 End Class
 
@@ -361,7 +361,7 @@ Public Class RibbonPanelCollection
     Public Overloads Sub Add(panel As RibbonPanel)
         panel.m_OwnerTab = m_OwnerTab
         MyBase.Add(panel)
-        If m_OwnerTab.Owner IsNot Nothing Then m_OwnerTab.Owner.Invalidate()
+        If m_OwnerTab.Owner IsNot Nothing Then m_OwnerTab.Owner.RequestRepaint()
     End Sub
 End Class
 

@@ -92,7 +92,7 @@ Public Class RibbonProfessionalRenderer
         End Get
         Set(value As RibbonProfesionalRendererColorTable)
             m_ColorTable = value
-            If m_Owner IsNot Nothing Then m_Owner.Invalidate()
+            If m_Owner IsNot Nothing Then m_Owner.RequestRepaint()
         End Set
     End Property
 End Class
