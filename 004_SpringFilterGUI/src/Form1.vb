@@ -177,7 +177,7 @@ Public Class Form1
                         tabelle(colonne(2 + a * 2)).vY.Add(CDbl(linee2(1 + a * 2 + 1)))
                     End If
                 Catch ex As Exception
-                    MsgBox("readCSV - " & ex.Message & " " & mollel(a) & vbCrLf & a & " su" & vbCrLf & linee2(1 + a * 2).Length)
+                    MsgBox("readCSV - " & ex.Message & " " & colonne(2 + a * 2) & vbCrLf & a & " su" & vbCrLf & linee2(1 + a * 2).Length)
                 End Try
             Next
         Loop
@@ -360,7 +360,7 @@ Public Class Form1
         proc.Close()
 
         ' The filter is expected to leave <name>_SPRINGS.CSV next to the input file.
-        readCSV(IO.Path.GetDirectoryName(Myfile) & "\" & IO.Path.GetFileNameWithoutExtension(Myfile) & "_SPRINGS.CSV")
+        readCSV(IO.Path.GetDirectoryName(Myfile) & IO.Path.DirectorySeparatorChar & IO.Path.GetFileNameWithoutExtension(Myfile) & "_SPRINGS.CSV")
     End Sub
 
     Private Sub extrCSV_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles extrSV.Click
@@ -397,12 +397,12 @@ Public Class Form1
             proc.Close()
             Me.Cursor = Cursors.Default
             If MessageBox.Show("CSV file created! Open it?", "Open results?", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then
-                Process.Start(IO.Path.GetDirectoryName(fileinpg) & "\" & IO.Path.GetFileNameWithoutExtension(fileinpg) & "_SDV_" & temp & ".csv")
+                Process.Start(IO.Path.GetDirectoryName(fileinpg) & IO.Path.DirectorySeparatorChar & IO.Path.GetFileNameWithoutExtension(fileinpg) & "_SDV_" & temp & ".csv")
             End If
         Else
             Dim r As String = listb.SelectedItem
             ' Writes the points currently in list, which belong to the spring last plotted.
-            Dim sw As New IO.StreamWriter(IO.Path.GetDirectoryName(fileinpg) & "\" & IO.Path.GetFileNameWithoutExtension(fileinpg) & "_spring_" & r & ".csv", False)
+            Dim sw As New IO.StreamWriter(IO.Path.GetDirectoryName(fileinpg) & IO.Path.DirectorySeparatorChar & IO.Path.GetFileNameWithoutExtension(fileinpg) & "_spring_" & r & ".csv", False)
             sw.WriteLine("U;F")
             For i As Integer = 0 To list.Count - 1
                 ' Doubles are joined with the current culture, so the decimal mark follows system
@@ -411,7 +411,7 @@ Public Class Form1
             Next
             sw.Close()
             If MessageBox.Show("CSV file created! Open it?", "Open results?", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then
-                Process.Start(IO.Path.GetDirectoryName(fileinpg) & "\" & IO.Path.GetFileNameWithoutExtension(fileinpg) & "_spring_" & r & ".csv")
+                Process.Start(IO.Path.GetDirectoryName(fileinpg) & IO.Path.DirectorySeparatorChar & IO.Path.GetFileNameWithoutExtension(fileinpg) & "_spring_" & r & ".csv")
             End If
         End If
     End Sub
