@@ -17,6 +17,10 @@ Public Class DockTests
         Dim p As DorveVo.Interop.MainForm = Host005.Host.StartHost("SAP2000", ModelFile)
         p.Show()
         Application.DoEvents()
+        ' The host renumbers the open windows, as it does after windows close; this also forgets
+        ' the windows of forms closed by earlier tests.
+        Dim open As Integer
+        p.RearrangeChildFormsTags(open)
         Return p
     End Function
 

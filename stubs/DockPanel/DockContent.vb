@@ -27,13 +27,6 @@ Public Class DockContent
         End Get
     End Property
 
-    Public ReadOnly Property DockPanel() As DockPanel
-        Get
-            If m_Pane Is Nothing Then Return Nothing
-            Return m_Pane.DockPanel
-        End Get
-    End Property
-
     Public Property DockState() As DockState
         Get
             If m_Pane Is Nothing Then Return DockState.Unknown
@@ -41,19 +34,6 @@ Public Class DockContent
         End Get
         Set(ByVal value As DockState)
             If m_Pane IsNot Nothing Then m_Pane.DockState = value
-        End Set
-    End Property
-
-    Private m_TabText As String
-    ' The text of the tab; the form's Text when not set.
-    Public Property TabText() As String
-        Get
-            If String.IsNullOrEmpty(m_TabText) Then Return Text
-            Return m_TabText
-        End Get
-        Set(ByVal value As String)
-            m_TabText = value
-            If m_Pane IsNot Nothing Then m_Pane.TabStripControl.Invalidate()
         End Set
     End Property
 
@@ -67,13 +47,11 @@ Public Class DockContent
     End Sub
 
     Public Overloads Sub Show(ByVal dockPanel As DockPanel, ByVal dockState As DockState)
-        If dockPanel Is Nothing Then Throw New ArgumentNullException("dockPanel")
         dockPanel.ShowContent(Me, dockState)
     End Sub
 
     ' Shows the content in the given pane, before beforeContent (at the end when Nothing).
     Public Overloads Sub Show(ByVal pane As DockPane, ByVal beforeContent As IDockContent)
-        If pane Is Nothing Then Throw New ArgumentNullException("pane")
         pane.AddContent(Me, beforeContent)
         pane.ActiveContent = Me
         pane.Activate()

@@ -73,7 +73,6 @@ Public Class DockPane
             Return m_ActiveContent
         End Get
         Set(ByVal value As IDockContent)
-            If value IsNot Nothing AndAlso Not m_Contents.Contains(value) Then Throw New ArgumentOutOfRangeException("value")
             m_ActiveContent = value
             For Each c As IDockContent In m_Contents
                 c.DockHandler.Visible = (c Is value)
@@ -206,7 +205,7 @@ Public Class VS2005DockPaneStrip
         Dim x As Integer = 2
         Dim font As Font = DockPane.DockPanel.Font
         For Each c As IDockContent In DockPane.Contents
-            Dim w As Integer = TextRenderer.MeasureText(c.DockHandler.TabText, font).Width + 2 * TabPad
+            Dim w As Integer = TextRenderer.MeasureText(c.DockHandler.Text, font).Width + 2 * TabPad
             If DockPane.DockPanel.ShowDocumentIcon AndAlso c.DockHandler.Icon IsNot Nothing Then w += 18
             list.Add(New Rectangle(x, 2, w, Height - 2))
             x += w + 1
@@ -235,7 +234,7 @@ Public Class VS2005DockPaneStrip
             ' The front tab of the active pane is written in bold.
             Dim bold As Boolean = c Is DockPane.ActiveContent AndAlso DockPane.IsActivated
             Using f As New Font(DockPane.DockPanel.Font, If(bold, FontStyle.Bold, FontStyle.Regular))
-                TextRenderer.DrawText(e.Graphics, c.DockHandler.TabText, f, textRect, tg.TextColor, TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter)
+                TextRenderer.DrawText(e.Graphics, c.DockHandler.Text, f, textRect, tg.TextColor, TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter)
             End Using
             Using p As New Pen(tg.ImageForeColor)
                 e.Graphics.DrawRectangle(p, r.X, r.Y, r.Width - 1, r.Height)

@@ -205,12 +205,10 @@ Public Class ToolBarDockHolder
     ' The show flag of the item at index (True until set).
     Default Public Property Item(ByVal index As Integer) As Boolean
         Get
-            If index < 0 Then Throw New ArgumentOutOfRangeException("index")
             If index >= m_ItemShow.Count Then Return True
             Return m_ItemShow(index)
         End Get
         Set(ByVal value As Boolean)
-            If index < 0 Then Throw New ArgumentOutOfRangeException("index")
             While m_ItemShow.Count <= index
                 m_ItemShow.Add(True)
             End While

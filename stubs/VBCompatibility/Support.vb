@@ -1,6 +1,6 @@
 ' Stands in for Microsoft.VisualBasic.Compatibility.VB6.Support (the VB6 support functions of the
 ' Microsoft.VisualBasic.Compatibility library), which Mono does not ship. Only the members the
-' program calls: CopyArray, Format, PixelsToTwipsX/Y, GetItemString, GetItemData, SetItemData.
+' program calls: CopyArray, Format, PixelsToTwipsX, GetItemString, GetItemData, SetItemData.
 Imports System.Drawing
 Imports System.Windows.Forms
 
@@ -23,7 +23,6 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
         Public Shared Function Format(ByVal Expression As Object, Optional ByVal Style As String = "",
                                       Optional ByVal DayOfWeek As FirstDayOfWeek = FirstDayOfWeek.Sunday,
                                       Optional ByVal WeekOfYear As FirstWeekOfYear = FirstWeekOfYear.Jan1) As String
-            If Expression Is Nothing OrElse TypeOf Expression Is DBNull Then Return ""
             Dim s As String = Strings.Format(Expression, Style)
             If Style IsNot Nothing AndAlso Style.Length > 1 AndAlso Style.EndsWith(".") AndAlso
                Style.Substring(0, Style.Length - 1).Trim("0"c, "#"c, ","c) = "" AndAlso
@@ -33,31 +32,11 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
             Return s
         End Function
 
-        Private Shared Function ScreenDpi(ByVal X As Boolean) As Single
-            Try
-                Using bmp As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(bmp)
-                    Dim d As Single = If(X, g.DpiX, g.DpiY)
-                    If d > 0 Then Return d
-                End Using
-            Catch
-            End Try
-            Return 96.0!
-        End Function
-
-        Public Shared Function TwipsPerPixelX() As Single
-            Return 1440.0! / ScreenDpi(True)
-        End Function
-
-        Public Shared Function TwipsPerPixelY() As Single
-            Return 1440.0! / ScreenDpi(False)
-        End Function
-
+        ' Twips (1/1440 inch) for a length in screen pixels, at the desktop's pixels per inch.
         Public Shared Function PixelsToTwipsX(ByVal X As Double) As Double
-            Return X * TwipsPerPixelX()
-        End Function
-
-        Public Shared Function PixelsToTwipsY(ByVal Y As Double) As Double
-            Return Y * TwipsPerPixelY()
+            Using g As Graphics = Graphics.FromHwnd(IntPtr.Zero)
+                Return X * 1440.0 / g.DpiX
+            End Using
         End Function
 
         ' An item of a list that carries its VB6 ItemData along with it, so the number follows the
