@@ -145,4 +145,54 @@ Public Class HostJobsTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ClickOnAFrameInPlanSelectsIt()
+        Dim p As DorveVo.Interop.MainForm = Start("SAP2000")
+        Try
+            Dim n As Integer
+            p.AddOneChildFormFromVB6("Plan", n)
+            ' Plan view: screen x, y are the model's x, y.
+            Dim w As SAP2000Form.WINDOWSTATEARRAY = Host005.Host.Model.GetOneWs(n)
+            w.Display.Orthoview = SAP2000Form.eOrthoView.Pers
+            w.Display.CT(1) = 1 : w.Display.CT(2) = 0 : w.Display.CT(3) = 0
+            w.Display.st(1) = 0 : w.Display.st(2) = 1 : w.Display.st(3) = 0
+            Host005.Host.Model.SetOneWs(n, w)
+            cSapDataStructures.GetWs()
+            p.DrawingStartFromVB6(n, 0, 3, False, 0.1, &HFFFFFF, &HFFFFFF, &HFFFFFF, &HFFFFFF, -1, 7, -1, 6, 0, False)
+            Dim x As Double = 3, y As Double = 0.02
+            p.FindObjectAtClick(n, x, y, "All")
+            Assert.Equal("LineObject", Host005.Host.Model.HighlitedObjectType)
+            Assert.Equal(2, Host005.Host.Model.HighlitedLineObject)
+        Finally
+            Finish()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CursorNearAPointInPlanSnapsToIt()
+        Dim p As DorveVo.Interop.MainForm = Start("SAP2000")
+        Try
+            Dim n As Integer
+            p.AddOneChildFormFromVB6("Plan", n)
+            Dim w As SAP2000Form.WINDOWSTATEARRAY = Host005.Host.Model.GetOneWs(n)
+            w.Display.Orthoview = SAP2000Form.eOrthoView.Pers
+            w.Display.CT(1) = 1 : w.Display.CT(2) = 0 : w.Display.CT(3) = 0
+            w.Display.st(1) = 0 : w.Display.st(2) = 1 : w.Display.st(3) = 0
+            Host005.Host.Model.SetOneWs(n, w)
+            cSapDataStructures.GetWs()
+            Host005.Host.Model.SnapToColumn = True
+            p.DrawingStartFromVB6(n, 0, 3, False, 0.1, &HFFFFFF, &HFFFFFF, &HFFFFFF, &HFFFFFF, -1, 7, -1, 6, 0, False)
+            ' Point 3 of the model file is at (6, 0, 3).
+            Dim x As Double = 6.02, y As Double = 0.01, cx As Double, cy As Double, cz As Double, label As String = ""
+            p.DoSnapVB6(n, x, y, cx, cy, cz, label)
+            Assert.Equal("Point", label)
+            Assert.Equal(6.0, x, 6)
+            Assert.Equal(0.0, y, 6)
+            Assert.Equal(3.0, cz, 6)
+        Finally
+            Host005.Host.Model.SnapToColumn = False
+            Finish()
+        End Try
+    End Sub
+
 End Class

@@ -111,13 +111,13 @@ Partial Public Class HostModel
         SetV(K("h3de", i, r), Value)
     End Sub
     Public Function GetX3d(ByVal i As Integer, ByVal r As Integer) As Double Implements IComCallBack.GetX3d
-        Return GetV(Of Double)(K("x3d", i, r))
+        Return Projected(K("x3d", i, r), i, r, "CT")
     End Function
     Public Sub SetX3d(ByVal i As Integer, ByVal r As Integer, ByVal Value As Double) Implements IComCallBack.SetX3d
         SetV(K("x3d", i, r), Value)
     End Sub
     Public Function GetY3d(ByVal i As Integer, ByVal r As Integer) As Double Implements IComCallBack.GetY3d
-        Return GetV(Of Double)(K("y3d", i, r))
+        Return Projected(K("y3d", i, r), i, r, "st")
     End Function
     Public Sub SetY3d(ByVal i As Integer, ByVal r As Integer, ByVal Value As Double) Implements IComCallBack.SetY3d
         SetV(K("y3d", i, r), Value)

@@ -52,6 +52,10 @@ Partial Public Class HostModel
                     p.gx = Double.Parse(t(2), inv) : p.gy = Double.Parse(t(3), inv) : p.gz = Double.Parse(t(4), inv)
                     p.x = p.gx : p.y = p.gy : p.z = p.gz
                     p.alive = True
+                    ReDim p.inwindow(4) : ReDim p.visible(4)
+                    For w As Integer = 1 To 4
+                        p.inwindow(w) = True : p.visible(w) = True
+                    Next
                     points.Add(p)
                     pointIndex(t(1)) = points.Count
                 Case "F"
@@ -62,6 +66,10 @@ Partial Public Class HostModel
                     l.s = If(t.Length > 4, SectionNames.IndexOf(t(4)) + 1, 0)
                     l.sanalysis = l.s
                     l.alive = True
+                    ReDim l.inwindow(4) : ReDim l.visible(4)
+                    For w As Integer = 1 To 4
+                        l.inwindow(w) = True : l.visible(w) = True
+                    Next
                     lines.Add(l)
                 Case "A"
                     Dim a As New S_AREAOBJECTS
@@ -107,14 +115,33 @@ Partial Public Class HostModel
             ws(i).Display.XMmin = size.xMin : ws(i).Display.XMmax = size.xMax
             ws(i).Display.YMmin = size.yMin : ws(i).Display.YMmax = size.yMax
             ws(i).speed = 50
+            ws(i).ItemShow.pointShow = True
+            ws(i).ItemShow.LineShowFrame = True
         Next
         SetWs(ws)
         PresentCoordSystem = 1
+        Dim dims As New S_Dimensions
+        dims.LengthTol = 0.001 : dims.PixelClickSize = 5 : dims.PixelSnapSize = 8 : dims.ZoomStep = 10 : dims.ShrinkFact = 70
+        SetDimensions(dims)
         ModelLoaded = True
     End Sub
 #End Region
 
 #Region " Window states "
+
+    ''' <summary>
+    ''' Screen-plane coordinate of point r in window i: the stored value, else the point projected with
+    ''' the window's direction cosines (Display.CT for x, Display.st for y).
+    ''' </summary>
+    Private Function Projected(ByVal key As String, ByVal i As Integer, ByVal r As Integer, ByVal axis As String) As Double
+        Dim v As Object = Nothing
+        If m_Store.TryGetValue(key, v) Then Return CDbl(v)
+        Dim w As WINDOWSTATEARRAY = GetOneWs(i)
+        Dim c() As Double = If(axis = "CT", w.Display.CT, w.Display.st)
+        If c Is Nothing OrElse UBound(c) < 3 Then Return 0
+        Dim p As S_POINTOBJECTS = GetPointObject(r)
+        Return p.gx * c(1) + p.gy * c(2) + p.gz * c(3)
+    End Function
     Public Function GetWs() As WINDOWSTATEARRAY() Implements IComCallBack.GetWs
         Return GetV(Of WINDOWSTATEARRAY())("Ws")
     End Function
