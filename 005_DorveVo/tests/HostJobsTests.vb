@@ -23,6 +23,20 @@ Public Class HostJobsTests
         Return CType(CType(Ctl("msMain"), MenuStrip).Items(name), ToolStripMenuItem)
     End Function
 
+    ''' <summary>Opens a model window in plan view (screen x, y are the model's x, y), drawn in GDI+.</summary>
+    Private Shared Function PlanWindow(ByVal p As DorveVo.Interop.MainForm) As Integer
+        Dim n As Integer
+        p.AddOneChildFormFromVB6("Plan", n)
+        Dim w As SAP2000Form.WINDOWSTATEARRAY = Host005.Host.Model.GetOneWs(n)
+        w.Display.Orthoview = SAP2000Form.eOrthoView.Pers
+        w.Display.CT(1) = 1 : w.Display.CT(2) = 0 : w.Display.CT(3) = 0
+        w.Display.st(1) = 0 : w.Display.st(2) = 1 : w.Display.st(3) = 0
+        Host005.Host.Model.SetOneWs(n, w)
+        cSapDataStructures.GetWs()
+        p.DrawingStartFromVB6(n, 0, 3, False, 0.1, &HFFFFFF, &HFFFFFF, &HFFFFFF, &HFFFFFF, -1, 7, -1, 6, 0, False)
+        Return n
+    End Function
+
     Private Shared Sub Finish()
         Dim f As MainForm = xApplication.MDIMe
         If f IsNot Nothing AndAlso Not f.IsDisposed Then f.Close()
@@ -191,6 +205,21 @@ Public Class HostJobsTests
             Assert.Equal(3.0, cz, 6)
         Finally
             Host005.Host.Model.SnapToColumn = False
+            Finish()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FrameEndHandlesAreShown()
+        Dim p As DorveVo.Interop.MainForm = Start("SAP2000")
+        Try
+            Dim n As Integer = PlanWindow(p)
+            ' Frame B1 runs from point 2 (0, 0, 3) to point 3 (6, 0, 3): one handle at each end.
+            p.ShowObjectNodes(n, "LineObject", 2)
+            Dim h As strDraftingHandles = p.DraftingHandles()
+            Assert.Equal(2, h.NumberOwners)
+            Assert.Equal(2, h.NumberPoints)
+        Finally
             Finish()
         End Try
     End Sub
