@@ -224,4 +224,20 @@ Public Class HostJobsTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ResetToolbarsDocksTheDefaultToolbarsAgain()
+        Start("SAP2000")
+        Try
+            Dim f As MainForm = xApplication.MDIMe
+            Dim tsDraw As Control = Ctl("tsDraw")
+            f.m_ToolBarManager.RemoveControl(CType(tsDraw, ToolStrip))
+            Assert.Null(f.m_ToolBarManager.GetHolder(CType(tsDraw, ToolStrip)))
+            Menu("mnuOptions").DropDownItems("miResetToolbars").PerformClick()
+            Application.DoEvents()
+            Assert.NotNull(f.m_ToolBarManager.GetHolder(CType(tsDraw, ToolStrip)))
+        Finally
+            Finish()
+        End Try
+    End Sub
+
 End Class
