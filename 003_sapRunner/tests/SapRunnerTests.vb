@@ -4,6 +4,7 @@ Imports Xunit
 ' Each test runs the built sapRunner.exe (Module1.Main reads the process's own command line)
 ' on a copy of the sample model shipped with the SAP2000v16 stand-in.
 Public Class SapRunnerTests
+    Implements IDisposable
     Private ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "sapRunnerTests-" & Guid.NewGuid().ToString("N"))
     Private ReadOnly Model As String = Path.Combine(Dir, "model.s2k")
 
@@ -12,14 +13,18 @@ Public Class SapRunnerTests
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "sample.s2k"), Model)
     End Sub
 
-    ' Runs sapRunner and gives its output; viewers it started on this folder's files are ended
-    ' and counted in viewers.
-    Private Function Run(args As String, Optional ByRef viewers As Integer = 0) As String
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(Dir, True)
+    End Sub
+
+    ' Runs sapRunner and gives its output when asked (a viewer it starts would hold the output
+    ' open); viewers it started on this folder's files are ended and counted in viewers.
+    Private Function Run(args As String, Optional read As Boolean = True, Optional ByRef viewers As Integer = 0) As String
         Dim psi As New ProcessStartInfo(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "sapRunner.exe"), args)
         psi.UseShellExecute = False
-        psi.RedirectStandardOutput = True
+        psi.RedirectStandardOutput = read
         Dim p = Process.Start(psi)
-        Dim output = p.StandardOutput.ReadToEnd()
+        Dim output = If(read, p.StandardOutput.ReadToEnd(), "")
         p.WaitForExit()
         For Each q In Process.GetProcesses()
             Try
@@ -37,7 +42,7 @@ Public Class SapRunnerTests
     <Fact>
     Public Sub WritesLinksAndPeriodsAndOpensViewer()
         Dim viewers As Integer
-        Run("""" & Model & """ -l TH1 -m MODAL", viewers)
+        Run("""" & Model & """ -l TH1 -m MODAL", False, viewers)
         Dim links = File.ReadAllLines(Model & "-LINKS.csv")
         Assert.Equal(1 + 4 * 12, links(0).Split(";"c).Length)
         Assert.StartsWith("Time;U1-1;F1-1;U2-1;F2-1;", links(0))
@@ -50,7 +55,7 @@ Public Class SapRunnerTests
 
     <Fact>
     Public Sub RemovesZeroForceResponses()
-        Run("""" & Model & """ -l TH1 -r")
+        Run("""" & Model & """ -l TH1 -r", False)
         Assert.Equal("Time;U1-1;F1-1;U1-2;F1-2;U1-3;F1-3;U1-4;F1-4", File.ReadAllLines(Model & "-LINKS.csv")(0))
         Assert.False(File.Exists(Model & "-PERIODS.csv"))
     End Sub
