@@ -267,10 +267,10 @@ Public Class cEditArea
     End Sub
 
     ' The area becomes N1 x N2 equal quads (N1 along side 1-2, N2 along side 1-4), named as new areas.
-    Public Function Divide(Name As String, MeshType As Integer, ByRef NumberAreas As Integer, ByRef AreaName() As String, Optional n1 As Integer = 2, Optional n2 As Integer = 2, Optional MaxSize1 As Double = 0, Optional MaxSize2 As Double = 0,
-                           Optional PointOnEdgeFromGrid As Boolean = False, Optional PointOnEdgeFromLine As Boolean = False, Optional PointOnEdgeFromPoint As Boolean = False, Optional ExtendCookieCutLines As Boolean = False,
-                           Optional Rotation As Double = 0, Optional MaxSizeGeneral As Double = 0, Optional LocalAxesOnEdge As Boolean = False, Optional LocalAxesOnFace As Boolean = False,
-                           Optional RestraintsOnEdge As Boolean = False, Optional RestraintsOnFace As Boolean = False) As Integer
+    Public Function Divide(Name As String, MeshType As Integer, ByRef NumberAreas As Integer, ByRef AreaName() As String, n1 As Integer, n2 As Integer, MaxSize1 As Double, MaxSize2 As Double,
+                           PointOnEdgeFromGrid As Boolean, PointOnEdgeFromLine As Boolean, PointOnEdgeFromPoint As Boolean, ExtendCookieCutLines As Boolean,
+                           Rotation As Double, MaxSizeGeneral As Double, LocalAxesOnEdge As Boolean, LocalAxesOnFace As Boolean,
+                           RestraintsOnEdge As Boolean, RestraintsOnFace As Boolean) As Integer
         Dim a = M.FindArea(Name)
         If a Is Nothing OrElse a.Points.Length <> 4 OrElse n1 < 1 OrElse n2 < 1 Then Return 1
         Dim c = a.Points.Select(Function(n) M.FindPoint(n)).ToArray()
