@@ -191,12 +191,17 @@ Public Class cAnalysisResults
         Return s
     End Function
 
-    ' Vertical force the point takes from its loads and supports (N).
-    Private Function NodeForce(b As Body, p As ModelPoint, c As ModelCase, k As Integer) As Double
+    ' Vertical force the point takes from its loads and supports (N); a point with neither that
+    ' lies inside an area takes the mean of that area's corners.
+    Private Function NodeForce(b As Body, p As ModelPoint, c As ModelCase, k As Integer, Optional inner As Boolean = True) As Double
         Dim s = b.Load(p, c, c.Factors(k), 2)
         For i = 0 To b.SP.Count - 1
             If b.SP(i) = p.Name Then s += b.SupportForce(i, c.D(k))
         Next
+        If s = 0 AndAlso inner Then
+            Dim a = M.Areas.Find(Function(x) Not x.Points.Contains(p.Name) AndAlso b.Lies(p, x))
+            If a IsNot Nothing Then s = a.Points.Average(Function(n) NodeForce(b, M.FindPoint(n), c, k, False))
+        End If
         Return s
     End Function
 End Class

@@ -105,7 +105,7 @@ Friend Class Body
     End Sub
 
     ' True when point p lies on the face of the four-cornered area a.
-    Private Function Lies(p As ModelPoint, a As ModelArea) As Boolean
+    Friend Function Lies(p As ModelPoint, a As ModelArea) As Boolean
         If a.Points.Length <> 4 Then Return False
         Dim c = a.Points.Select(Function(n) M.FindPoint(n)).ToArray()
         For Each t In {New Integer() {0, 1, 2}, New Integer() {0, 2, 3}}

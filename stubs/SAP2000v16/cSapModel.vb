@@ -22,7 +22,8 @@
 '   A link's U1 is its elongation and P = stiffness × U1 (0 for a hook in compression), given at
 '   its I end and, opposite, its J end. A joint's F3 is the reaction of its springs. A shell
 '   corner's stresses come from the vertical force R that its point takes from its supports and
-'   loads, shared by the n areas meeting there: S11 = ±6·(R/n)·L1/(L2·t²), S22 = ±6·(R/n)·L2/(L1·t²)
+'   loads (a point with neither, inside another area, the mean of that area's corners), shared by
+'   the n areas meeting there: S11 = ±6·(R/n)·L1/(L2·t²), S22 = ±6·(R/n)·L2/(L1·t²)
 '   (L1 = side 1-2, L2 = side 2-3, t the shell thickness; bottom +, top -).
 '   A case that could not be solved (no supports left) gets status 3, a solved one 4; not run 1.
 '
