@@ -226,7 +226,7 @@ Public Class cAnimate
                     sr = New System.Drawing.RectangleF(0, 0, ChForm.pic.ClientRectangle.Width, ChForm.pic.ClientRectangle.Height)
                     ' Copies the drawn buffer at the client size of pic. A failure is swallowed,
                     ' which leaves that frame without an image while the animation goes on.
-                    MiniMainBmp = GetImageFromGraphicsDirect(ChForm.MainBuffer.Graphics, sr)
+                    MiniMainBmp = cGdiPlus.GetImageFromGraphicsDirect(ChForm.MainBuffer, sr)
 
                     ChForm.AnimationFrame.Item(F).Image = New System.Drawing.Bitmap(ChForm.AnimationFrame.Item(F).Width, ChForm.AnimationFrame.Item(F).Height)
                     ChForm.AnimationFrame.Item(F).Image = MiniMainBmp.Clone
@@ -341,7 +341,7 @@ DontSaveFile:
 
                         sr = New System.Drawing.RectangleF(0, 0, ChForm.pic.ClientRectangle.Width, ChForm.pic.ClientRectangle.Height)
 
-                        MiniMainBmp = GetImageFromGraphicsDirect(ChForm.MainBuffer.Graphics, sr)
+                        MiniMainBmp = cGdiPlus.GetImageFromGraphicsDirect(ChForm.MainBuffer, sr)
 
                         ChForm.AnimationFrame.Item(F).Image = New System.Drawing.Bitmap(ChForm.AnimationFrame.Item(F).Width, ChForm.AnimationFrame.Item(F).Height)
                         ChForm.AnimationFrame.Item(F).Image = MiniMainBmp.Clone
@@ -517,47 +517,6 @@ DontSaveFile2:
         SetAniControls(i)
     End Sub
 
-    ''' <summary>
-    ''' Copies rect from the device context behind grap into a new bitmap of the rect's size. rect.X
-    ''' and rect.Y give the source offset. The caller owns the returned copy.
-    ''' </summary>
-    Public Shared Function GetImageFromGraphicsDirect(ByVal grap As System.Drawing.Graphics, ByVal rect As System.Drawing.RectangleF) As System.Drawing.Bitmap
-
-
-        Dim destDC As IntPtr
-        Dim srcDC As IntPtr
-        Dim bnk As Bitmap
-        Dim grp As Graphics
-        Dim grap1 As Graphics = grap
-
-
-        bnk = New Bitmap(CInt(rect.Width), CInt(rect.Height))
-
-        grp = Graphics.FromImage(bnk)
-
-        srcDC = grap1.GetHdc()
-        destDC = grp.GetHdc()
-
-
-        Const SRCCOPY As Integer = 13369376
-        Dim b As Boolean
-        b = cMidi.BitBlt(destDC, 0, 0, rect.Width, rect.Height, srcDC, rect.X, rect.Y, SRCCOPY)
-
-
-        Dim bmp As Bitmap = bnk.Clone()
-
-        ' Each device context must be released before its Graphics is used again or disposed.
-        grap1.ReleaseHdc(srcDC)
-        grp.ReleaseHdc(destDC)
-        grp.Dispose()
-        grp.Dispose()
-
-        GC.Collect()
-        GC.WaitForPendingFinalizers()
-
-        GetImageFromGraphicsDirect = bmp
-
-    End Function
 
 
     ''' <summary>

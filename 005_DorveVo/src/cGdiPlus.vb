@@ -89,7 +89,7 @@ Partial Public Class cGdiPlus
 
 
             Dim rect As New System.Drawing.RectangleF(0, 0, MyChildForm.pic.ClientRectangle.Width, MyChildForm.pic.ClientRectangle.Height)
-            MyChildForm.bmpBackDrawing = GetImageFromGraphicsDirect(MyChildForm.DummyBuffer.Graphics, rect)
+            MyChildForm.bmpBackDrawing = GetImageFromGraphicsDirect(MyChildForm.DummyBuffer, rect)
 
             ShowAllSelectedObjectsEnd(ipw)
         Catch ex As Exception
@@ -525,35 +525,17 @@ Partial Public Class cGdiPlus
         Return True
     End Function
     ''' <summary>
-    ''' Copies rect of grap's device surface into a new bitmap with BitBlt. rect X and Y offset the
-    ''' source, and the copy starts at 0,0. A width or height of 0 makes the Bitmap constructor
-    ''' throw.
+    ''' Copies rect of a drawing buffer into a new bitmap: the buffer is rendered into the bitmap
+    ''' shifted by rect X and Y, so the copy starts at 0,0. A width or height of 0 makes the Bitmap
+    ''' constructor throw.
     ''' </summary>
-    Public Shared Function GetImageFromGraphicsDirect(ByVal grap As System.Drawing.Graphics, ByVal rect As System.Drawing.RectangleF) As System.Drawing.Bitmap
-        Dim dWidth As Integer = CInt(rect.Width)
-        Dim dHeight As Integer = CInt(rect.Height)
-        Dim sX As Integer = CInt(rect.X)
-        Dim sY As Integer = CInt(rect.Y)
-        Dim g As System.Drawing.Graphics = grap
-
-        Dim NewImage As New System.Drawing.Bitmap(dWidth, dHeight)
-        Dim gNew As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(NewImage)
-
-        ' The handle names are crossed. hdcDest belongs to grap and is the source of the copy;
-        ' hdcSrc belongs to the new bitmap and receives it.
-        Dim hdcDest As IntPtr = g.GetHdc()
-        Dim hdcSrc As IntPtr = gNew.GetHdc()
-        ' &HCC0020 is SRCCOPY, a plain copy of the source pixels.
-        Dim dwRop As Integer = CInt(&HCC0020)
-        BitBlt(hdcSrc, 0, 0, dWidth, dHeight, hdcDest, sX, sY, dwRop)
-        Dim NewImageC As System.Drawing.Bitmap = NewImage.Clone
-        g.ReleaseHdc(hdcDest)
-        gNew.ReleaseHdc(hdcSrc)
-        gNew.Dispose()
-        gNew.Dispose()
-        GC.Collect()
-        GC.WaitForPendingFinalizers()
-        Return NewImageC
+    Public Shared Function GetImageFromGraphicsDirect(ByVal buffer As System.Drawing.BufferedGraphics, ByVal rect As System.Drawing.RectangleF) As System.Drawing.Bitmap
+        Dim NewImage As New System.Drawing.Bitmap(CInt(rect.Width), CInt(rect.Height))
+        Using gNew As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(NewImage)
+            gNew.TranslateTransform(-CInt(rect.X), -CInt(rect.Y))
+            buffer.Render(gNew)
+        End Using
+        Return NewImage
     End Function
     ''' <summary>
     ''' Called at the end of EndGDIPlusGraphics. Resets the main buffer from bmpBack, points dlldraw
@@ -578,7 +560,7 @@ Partial Public Class cGdiPlus
         '-----------------
         mychildform.MainBuffer.Render()
         Dim rect As New System.Drawing.RectangleF(0, 0, mychildform.pic.ClientRectangle.Width, mychildform.pic.ClientRectangle.Height)
-        mychildform.bmpBackSelected = GetImageFromGraphicsDirect(mychildform.MainBuffer.Graphics, rect)
+        mychildform.bmpBackSelected = GetImageFromGraphicsDirect(mychildform.MainBuffer, rect)
     End Sub
 
     ''' <summary>
@@ -615,7 +597,7 @@ Partial Public Class cGdiPlus
 
         MyChildForm.MainBuffer.Render()
         Dim rect As New System.Drawing.RectangleF(0, 0, MyChildForm.pic.ClientRectangle.Width, MyChildForm.pic.ClientRectangle.Height)
-        MyChildForm.bmpBackSelected = GetImageFromGraphicsDirect(MyChildForm.MainBuffer.Graphics, rect)
+        MyChildForm.bmpBackSelected = GetImageFromGraphicsDirect(MyChildForm.MainBuffer, rect)
 
     End Function
     ''' <summary>
@@ -1607,7 +1589,7 @@ Partial Public Class cGdiPlus
             If mychildform.ShowingSelects Then
             Else
 
-                mychildform.bmpBackDrawing = GetImageFromGraphicsDirect(mychildform.MainBuffer.Graphics, rect)
+                mychildform.bmpBackDrawing = GetImageFromGraphicsDirect(mychildform.MainBuffer, rect)
                 mychildform.bmpBack = mychildform.bmpBackDrawing.Clone
 
             End If
