@@ -881,9 +881,14 @@ GeneralExit:
             'Triangles Creation
             '--------------------------------------------------------------
             Dim xvector() As IDrawObjectModel.DXTriangle
-            Dim xvectorCount As Integer
+            Dim xvectorCount As Integer = NumTriangles
             Dim segment As Integer
             Dim ThreeLocationsArray(3) As Vector3
+            ' Each triangle reads its three corners from the polygon's own points.
+            ReDim xvector(xvectorCount)
+            For segment = 1 To xvectorCount
+                xvector(segment).x = vx : xvector(segment).y = vy : xvector(segment).z = vZ
+            Next
             For segment = 1 To xvectorCount
                 With xvector(segment)
                     ThreeLocationsArray(3).x = .x(triangleInput(segment, 1))

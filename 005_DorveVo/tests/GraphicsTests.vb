@@ -1,11 +1,15 @@
+Imports System.Runtime.Remoting.Messaging
+Imports System.Runtime.Remoting.Proxies
 Imports System.Windows.Forms
 Imports Microsoft.DirectX
 Imports Microsoft.DirectX.Direct3D
 Imports DorveVo
+Imports DorveVo.SAP2000Form
 Imports Xunit
 
 ' The DirectX model view on a 400 x 300 window over a 10 x 10 x 5 structure: what one frame hands the
 ' device, and how full view, zoom, pan, rotation, picking and animation frames move the transforms.
+<Collection("DorveVo window")>
 Public Class GraphicsTests
 
     ' Plan view (Orthoview 3, parallel projection) or the 3-D view (45 degree aperture), the eye 86.6 from the centre.
@@ -32,6 +36,83 @@ Public Class GraphicsTests
         gm.FindMaxMin()
         Return gm
     End Function
+
+    ' The host's model: two frames up a column and along a beam, and a slab on top (points 2 to 5).
+    Private Shared Function NewHost() As IComCallBack
+        Dim host As IComCallBack = CType(New GraphicsTestHost().GetTransparentProxy(), IComCallBack)
+        Dim pts As Double(,) = {{0, 0, 0}, {0, 0, 3}, {6, 0, 3}, {6, 5, 3}, {0, 5, 3}}
+        host.NumberPointObjects = 5
+        For i As Integer = 1 To 5
+            Dim p As New S_POINTOBJECTS
+            p.gx = pts(i - 1, 0) : p.gy = pts(i - 1, 1) : p.gz = pts(i - 1, 2)
+            p.x = p.gx : p.y = p.gy : p.z = p.gz : p.alive = True
+            ReDim p.inwindow(1) : p.inwindow(1) = True
+            host.SetPointObject(i, p)
+        Next
+        host.NumberLineObjects = 2
+        For i As Integer = 1 To 2
+            Dim l As New S_LINEOBJECTS
+            ReDim l.point(2) : l.point(1) = i : l.point(2) = i + 1
+            ReDim l.inwindow(1) : l.inwindow(1) = True : l.alive = True
+            host.SetLineObject(i, l)
+        Next
+        host.NumberAreaObjects = 1
+        Dim a As New S_AREAOBJECTS
+        a.numpnts = 4 : a.point = New Integer() {0, 2, 3, 4, 5}
+        ReDim a.inwindow(1) : a.inwindow(1) = True : a.alive = True
+        ReDim a.T(3, 3) : a.T(1, 1) = 1 : a.T(2, 2) = 1 : a.T(3, 3) = 1
+        host.SetAreaObject(1, a)
+        host.SetStructureSize(New STRUCTUREARRAY With {.xMax = 6, .yMax = 5, .zMax = 3})
+        Dim ws(1) As WINDOWSTATEARRAY
+        With ws(1)
+            .Display.PlanAngle = 30 : .Display.ElevAngle = 25 : .Display.AperAngle = 60
+            .Display.XMmax = 6 : .Display.YMmax = 5
+            ReDim .DisplayInteger(3) : ReDim .Display.CT(3) : ReDim .Display.st(3) : ReDim .Display.ht(3)
+            ReDim .Display.F(3) : ReDim .Display.FocusPoint(3) : ReDim .Display.LightDir(3)
+            .NumberObjects = 3
+            ReDim .ObjectList(3) : ReDim .PaintOrder(3)
+            For k As Integer = 1 To 3
+                .PaintOrder(k) = k
+                .ObjectList(k).ObjectType = If(k < 3, eObjectType.LineElement, eObjectType.AreaElement)
+                .ObjectList(k).ObjectID = If(k < 3, k, 1)
+            Next
+            .ItemShow.LineShowFrame = True : .ItemShow.AreaShow = True : .ItemShow.AreaFill = True : .ItemShow.AreaEdge = True
+        End With
+        host.SetWs(ws)
+        host.PlotUnDeformed = 1
+        Return host
+    End Function
+
+    <Fact>
+    Public Sub ModelWindowDrawsTheHostsFramesAndSlab()
+        Dim proxy As New DorveVo.Interop.MainForm
+        proxy.SetCallBackObject(NewHost())
+        proxy.SetProgramForReleaseFromVB6(True)
+        proxy.Show()
+        Try
+            Dim n As Integer
+            proxy.AddOneChildFormFromVB6("Model", n)
+            Dim ppu As Single
+            proxy.DXInitializeObjectModel(n, False, 0, 0.1, "Arial", False, False, False, 0, 0, ppu)
+            proxy.DXUpdateWindowFromVB6(n, True, 0, 0.1, 0, 0)
+            proxy.RefreshWithoutSelectionFromVB6(n)
+            Dim dev As Device = xMdi.GetChildForm(n).dx.m_D3DDev
+            Dim lines As New List(Of String)
+            For Each c As DrawCall In dev.DrawCalls.FindAll(Function(d) TypeOf d.Vertices Is CustomVertex.PositionColored())
+                For Each v As CustomVertex.PositionColored In CType(c.Vertices, CustomVertex.PositionColored())
+                    lines.Add(v.X & "," & v.Y & "," & v.Z)
+                Next
+            Next
+            ' Column, beam, then the slab's four edges.
+            Assert.Equal({"0,0,0", "0,0,3", "0,0,3", "6,0,3", "0,0,3", "6,0,3", "6,0,3", "6,5,3", "6,5,3", "0,5,3", "0,5,3", "0,0,3"}, lines.ToArray)
+            Dim fill As DrawCall = dev.DrawCalls.Find(Function(d) TypeOf d.Vertices Is CustomVertex.PositionNormalColored())
+            Assert.Equal(2, fill.PrimitiveCount)
+            Assert.All(CType(fill.Vertices, CustomVertex.PositionNormalColored()), Sub(v) Assert.Equal(3.0F, v.Z))
+            Assert.Equal(1, dev.PresentCount)
+        Finally
+            xApplication.MDIMe.Close()
+        End Try
+    End Sub
 
     <Fact>
     Public Sub OneFrameHandsTheModelLinesAndTrianglesToTheDevice()
@@ -150,4 +231,35 @@ Public Class GraphicsTests
         End Using
     End Sub
 
+End Class
+
+' The host's callback object for the window test: each Get*/get_* returns what the matching Set*/set_*
+' stored under the same name and indices (or the type's default); one window state is an entry of Ws.
+Public Class GraphicsTestHost
+    Inherits RealProxy
+    Private ReadOnly m_Store As New Dictionary(Of String, Object)
+    Public Sub New()
+        MyBase.New(GetType(IComCallBack))
+    End Sub
+    Public Overrides Function Invoke(ByVal msg As IMessage) As IMessage
+        Dim c As IMethodCallMessage = CType(msg, IMethodCallMessage)
+        Dim returnType As Type = CType(c.MethodBase, Reflection.MethodInfo).ReturnType
+        Dim name As String = c.MethodName, args() As Object = c.Args
+        Dim result As Object = Nothing
+        If name = "GetOneWs" Then
+            result = CType(m_Store("Ws|"), WINDOWSTATEARRAY())(CInt(args(0)))
+        ElseIf name.StartsWith("set_") Or name.StartsWith("Set") Then
+            m_Store(Key(name.Substring(If(name.StartsWith("set_"), 4, 3)), args, args.Length - 1)) = args(args.Length - 1)
+        ElseIf Not m_Store.TryGetValue(Key(name.Substring(If(name.StartsWith("get_"), 4, If(name.StartsWith("Get"), 3, 0))), args, args.Length), result) Then
+            If returnType.IsValueType AndAlso returnType IsNot GetType(Void) Then result = Activator.CreateInstance(returnType)
+        End If
+        Return New ReturnMessage(result, args, args.Length, c.LogicalCallContext, c)
+    End Function
+    Private Shared Function Key(ByVal name As String, ByVal args() As Object, ByVal n As Integer) As String
+        Dim k As String = name & "|"
+        For i As Integer = 0 To n - 1
+            k &= CStr(args(i)) & "|"
+        Next
+        Return k
+    End Function
 End Class
