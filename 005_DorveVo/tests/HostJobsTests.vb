@@ -15,8 +15,15 @@ Public Class HostJobsTests
         Return p
     End Function
 
+    ''' <summary>A control of the main window by name; a floating toolbar sits in its own small window.</summary>
     Private Shared Function Ctl(ByVal name As String) As Control
-        Return xApplication.MDIMe.Controls.Find(name, True)(0)
+        Dim found() As Control = xApplication.MDIMe.Controls.Find(name, True)
+        If found.Length > 0 Then Return found(0)
+        For Each f As Form In Application.OpenForms
+            found = f.Controls.Find(name, True)
+            If found.Length > 0 Then Return found(0)
+        Next
+        Return Nothing
     End Function
 
     Private Shared Function Menu(ByVal name As String) As ToolStripMenuItem
