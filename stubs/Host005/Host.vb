@@ -61,6 +61,8 @@ Public Module Host
             Proxy.DXDrawOneLine(n, a.gx, a.gy, a.gz, b.gx, b.gy, b.gz, &HFFFF, 1)
         Next
         Proxy.DXFinalizeObjectModel(n)
+        ' Status bar for a model view with a model open.
+        Proxy.SetStatusBarContolsFromVB6(0, False, False, False, 50, False, True)
         Return n
     End Function
 
