@@ -247,4 +247,34 @@ Public Class HostJobsTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub WindowFramesAreRecordedAsAnAviFile()
+        Dim p As DorveVo.Interop.MainForm = Start("SAP2000")
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "dorvevo_avi_" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(dir)
+        Try
+            Dim n As Integer
+            p.AddOneChildFormFromVB6("Model", n)
+            Dim frame As String = IO.Path.Combine(dir, "frame.bmp")
+            Using bm As New Bitmap(8, 6)
+                bm.Save(frame, Imaging.ImageFormat.Bmp)
+            End Using
+            Dim avi As String = IO.Path.Combine(dir, "movie.avi")
+            Assert.True(p.AVIStart(n, avi, frame, 5))
+            Assert.True(p.AVIAddFrame(n, frame))
+            Assert.True(p.AVIClose(n))
+            Dim b() As Byte = IO.File.ReadAllBytes(avi)
+            Assert.Equal("RIFF", Text.Encoding.ASCII.GetString(b, 0, 4))
+            Assert.Equal("AVI ", Text.Encoding.ASCII.GetString(b, 8, 4))
+            Assert.Equal(b.Length - 8, BitConverter.ToInt32(b, 4))
+            ' avih: total frames 2, then width 8 and height 6.
+            Assert.Equal(2, BitConverter.ToInt32(b, 48))
+            Assert.Equal(8, BitConverter.ToInt32(b, 64))
+            Assert.Equal(6, BitConverter.ToInt32(b, 68))
+        Finally
+            Finish()
+            IO.Directory.Delete(dir, True)
+        End Try
+    End Sub
+
 End Class

@@ -514,7 +514,6 @@ Partial Public Class MainForm
 			Dim bm2 As New Bitmap(bm.Width, bm.Height, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
 			Dim g As Graphics = Graphics.FromImage(bm2)
 			g.DrawImage(bm, New PointF(0, 0)) ' draw to it
-			System.Drawing.Image.FromFile(FirstFrameName)
 			Form.AviStream = Form.Avi.AddVideoStream(True, FrameRate, bm2)
 			bm.Dispose()
 			Return True
