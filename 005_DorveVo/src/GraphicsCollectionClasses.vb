@@ -106,7 +106,7 @@ Public Class GraphicsMeshCollection
             myIndices(vertexCounter) = Indices(i, 3) - 1
             vertexCounter = vertexCounter + 1
         Next i
-        Dim myMesh As New Mesh(NumberVerts * 3, NumberVerts, MeshFlags.Managed, CustomVertex.PositionNormalColored.Format, m_D3DDev)
+        Dim myMesh As New Mesh(NumberFaces, NumberVerts, MeshFlags.Managed, CustomVertex.PositionNormalColored.Format, m_D3DDev)
         Dim vertexBuffer As VertexBuffer = myMesh.VertexBuffer
         Dim stream As GraphicsStream
         Using (vertexBuffer)
@@ -269,7 +269,7 @@ Public Class GraphicsMeshCollection
             myIndices(vertexCounter) = Indices(i, 3) - 1
             vertexCounter = vertexCounter + 1
         Next i
-        Dim myMesh As New Mesh(NumberVerts * 3, NumberVerts, MeshFlags.Managed, CustomVertex.PositionNormalColored.Format, m_D3DDev)
+        Dim myMesh As New Mesh(NumberFaces, NumberVerts, MeshFlags.Managed, CustomVertex.PositionNormalColored.Format, m_D3DDev)
         Dim vertexBuffer As VertexBuffer = myMesh.VertexBuffer
         Dim stream As GraphicsStream
         Using (vertexBuffer)

@@ -115,6 +115,45 @@ Public Class GraphicsTests
     End Sub
 
     <Fact>
+    Public Sub ExtrudedSectionReachesTheDeviceAsOneMesh()
+        Dim proxy As New DorveVo.Interop.MainForm
+        proxy.SetCallBackObject(NewHost())
+        proxy.SetProgramForReleaseFromVB6(True)
+        proxy.Show()
+        Try
+            Dim n As Integer
+            proxy.AddOneChildFormFromVB6("Model", n)
+            Dim ppu As Single
+            proxy.DXInitializeObjectModel(n, False, 0, 0.1, "Arial", False, False, False, 0, 0, ppu)
+            Dim d As New DirectXDraw
+            d.InitializeObjectModel(n, True, 0, 0.1, "Arial", False, False, False, 0, 0)
+            ' A 3 long member of 0.5 x 0.3 rectangular section as cTinySect hands it over: 8 nodes, 6 faces.
+            ReDim cTinySect.TinyNo(8)
+            ReDim cTinySect.TinyEl(6)
+            For k As Integer = 1 To 8
+                cTinySect.TinyNo(k).xc = If(k <= 4, 0, 3)
+                cTinySect.TinyNo(k).yc = If((k - 1) Mod 4 < 2, -0.25, 0.25)
+                cTinySect.TinyNo(k).zc = If(k Mod 2 = 1, -0.15, 0.15)
+            Next
+            Dim faces(,) As Integer = {{1, 2, 4, 3}, {5, 6, 8, 7}, {1, 2, 6, 5}, {3, 4, 8, 7}, {1, 3, 7, 5}, {2, 4, 8, 6}}
+            For f As Integer = 1 To 6
+                cTinySect.TinyEl(f).IC = faces(f - 1, 0) : cTinySect.TinyEl(f).JC = faces(f - 1, 1)
+                cTinySect.TinyEl(f).KC = faces(f - 1, 2) : cTinySect.TinyEl(f).lc = faces(f - 1, 3)
+                cTinySect.TinyEl(f).Fcolor = 255
+            Next
+            d.TinyDraw3D(n, 8, 6, -1, 0, 0, 255, 1.0F)
+            d.FinalizeObjectModel(n)
+            Dim dx As GraphicsDX = xMdi.GetChildForm(n).dx
+            dx.oneFrameRender()
+            Dim mesh As DrawCall = dx.m_D3DDev.DrawCalls.Single()
+            Assert.Equal(12, mesh.PrimitiveCount)
+            Assert.All(CType(mesh.Vertices, CustomVertex.PositionNormalColored()), Sub(v) Assert.InRange(v.X, 0.0F, 3.0F))
+        Finally
+            xApplication.MDIMe.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub OneFrameHandsTheModelLinesAndTrianglesToTheDevice()
         Using pic As New PictureBox With {.Width = 400, .Height = 300}
             Dim dx As GraphicsDX = NewView(pic, 0)
