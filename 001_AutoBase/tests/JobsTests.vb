@@ -128,4 +128,33 @@ Public Class JobsTests
                    about.Close()
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub SecondBoltRowIsInsetByOnePointThreeCovers()
+        Ui.Run(Sub()
+                   Dim f As frmMain = Ui.Main()
+                   f.NumRow.Value = 2
+                   Assert.Equal(16, f.Connection.Bolts.Number)
+                   Assert.Equal(65, f.Connection.Bolts.Coord.List(0)(8).X)
+                   f.NumRow.Value = 1
+                   Assert.Equal(8, f.Connection.Bolts.Number)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub StiffenerOutsideTheMainAxesIsRefused()
+        Ui.Run(Sub()
+                   Dim f As frmMain = Ui.Main()
+                   f.Connection.Stiffners.ClearStiffners()
+                   f.rdoParallelX.Checked = True
+                   f.txtStiffDist.Text = "50"
+                   f.btnAddStiff.PerformClick()
+                   Assert.Equal(0, f.Connection.Stiffners.GuideLines.NumberItem)
+                   Assert.EndsWith("فاصله در محدوده مجاز نیست", LastMessage())
+                   f.txtStiffDist.Text = "500"
+                   f.btnAddStiff.PerformClick()
+                   Assert.Equal(1, f.Connection.Stiffners.GuideLines.NumberItem)
+                   f.Connection.Stiffners.ClearStiffners()
+               End Sub)
+    End Sub
 End Class

@@ -1,12 +1,15 @@
 Imports System.Threading
 Imports Auto_Base
 
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Runs test code on one window thread, where the program's default frmMain lives, and answers the
 ''' modal windows the program opens (licence dialog, message boxes) the way a user who cancels would.
 ''' </summary>
 Module Ui
     Private Host As Control
+    Private Watch As Threading.Timer
     Private ReadOnly Started As New ManualResetEvent(False)
     ''' <summary>Type, caption and message of each modal window closed so far, in order.</summary>
     Public ReadOnly Closed As New List(Of String)
@@ -38,9 +41,7 @@ Module Ui
     Private Sub Loop1()
         Host = New Control
         Host.CreateControl()
-        Dim timer As New Windows.Forms.Timer With {.Interval = 200}
-        AddHandler timer.Tick, AddressOf CloseModal
-        timer.Start()
+        Watch = New Threading.Timer(Sub() Host.BeginInvoke(New EventHandler(AddressOf CloseModal), Nothing, EventArgs.Empty), Nothing, 200, 200)
         Started.Set()
         Application.Run()
     End Sub
@@ -61,6 +62,8 @@ Module Ui
     Public Function Main() As frmMain
         Dim f As frmMain = Auto_Base.My.MyProject.Forms.frmMain
         If Not f.Visible Then
+            ' A fresh run count (kept in memory only), so the licence dialog comes up at this start.
+            Auto_Base.My.MySettings.Default.NumberOfRuns = 0
             f.Show()
             Wait(Function() f.AfterLoad AndAlso Auto_Base.My.MySettings.Default.NumberOfRuns > 0)
         End If
