@@ -202,6 +202,22 @@ Public Class GraphicsTests
     End Sub
 
     <Fact>
+    Public Sub ZoomWindowFillsTheViewAndZoomPreviousGoesBack()
+        Using pic As New PictureBox With {.Width = 400, .Height = 300}
+            Dim dx As GraphicsDX = NewView(pic, 3)
+            Dim before As Double() = Screen(dx, 0, 0, 0)
+            ' The middle quarter of the window, dragged from (100, 75) to (300, 225), is doubled.
+            dx.WindowX1 = 100 : dx.WindowY1 = 75
+            dx.PerformZoomWindow(pic, 300, 225)
+            Dim after As Double() = Screen(dx, 0, 0, 0)
+            Assert.Equal((before(0) - 200) * 2 + 200, after(0), 1)
+            Assert.Equal((before(1) - 150) * 2 + 150, after(1), 1)
+            dx.PerformZoomPreviousOrtho()
+            Assert.Equal(before(0), Screen(dx, 0, 0, 0)(0), 1)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PanMovesTheModelWithTheMouse()
         For Each ortho As Integer In {3, 0}
             Using pic As New PictureBox With {.Width = 400, .Height = 300}
