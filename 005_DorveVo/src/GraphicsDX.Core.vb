@@ -64,7 +64,7 @@ Partial Public Class GraphicsDX
     ''' Builds the view of window ipw on picdx: keeps the camera, the structure, display and model
     ''' limits, then creates the device, the projection and view matrices and the fonts.
     ''' PlanAngle is in radians; aper is the aperture used by the projections (0 for a parallel
-    ''' view), aperAngle the window's own value.
+    ''' view), aperAngle the window's own value. FontHeight scales the 8-point label and snap fonts.
     ''' </summary>
     Public Sub New(ByVal ipw As Integer, ByVal picdx As PictureBox, ByVal eye As Vector3, ByVal focus As Vector3, _
                    ByVal orthoview As Integer, ByVal aperAngle As Double, ByVal initialDistance As Double, ByVal FontHeight As Single, _
