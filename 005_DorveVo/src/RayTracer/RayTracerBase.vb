@@ -79,12 +79,8 @@ Public MustInherit Class ElementBase
     ''' plus the diffuse part of every light (a light is an rtPoint position).
     ''' </summary>
     Public Function get_rtPoint_color(ByVal lights As ArrayList, ByVal rayDir As rtPoint) As rtPoint
-        Dim baseColor As rtPoint
-        If imgBitmap Is Nothing Then
-            baseColor = getMapColor(hirtPoint.x, hirtPoint.y, hirtPoint.z)
-        Else
-            baseColor = Me.getMapColor(hirtPoint.x, hirtPoint.y, hirtPoint.z)
-        End If
+        Dim baseColor As rtPoint = material.color
+        If Not imgBitmap Is Nothing Then baseColor = getMapColor(hirtPoint.x, hirtPoint.y, hirtPoint.z)
         Dim nx, ny, nz As Double
         getNormal(hirtPoint.x, hirtPoint.y, hirtPoint.z, nx, ny, nz)
         Algebra.Normalize(nx, ny, nz)
@@ -276,6 +272,13 @@ Public Class Grid
                     xMin = Min(xMin, .cx - .radius) : xMax = Max(xMax, .cx + .radius)
                     zMin = Min(zMin, .cz - .radius) : zMax = Max(zMax, .cz + .radius)
                 End With
+                ' Spheres are also entered by their outline about the origin (RayTracer.Initialize).
+                For Each el As ElementBase In o.elementArray
+                    If TypeOf el Is Sphere Then
+                        Dim r As Double = CType(el, Sphere).radius
+                        xMin = Min(xMin, -r) : xMax = Max(xMax, r) : zMin = Min(zMin, -r) : zMax = Max(zMax, r)
+                    End If
+                Next
             End If
         Next
         If xMin > xMax Then xMin = -1 : xMax = 1 : zMin = -1 : zMax = 1
