@@ -259,6 +259,25 @@ Public Class ChildForm
         If dx IsNot Nothing Then dx.oneFrameRender()
     End Sub
 
+    ''' <summary>
+    ''' Plays the animation cAnimate prepared: each tick shows the next of ws.NumberOfAnimationFrames
+    ''' frames (the DirectX scene frame, or the frame's picture box) and sounds its beat.
+    ''' </summary>
+    Private Sub AnimationTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles AnimationTimer.Tick
+        If ws.NumberOfAnimationFrames < 1 Then Return
+        cAnimate.AnimationFrameIndex += 1
+        Dim F As Integer = CInt((cAnimate.AnimationFrameIndex - 1) Mod ws.NumberOfAnimationFrames) + 1
+        If CurrentGraphics = GraphicType.DirectX AndAlso dx IsNot Nothing Then
+            dx.SetFrameForScene(F)
+            dx.oneFrameRender()
+        Else
+            For k As Integer = 1 To ws.NumberOfAnimationFrames
+                AnimationFrame(k).Visible = (k = F)
+            Next
+        End If
+        If cAnimate.midideviceopen > 0 AndAlso MiscOptions.Sound Then cMidi.MidiAnimationFrame(F, ws)
+    End Sub
+
     Private Sub ChildForm_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Me.KeyDown
         xApplication.MDIMe.RaiseEvent_ChildFormKeyDown(ipw, CShort(e.KeyCode), CShort(VB6Shift()))
     End Sub

@@ -586,7 +586,14 @@ ErrorHandler:
 	End Sub
 
 	Public Shared Sub DrawPoint(ByVal i As Integer, ByVal x As Double, ByVal y As Double, ByVal color As Integer)
-
+		Dim childFrm As ChildForm = GetChildForm(i)
+		If childFrm Is Nothing Then Exit Sub
+		' The depth is the za that FillXAs left beside xa and ya.
+		If childFrm.CurrentGraphics = GraphicType.DirectX Then
+			CType(childFrm.DrawObjectModel, DirectXDraw).DrawPoint(x, y, cSapDataStructures.za, color)
+		Else
+			cGdiPlus.DrawCircleX(i, x, y, CSng(childFrm.HalfDotSize), 0, 360, color, 255, 0, 1, False, 0)
+		End If
 	End Sub
 
 	Public Shared Sub DrawJointLoads(ByVal i As Integer, ByVal JLoad() As Double, ByVal r As Integer, ByVal color As Integer, ByVal ITYPE As Integer, ByVal CSys As Integer)

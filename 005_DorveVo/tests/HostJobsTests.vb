@@ -1,4 +1,5 @@
 Imports Xunit
+Imports Microsoft.DirectX.Direct3D
 Imports DorveVo
 
 ' The host's jobs, driven through DorveVo.Interop.MainForm as the host stand-in calls it. The form
@@ -103,15 +104,37 @@ Public Class HostJobsTests
         End Try
     End Sub
 
+    ' The host draws the model file's objects (window items shown: points, frames extruded, areas).
     <Fact>
     Public Sub ModelWindowOpensAndDraws()
-        Start("SAP2000")
+        Dim p As DorveVo.Interop.MainForm = Start("SAP2000")
         Try
             Dim n As Integer = Host005.Host.OpenModelWindow()
             Dim cf As ChildForm = xMdi.GetChildForm(n)
             Assert.NotNull(cf)
             Assert.Equal(GraphicType.DirectX, CType(cf.CurrentGraphics, GraphicType))
             Assert.NotNull(cf.dx)
+            Assert.True(cf.picDX.Visible)
+            Assert.Equal(cf.picDX.Width, cf.dx.m_D3DDev.PresentationParameters.BackBufferWidth)
+            p.DXUpdateWindowFromVB6(n, True, 0, 0.1, 0, 0)
+            p.RefreshWithoutSelectionFromVB6(n)
+            Dim calls As List(Of DrawCall) = cf.dx.m_D3DDev.DrawCalls
+            Dim mesh As New List(Of CustomVertex.PositionNormalColored)
+            For Each c As DrawCall In calls.FindAll(Function(d) TypeOf d.Vertices Is CustomVertex.PositionNormalColored())
+                mesh.AddRange(CType(c.Vertices, CustomVertex.PositionNormalColored()))
+            Next
+            ' One extruded I section per frame: the columns 0.36 deep along x, the beams 0.45 deep about z = 3.
+            Assert.Equal(5, calls.FindAll(Function(d) TypeOf d.Vertices Is CustomVertex.PositionNormalColored()).Count)
+            Assert.Equal(-0.18, mesh.Min(Function(v) v.X), 3)
+            Assert.Equal(0, mesh.Min(Function(v) v.Z), 3)
+            Assert.Equal(3.225, mesh.Max(Function(v) v.Z), 3)
+            ' The slab's four edges, then each point's six-triangle marker.
+            Dim edges As New List(Of String)
+            For Each v As CustomVertex.PositionColored In CType(calls(0).Vertices, CustomVertex.PositionColored())
+                edges.Add(v.X & "," & v.Y & "," & v.Z)
+            Next
+            Assert.Equal({"0,0,3", "6,0,3", "6,0,3", "6,5,3", "6,5,3", "0,5,3", "0,5,3", "0,0,3"}, edges.ToArray)
+            Assert.Equal(6 * 6, calls.Find(Function(d) TypeOf d.Vertices Is CustomVertex.TransformedColored()).PrimitiveCount)
         Finally
             Finish()
         End Try

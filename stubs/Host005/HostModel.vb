@@ -9,7 +9,7 @@ Partial Public Class HostModel
     Implements IComCallBack, IComCallBackRibbon
 
     Private ReadOnly m_Store As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
-    Public ReadOnly SectionNames As New List(Of String)
+    Public ReadOnly Sections As New List(Of SECTIONARRAY)
     Public ModelLoaded As Boolean
 
     Private Shared Function K(ByVal name As String, ByVal ParamArray index() As Object) As String
@@ -32,7 +32,9 @@ Partial Public Class HostModel
 
 #Region " Model file "
     ''' <summary>
-    ''' Reads the model file: P name x y z, F name p1 p2 section, A name p1 p2 p3 [p4], S name.
+    ''' Reads the model file: P name x y z, F name p1 p2 section, A name p1 p2 p3 [p4],
+    ''' S name [shape depth width flange web], V item ... (window items shown).
+    ''' Frames get their local axes (T) and length (XL), areas their local axes (T).
     ''' </summary>
     Public Sub Load(ByVal fileName As String)
         Dim points As New List(Of S_POINTOBJECTS)
@@ -40,12 +42,23 @@ Partial Public Class HostModel
         Dim areas As New List(Of S_AREAOBJECTS)
         Dim pointIndex As New Dictionary(Of String, Integer)
         Dim inv As Globalization.CultureInfo = Globalization.CultureInfo.InvariantCulture
+        Dim showItems As New List(Of String)
         For Each raw As String In IO.File.ReadAllLines(fileName)
             Dim t() As String = raw.Split(New Char() {" "c, ControlChars.Tab}, StringSplitOptions.RemoveEmptyEntries)
             If t.Length = 0 OrElse t(0).StartsWith("#") Then Continue For
             Select Case t(0).ToUpperInvariant()
                 Case "S"
-                    SectionNames.Add(t(1))
+                    Dim sec As New SECTIONARRAY
+                    sec.sname = t(1)
+                    If t.Length > 6 Then
+                        sec.sh = CInt(t(2))
+                        sec.t3 = Double.Parse(t(3), inv) : sec.T2 = Double.Parse(t(4), inv)
+                        sec.TF = Double.Parse(t(5), inv) : sec.TW = Double.Parse(t(6), inv)
+                        sec.T2B = sec.T2 : sec.tfb = sec.TF
+                    End If
+                    Sections.Add(sec)
+                Case "V"
+                    showItems.AddRange(t.Skip(1))
                 Case "P"
                     Dim p As New S_POINTOBJECTS
                     p.Name = t(1)
@@ -63,8 +76,13 @@ Partial Public Class HostModel
                     l.name = t(1)
                     ReDim l.point(2)
                     l.point(1) = pointIndex(t(2)) : l.point(2) = pointIndex(t(3))
-                    l.s = If(t.Length > 4, SectionNames.IndexOf(t(4)) + 1, 0)
+                    l.s = If(t.Length > 4, Sections.FindIndex(Function(x) x.sname = t(4)) + 1, 0)
                     l.sanalysis = l.s
+                    ' Local 1 along the frame, local 2 upward (global X for a vertical frame).
+                    Dim d1() As Double = Diff(points(l.point(1) - 1), points(l.point(2) - 1))
+                    l.XL = Math.Sqrt(Dot(d1, d1))
+                    l.T = Axes(d1, If(Math.Abs(d1(3)) >= 0.999 * l.XL, New Double() {0, 1, 0, 0}, New Double() {0, 0, 0, 1}))
+                    l.CardinalPoint = 10
                     l.alive = True
                     ReDim l.inwindow(4) : ReDim l.visible(4)
                     For w As Integer = 1 To 4
@@ -80,9 +98,16 @@ Partial Public Class HostModel
                         a.point(i) = pointIndex(t(i + 1))
                     Next
                     a.alive = True
+                    ReDim a.inwindow(4) : ReDim a.visible(4)
+                    For w As Integer = 1 To 4
+                        a.inwindow(w) = True : a.visible(w) = True
+                    Next
+                    ' Local 1 along the first edge, local 3 normal to the first two edges.
+                    a.T = Axes(Diff(points(a.point(1) - 1), points(a.point(2) - 1)), Diff(points(a.point(2) - 1), points(a.point(3) - 1)))
                     areas.Add(a)
             End Select
         Next
+        NumberSecttions = Sections.Count
         NumberPointObjects = points.Count
         For i As Integer = 1 To points.Count
             SetPointObject(i, points(i - 1))
@@ -102,7 +127,19 @@ Partial Public Class HostModel
             size.zMin = points.Min(Function(p) p.gz) : size.zMax = points.Max(Function(p) p.gz)
         End If
         SetStructureSize(size)
-        ' Window states 1 to 4: a 3-D view of the whole model.
+        ' Window states 1 to 4: a 3-D view of the whole model, painting areas, then frames, then
+        ' points, showing the items the file names (V lines).
+        Dim objects As New List(Of S_OBJECTLIST)
+        For Each kind In {New With {.Type = eObjectType.AreaElement, .Count = areas.Count}, New With {.Type = eObjectType.LineElement, .Count = lines.Count}, New With {.Type = eObjectType.PointElement, .Count = points.Count}}
+            For r As Integer = 1 To kind.Count
+                objects.Add(New S_OBJECTLIST With {.ObjectType = kind.Type, .ObjectID = r})
+            Next
+        Next
+        Dim show As ValueType = New SHOWARRAY
+        For Each item As String In showItems
+            Dim f As Reflection.FieldInfo = GetType(SHOWARRAY).GetField(item, Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.IgnoreCase)
+            f.SetValue(show, If(f.FieldType Is GetType(Boolean), CObj(True), CObj(-1)))
+        Next
         Dim ws(4) As WINDOWSTATEARRAY
         For i As Integer = 1 To 4
             ws(i).Loaded = 1
@@ -115,16 +152,46 @@ Partial Public Class HostModel
             ws(i).Display.XMmin = size.xMin : ws(i).Display.XMmax = size.xMax
             ws(i).Display.YMmin = size.yMin : ws(i).Display.YMmax = size.yMax
             ws(i).speed = 50
-            ws(i).ItemShow.pointShow = True
-            ws(i).ItemShow.LineShowFrame = True
+            ws(i).ItemShow = CType(show, SHOWARRAY)
+            ReDim ws(i).DisplayInteger(3)
+            ws(i).NumberObjects = objects.Count
+            ws(i).ObjectList = (New S_OBJECTLIST() {Nothing}).Concat(objects).ToArray()
+            ws(i).PaintOrder = Enumerable.Range(0, objects.Count + 1).ToArray()
         Next
         SetWs(ws)
+        PlotUnDeformed = 1
         PresentCoordSystem = 1
         Dim dims As New S_Dimensions
         dims.LengthTol = 0.001 : dims.PixelClickSize = 5 : dims.PixelSnapSize = 8 : dims.ZoomStep = 10 : dims.ShrinkFact = 70
         SetDimensions(dims)
         ModelLoaded = True
     End Sub
+
+    Private Shared Function Diff(ByVal a As S_POINTOBJECTS, ByVal b As S_POINTOBJECTS) As Double()
+        Return New Double() {0, b.gx - a.gx, b.gy - a.gy, b.gz - a.gz}
+    End Function
+    Private Shared Function Dot(ByVal a() As Double, ByVal b() As Double) As Double
+        Return a(1) * b(1) + a(2) * b(2) + a(3) * b(3)
+    End Function
+    Private Shared Function Cross(ByVal a() As Double, ByVal b() As Double) As Double()
+        Return New Double() {0, a(2) * b(3) - a(3) * b(2), a(3) * b(1) - a(1) * b(3), a(1) * b(2) - a(2) * b(1)}
+    End Function
+    ''' <summary>
+    ''' Direction cosines (columns 1 to 3 are local axes 1 to 3) from axis 1 and a vector in the
+    ''' 1-2 plane: axis 3 = 1 x v, axis 2 = 3 x 1.
+    ''' </summary>
+    Private Shared Function Axes(ByVal v1() As Double, ByVal inPlane() As Double) As Double(,)
+        Dim v3() As Double = Cross(v1, inPlane)
+        Dim v As Double()() = {v1, Cross(v3, v1), v3}
+        Dim T(3, 3) As Double
+        For m As Integer = 1 To 3
+            Dim n As Double = Math.Sqrt(Dot(v(m - 1), v(m - 1)))
+            For k As Integer = 1 To 3
+                T(k, m) = v(m - 1)(k) / n
+            Next
+        Next
+        Return T
+    End Function
 #End Region
 
 #Region " Window states "
@@ -160,18 +227,12 @@ Partial Public Class HostModel
         SetWs(ws)
     End Sub
     Public Function GetSections() As SECTIONARRAY() Implements IComCallBack.GetSections
-        Dim s(SectionNames.Count) As SECTIONARRAY
-        For i As Integer = 1 To SectionNames.Count
-            s(i).sname = SectionNames(i - 1)
-        Next
-        Return s
+        Return (New SECTIONARRAY() {Nothing}).Concat(Sections).ToArray()
     End Function
     Public Sub SetSections(ByVal Value As SECTIONARRAY()) Implements IComCallBack.SetSections
-        SectionNames.Clear()
+        Sections.Clear()
         If Value Is Nothing Then Return
-        For i As Integer = 1 To UBound(Value)
-            SectionNames.Add(Value(i).sname)
-        Next
+        Sections.AddRange(Value.Skip(1))
     End Sub
     Public Function GetSection(ByVal i As Integer) As SECTIONARRAY Implements IComCallBack.GetSection
         Dim s() As SECTIONARRAY = GetSections()
@@ -179,10 +240,10 @@ Partial Public Class HostModel
         Return s(i)
     End Function
     Public Sub SetSection(ByVal i As Integer, ByVal Value As SECTIONARRAY) Implements IComCallBack.SetSection
-        While SectionNames.Count < i
-            SectionNames.Add("")
+        While Sections.Count < i
+            Sections.Add(Nothing)
         End While
-        SectionNames(i - 1) = Value.sname
+        Sections(i - 1) = Value
     End Sub
     Public Function DevElev(ByVal i As Integer) As DEVELEVARRAY Implements IComCallBack.DevElev
         Return GetV(Of DEVELEVARRAY)(K("develev", i))
@@ -307,7 +368,7 @@ Partial Public Class HostModel
     Public Sub RibbonCallBackStringArray(ByVal CurrentType As String, ByRef NumberItems As Integer, ByRef Item() As String) Implements IComCallBackRibbon.RibbonCallBackStringArray
         Dim names As New List(Of String)
         Select Case CurrentType
-            Case "FrameProperties" : names.AddRange(SectionNames)
+            Case "FrameProperties" : names.AddRange(Sections.Select(Function(x) x.sname))
             Case "PlugIn"
                 Dim plugIns As List(Of String) = GetV(Of List(Of String))("PlugIns")
                 If plugIns IsNot Nothing Then names.AddRange(plugIns)

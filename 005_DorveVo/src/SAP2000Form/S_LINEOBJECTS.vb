@@ -83,7 +83,7 @@ Namespace SAP2000Form
         ''' </summary>
         Dim plvect As TYVectorSpecification 'for user local1 and local2 axes else defaults
         'transdata
-        Dim T() As Double 'includes eccen
+        Dim T(,) As Double 'includes eccen
         Dim tg(,) As Double
         <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VariantBool)> Dim StiffTransform As Boolean
         Dim CardinalPoint As Integer 'Cardinal Point ( center at one of nine locations)
