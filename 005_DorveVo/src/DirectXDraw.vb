@@ -215,7 +215,7 @@ NotChanged:
     End Function
     'Line elements
     Public Function DrawOneLineObject(ByVal ipw As Integer, ByVal obj As Integer, ByVal seg As Integer, ByVal lcolor As Integer, ByVal itag As Integer, ByVal Transparency As Double, ByVal ws As SAP2000Form.WINDOWSTATEARRAY) As Boolean Implements IDrawObjectModel.DrawOneLineObject
-        If ProgramForRelease Then
+        If xApplication.ProgramForRelease Then
             ' Run-time errors are trapped only when ProgramForRelease is set. Otherwise they reach
             ' the caller.
             On Error GoTo GeneralExit

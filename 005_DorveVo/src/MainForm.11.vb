@@ -91,7 +91,7 @@ Partial Public Class MainForm
         Catch ex As Exception
             ' The exception is shown only when ProgramForRelease is False. Otherwise it is
             ' swallowed and the defaults set before the Try are used.
-            If ProgramForRelease = False Then
+            If xApplication.ProgramForRelease = False Then
                 PgmMsgBox(ex)
             End If
         End Try
@@ -277,7 +277,7 @@ Partial Public Class MainForm
             ' and NumberItems stays 0, which disables ShowTree.
             CallBackObjectRibbon.RibbonCallBackStringArray("AnalysisCasesAll", NumberItems, ItemName)
         Catch ex As Exception
-            If ProgramForRelease = False Then
+            If xApplication.ProgramForRelease = False Then
                 PgmMsgBox(ex)
             End If
         End Try
@@ -330,7 +330,7 @@ Partial Public Class MainForm
             CallBackObjectRibbon.RibbonCallBackBoolean("GetModifyGeometry", bModifyGeometry)
             CallBackObjectRibbon.RibbonCallBackBoolean("GetResetGeometry", bResetGeometry)
         Catch ex As Exception
-            If ProgramForRelease = False Then
+            If xApplication.ProgramForRelease = False Then
                 PgmMsgBox(ex)
             End If
         End Try
@@ -403,7 +403,7 @@ Partial Public Class MainForm
             CallBackObjectRibbon.RibbonCallBackBoolean("GetBridgeRatingLicenseAvailable", bBridgeRatingLicenseAvailable)
             CallBackObjectRibbon.RibbonCallBackBoolean("GetBridgeRatingOptimizationPossible", bBridgeRatingOptimizationPossible)
         Catch ex As Exception
-            If ProgramForRelease = False Then
+            If xApplication.ProgramForRelease = False Then
                 PgmMsgBox(ex)
             End If
         End Try

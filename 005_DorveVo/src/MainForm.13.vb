@@ -4,7 +4,7 @@ Option Explicit On
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
-
+    Public Const ProgramName_CSIBridge As String = "CSiBridge"
 
 #Region "Ribbon Helper Routines"
 

@@ -53,14 +53,14 @@ Partial Public Class MainForm
                     Catch ex As Exception
                         ' In a release build errors are swallowed without any message.
                         ' Otherwise they are shown to the user.
-                        If Not ProgramForRelease Then
+                        If Not xApplication.ProgramForRelease Then
                             PgmMsgBox(ex)
                         End If
                     End Try
                 End If
             Next
         Catch ex As Exception
-            If Not ProgramForRelease Then
+            If Not xApplication.ProgramForRelease Then
                 PgmMsgBox(ex)
             End If
         End Try
@@ -103,14 +103,14 @@ Partial Public Class MainForm
                             gr.FillPolygon(brush, pts)
                         End If
                     Catch ex As Exception
-                        If Not ProgramForRelease Then
+                        If Not xApplication.ProgramForRelease Then
                             PgmMsgBox(ex)
                         End If
                     End Try
                 End If
             Next
         Catch ex As Exception
-            If Not ProgramForRelease Then
+            If Not xApplication.ProgramForRelease Then
                 PgmMsgBox(ex)
             End If
         End Try
@@ -155,7 +155,7 @@ Partial Public Class MainForm
         Try
             RaiseEvent MainMenuClicked(String.Format(e.ClickedItem.Text))
         Catch ex As Exception
-            If Not ProgramForRelease Then
+            If Not xApplication.ProgramForRelease Then
                 PgmMsgBox(ex)
             End If
         End Try
@@ -170,7 +170,7 @@ Partial Public Class MainForm
             ' here, so they never reach the child window that called this.
             RaiseEvent ChildFormMouseDown(ipw, Button, Shift, Xsingle, ysingle)
         Catch ex As Exception
-            If Not ProgramForRelease Then
+            If Not xApplication.ProgramForRelease Then
                 PgmMsgBox(ex)
             End If
         End Try
@@ -181,7 +181,7 @@ Partial Public Class MainForm
         Try
             RaiseEvent ChildFormMouseMove(ipw, Button, Shift, Xsingle, ysingle)
         Catch ex As Exception
-            If Not ProgramForRelease Then
+            If Not xApplication.ProgramForRelease Then
                 PgmMsgBox(ex)
             End If
         End Try
@@ -191,7 +191,7 @@ Partial Public Class MainForm
         Try
             RaiseEvent ChildFormMouseUp(ipw, Button, Shift, Xsingle, ysingle)
         Catch ex As Exception
-            If Not ProgramForRelease Then
+            If Not xApplication.ProgramForRelease Then
                 PgmMsgBox(ex)
             End If
         End Try
@@ -202,7 +202,7 @@ Partial Public Class MainForm
         Try
             RaiseEvent ChildFormMouseDblClick(ipw, Button, Shift, Xsingle, ysingle)
         Catch ex As Exception
-            If Not ProgramForRelease Then
+            If Not xApplication.ProgramForRelease Then
                 PgmMsgBox(ex)
             End If
         End Try
@@ -212,7 +212,7 @@ Partial Public Class MainForm
         Try
             RaiseEvent ChildFormClicked(ipw)
         Catch ex As Exception
-            If Not ProgramForRelease Then
+            If Not xApplication.ProgramForRelease Then
                 PgmMsgBox(ex)
             End If
         End Try
@@ -225,7 +225,7 @@ Partial Public Class MainForm
         Try
             RaiseEvent ChildFormClosed(PreviousNumberWindows, PreviousWindowsTags, NumberWindows, WindowsTags)
         Catch ex As Exception
-            If Not ProgramForRelease Then
+            If Not xApplication.ProgramForRelease Then
                 PgmMsgBox(ex)
             End If
         End Try
@@ -235,7 +235,7 @@ Partial Public Class MainForm
         Try
             RaiseEvent ChildFormMouseWheel(ipw, shift, xsingle, ysingle, delta)
         Catch ex As Exception
-            If Not ProgramForRelease Then
+            If Not xApplication.ProgramForRelease Then
                 PgmMsgBox(ex)
             End If
         End Try
@@ -245,7 +245,7 @@ Partial Public Class MainForm
         Try
             RaiseEvent ChildFormKeyDown(Ipw, KeyCode, Shift)
         Catch ex As Exception
-            If Not ProgramForRelease Then
+            If Not xApplication.ProgramForRelease Then
                 PgmMsgBox(ex)
             End If
         End Try
@@ -254,7 +254,7 @@ Partial Public Class MainForm
         Try
             RaiseEvent ChildFormKeyUp(Ipw, KeyCode, Shift)
         Catch ex As Exception
-            If Not ProgramForRelease Then
+            If Not xApplication.ProgramForRelease Then
                 PgmMsgBox(ex)
             End If
         End Try
@@ -263,7 +263,7 @@ Partial Public Class MainForm
         Try
             RaiseEvent ChildFormKeyPress(Ipw, KeyCode, Shift)
         Catch ex As Exception
-            If Not ProgramForRelease Then
+            If Not xApplication.ProgramForRelease Then
                 PgmMsgBox(ex)
             End If
         End Try
@@ -280,7 +280,7 @@ Partial Public Class MainForm
             End Select
             RaiseEvent MainMenuClicked(ToolName)
         Catch ex As Exception
-            If Not ProgramForRelease Then
+            If Not xApplication.ProgramForRelease Then
                 PgmMsgBox(ex)
             End If
         End Try
@@ -322,7 +322,7 @@ Partial Public Class MainForm
             cmdRunMoreLess.Text = GetTranslation("Less", "MainForm")
             cmdRunCancel.Text = GetTranslation("Cancel", "MainForm")
         Catch ex As Exception
-            If Not ProgramForRelease Then
+            If Not xApplication.ProgramForRelease Then
                 PgmMsgBox(ex)
             End If
         End Try

@@ -135,7 +135,7 @@ Partial Public Class MainForm
 
         Catch ex As Exception
             ' Errors are shown only when ProgramForRelease is False; otherwise they are swallowed.
-            If Not ProgramForRelease Then PgmMsgBox(ex)
+            If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
         End Try
     End Function
 
@@ -257,7 +257,7 @@ Partial Public Class MainForm
             End If
 
         Catch ex As Exception
-            If Not ProgramForRelease Then PgmMsgBox(ex)
+            If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
         End Try
 
     End Function
@@ -404,7 +404,7 @@ Partial Public Class MainForm
                 ' On failure LoadRibbon still runs, with a count of 0 and a one-element array.
                 ret = 0
                 fileName = New String(0) {}
-                If Not ProgramForRelease Then PgmMsgBox(ex)
+                If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
             End Try
 
             Me.Ribbon1.Enabled = False
@@ -482,7 +482,7 @@ Partial Public Class MainForm
             Catch ex As Exception
                 ret = 0
                 fileName = New String(0) {}
-                If Not ProgramForRelease Then PgmMsgBox(ex)
+                If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
             End Try
 
 

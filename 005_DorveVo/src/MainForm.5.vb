@@ -462,7 +462,7 @@ Partial Public Class MainForm
 
             Catch ex As Exception
                 ' When ProgramForRelease is True, the exception is swallowed without any message.
-                If ProgramForRelease = False Then PgmMsgBox(ex)
+                If xApplication.ProgramForRelease = False Then PgmMsgBox(ex)
             Finally
                 Me.Cursor = Cursors.Default
                 Ribbon1.SetGlobalHookActive()

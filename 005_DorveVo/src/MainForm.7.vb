@@ -25,7 +25,7 @@ Partial Public Class MainForm
         Catch ex As Exception
             ' Callback errors are shown only when ProgramForRelease is False. Otherwise they pass
             ' silently, and ProgramInit stays False.
-            If ProgramForRelease = False Then Call PgmMsgBox(ex)
+            If xApplication.ProgramForRelease = False Then Call PgmMsgBox(ex)
         End Try
         ' If the init callback fails or reports False, nothing on the ribbon is changed.
         If ProgramInit = False Then Exit Sub
@@ -42,7 +42,7 @@ Partial Public Class MainForm
             CallBackObjectRibbon.RibbonCallBackBoolean("GetModelOpen", ModelIsOpen)
             CallBackObjectRibbon.RibbonCallBackBoolean("GetAnalysisModelReady", AnalysisModelReady)
         Catch ex As Exception
-            If ProgramForRelease = False Then Call PgmMsgBox(ex)
+            If xApplication.ProgramForRelease = False Then Call PgmMsgBox(ex)
         End Try
         ' The ribbon is left exactly as it was while the program reports itself active.
         If ProgramStatus = True Then Exit Sub
@@ -322,7 +322,7 @@ Partial Public Class MainForm
             CallBackObjectRibbon.RibbonCallBackBoolean2("GetDeformedShowing", pw, DeformedShowing)
             CallBackObjectRibbon.RibbonCallBackBoolean("GetModelOpen", ModelIsOpen)
         Catch ex As Exception
-            If ProgramForRelease = False Then Call PgmMsgBox(ex)
+            If xApplication.ProgramForRelease = False Then Call PgmMsgBox(ex)
         End Try
         '-----------------------------------
         'Orb

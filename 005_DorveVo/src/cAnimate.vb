@@ -235,7 +235,7 @@ Public Class cAnimate
             Catch ex As Exception
 
             End Try
-            If Not ProgramForRelease Then
+            If Not xApplication.ProgramForRelease Then
                 'C--------------------------------------------------------------------
                 'WRITE THE FRAME TO A DIB file
                 'C--------------------------------------------------------------------
@@ -350,7 +350,7 @@ DontSaveFile:
 
                 Catch ex As Exception
                 End Try
-                If Not ProgramForRelease Then
+                If Not xApplication.ProgramForRelease Then
                     'C--------------------------------------------------------------------
                     'WRITE THE FRAME TO A DIB file
                     'C--------------------------------------------------------------------
@@ -517,6 +517,47 @@ DontSaveFile2:
         SetAniControls(i)
     End Sub
 
+    ''' <summary>
+    ''' Copies rect from the device context behind grap into a new bitmap of the rect's size. rect.X
+    ''' and rect.Y give the source offset. The caller owns the returned copy.
+    ''' </summary>
+    Public Shared Function GetImageFromGraphicsDirect(ByVal grap As System.Drawing.Graphics, ByVal rect As System.Drawing.RectangleF) As System.Drawing.Bitmap
+
+
+        Dim destDC As IntPtr
+        Dim srcDC As IntPtr
+        Dim bnk As Bitmap
+        Dim grp As Graphics
+        Dim grap1 As Graphics = grap
+
+
+        bnk = New Bitmap(CInt(rect.Width), CInt(rect.Height))
+
+        grp = Graphics.FromImage(bnk)
+
+        srcDC = grap1.GetHdc()
+        destDC = grp.GetHdc()
+
+
+        Const SRCCOPY As Integer = 13369376
+        Dim b As Boolean
+        b = cMidi.BitBlt(destDC, 0, 0, rect.Width, rect.Height, srcDC, rect.X, rect.Y, SRCCOPY)
+
+
+        Dim bmp As Bitmap = bnk.Clone()
+
+        ' Each device context must be released before its Graphics is used again or disposed.
+        grap1.ReleaseHdc(srcDC)
+        grp.ReleaseHdc(destDC)
+        grp.Dispose()
+        grp.Dispose()
+
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
+
+        GetImageFromGraphicsDirect = bmp
+
+    End Function
 
 
     ''' <summary>

@@ -238,7 +238,7 @@ Public Class cDisplay
         Dim MinJS(2) As Double
         ' Errors are trapped only when ProgramForRelease is set, otherwise they reach the caller.
         ' In release an error jumps to L0, and the remaining symbols for this joint are not drawn.
-        If ProgramForRelease Then On Error GoTo L0
+        If xApplication.ProgramForRelease Then On Error GoTo L0
         Dim pw As ChildForm = xMdi.GetChildForm(i)
         If pw Is Nothing Then Exit Sub
         If NumberSprings = 0 Then Exit Sub

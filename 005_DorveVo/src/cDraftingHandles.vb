@@ -2,11 +2,116 @@ Imports DorveVo.SAP2000Form
 
 Public Class cDraftingHandles
 
+#Region " DataStructures "
+    Structure strDraftingLine
+        Dim OwnerId As Integer
+        Dim x1 As Double
+        Dim y1 As Double
+        Dim z1 As Double
+        Dim x2 As Double
+        Dim y2 As Double
+        Dim z2 As Double
+        Dim clr As Integer
+        Dim alpha As Integer
+        Dim IsDotted As Boolean
+        Dim width As Double
+    End Structure
+    ''' <summary>
+    ''' x, y and z are sized 0..Numpt. Only 1..Numpt carry vertices, stored as Single.
+    ''' </summary>
+    Structure strDraftingArea
+        Dim OwnerId As Integer
+        Dim Numpt As Integer
+        Dim x() As Single
+        Dim y() As Single
+        Dim z() As Single
+        Dim clr As Integer
+        Dim alpha As Integer
+    End Structure
+    Structure strDraftingPoint
+        Dim OwnerId As Integer
+        Dim clr As Integer
+        Dim alpha As Integer
+        ''' <summary>
+        ''' The projected values are filled once, when the point is added, from the window state
+        ''' passed in at that time.
+        ''' </summary>
+        Dim XProj, YProj, ZProj, HProj As Double
+        Dim Xreal, Yreal, Zreal As Double
+    End Structure
+    ''' <summary>
+    ''' An owner is one draggable handle. dx and dy give its drawn size: screen pixels under
+    ''' DirectX, and drawing units under GDI+.
+    ''' </summary>
+    Structure strDraftingOwner
+        Dim Info As String
+        Dim X As Double
+        Dim Y As Double
+        Dim Z As Double
+        Dim dx As Double
+        Dim dy As Double
+        Dim PerformSpecialMouseUpAction As Boolean
+    End Structure
+    Structure strDraftingText
+        Dim OwnerId As Integer
+        Dim Info As String
+        Dim angle As Double
+        Dim size As Double
+        Dim X As Double
+        Dim Y As Double
+        Dim Z As Double
+        Dim clr As Integer
+        Dim alpha As Integer
+    End Structure
+    ''' <summary>
+    ''' Holds the one active handle session: what is drawn, which owner each piece belongs to, and
+    ''' the mouse-down state of a drag.
+    ''' </summary>
+    Structure strDraftingHandles
+        Dim Active As Boolean
+        Dim MouseDown As Boolean
+        Dim MouseDownForHandle As Boolean
+        Dim MouseDownHandleOwnerNo As Integer
+        Dim MouseDownX As Double
+        Dim MouseDownY As Double
+        Dim PerformSpecialMouseUpAction As Boolean
+
+        Dim ipw As Integer
+        Dim HighlitedObjectNumber As Integer
+        Dim HighlitedObjectType As String
+
+        ''' <summary>
+        ''' Each Number field is the last used 1-based index in the matching array, not its length.
+        ''' </summary>
+        Dim NumberLines As Integer
+        Dim lines() As strDraftingLine
+        Dim NumberAreas As Integer
+        Dim Areas() As strDraftingArea
+        Dim NumberPoints As Integer
+        Dim Points() As strDraftingPoint
+        Dim NumberOwners As Integer
+        Dim Owners() As strDraftingOwner
+        Dim NumberTexts As Integer
+        Dim Texts() As strDraftingText
+        Dim type As String
+
+        ''' <summary>
+        ''' This reallocates the arrays but leaves the counts as they were.
+        ''' </summary>
+        Public Sub Initialize()
+            ReDim lines(1000)
+            ReDim Points(1000)
+            ReDim Owners(1000)
+            ReDim Texts(1000)
+            ReDim Areas(1000)
+        End Sub
+    End Structure
+#End Region
     ''' <summary>
     ''' There is a single handle set for the whole program. ipw records which child window owns it,
     ''' and every mouse routine checks or uses that window.
     ''' </summary>
-    Public Shared DraftingHandles As strDraftingHandles
+    Public Shared DraftingHandles As DorveVo.strDraftingHandles
 #Region " Set Draft On "
     Public Shared Function ActivateDraftingHandles() As Boolean
         DraftingHandles.Active = True

@@ -685,6 +685,32 @@ Public Class xForm
     End Function
 
 
+    ''' <summary>
+    ''' rect is in pixels of grap's device context. CInt rounds half to even, e.g. X 10.4 gives 10
+    ''' and Width 100.5 gives 100. A width or height that rounds to 0 makes the Bitmap constructor
+    ''' throw. grap must not be drawn on while its HDC is held.
+    ''' </summary>
+    Public Shared Function GetImageFromGraphicsDirect(ByVal grap As Graphics, ByVal rect As RectangleF) As Bitmap
+
+        ' http://stackoverflow.com/questions/6069104/how-do-i-draw-winforms-graphics-to-an-image-and-controlling-the-region-y-that-is
+
+        With grap
+            Dim TempImage As New Bitmap(CInt(rect.Width), CInt(rect.Height))
+            Dim TempGraphics As Graphics = Graphics.FromImage(TempImage)
+            Dim hdc1 As IntPtr = .GetHdc
+            Dim hdc2 As IntPtr = TempGraphics.GetHdc
+            Xform.BitBlt(hdc2, 0, 0, CInt(rect.Width), CInt(rect.Height), hdc1,
+                         CInt(rect.X), CInt(rect.Y), 13369376)
+            Dim FinalImage As Bitmap = CType(TempImage.Clone, Bitmap)
+            .ReleaseHdc(hdc1)
+            TempGraphics.ReleaseHdc(hdc2)
+            TempGraphics.Dispose()
+            TempGraphics.Dispose()
+            System.GC.Collect()
+            System.GC.WaitForPendingFinalizers()
+            Return FinalImage
+        End With
+    End Function
 
 
     ''' <summary>

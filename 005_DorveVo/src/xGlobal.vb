@@ -8,6 +8,16 @@ Public Class xGlobal
 
     Public Const MaxWindows As Integer = 4
 
+    Private Shared m_ProgramForRelease As Boolean = False
+    Public Shared Property ProgramForRelease() As Boolean
+        Get
+            Return m_ProgramForRelease
+        End Get
+        Set(ByVal value As Boolean)
+            m_ProgramForRelease = value
+        End Set
+    End Property
+
     Private Shared m_DoNotDoEvents As Boolean
     ''' <summary>
     ''' Set this to True to disallow the use of the DoEvents statement.

@@ -18,6 +18,9 @@ Partial Public Class xMDIBridge
     Private Const ComboBoxWidthFor4Buttons As Integer = 162
     Private Const ComboBoxWidthFor5Buttons As Integer = 203
     ' Ribbon colors.
+    Public Const RibbonColorBlue As Integer = 0
+    Public Const RibbonColorSilver As Integer = 1
+    Public Const RibbonColorBlack As Integer = 2
     Public Enum RibbonColorEx
         rcBlue = 0
         rcSilver = 1
@@ -53,10 +56,10 @@ Partial Public Class xMDIBridge
     Public Shared ShowQuickAccessDropDownInteractiveDatabaseEditing As Boolean = False
     Public Shared ShowQuickAccessDropDownRunAnalysis As Boolean = False
     ''' <summary>
-    ''' Holds one of the RibbonColorEx values above and starts at blue. It is Shared, so all forms
+    ''' Holds one of the RibbonColor constants above and starts at blue. It is Shared, so all forms
     ''' in the process see the same value.
     ''' </summary>
-    Public Shared CurrentRibbonColor As Integer = RibbonColorEx.rcBlue
+    Public Shared CurrentRibbonColor As Integer = RibbonColorBlue
     Public Shared RibbonIsMinimized As Boolean = False
 
     '****************************************************************

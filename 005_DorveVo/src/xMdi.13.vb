@@ -656,6 +656,9 @@ Partial Public Class xMdi
 	Sub FillPreviousPointObjectForPunchingOverwrite()
 	End Sub
 
+	Function CheckAnyAlive(ByVal Item As String) As Boolean
+	End Function
+
 	Sub SetProgramActive(ByVal Active As Boolean)
 	End Sub
 

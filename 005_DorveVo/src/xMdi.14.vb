@@ -92,10 +92,10 @@ Partial Public Class xMdi
                 .DropDown.Items("miModelDefinitionTables").Enabled = True
                 ' These four items depend on CheckAnyAlive, so the key strings must be ones
                 ' that CheckAnyAlive recognises.
-                .DropDown.Items("miVirtualWork").Enabled = CheckAnyAlive("StaticLinear")
-                .DropDown.Items("miNonlinearStaticCurves").Enabled = CheckAnyAlive("StaticNLs")
-                .DropDown.Items("miJointTHResponseSpectra").Enabled = CheckAnyAlive("ModalHistOrDynamic")
-                .DropDown.Items("miPlotFunctionTraces").Enabled = CheckAnyAlive("ModalHistOrDynamicOrStaticNL")
+                .DropDown.Items("miVirtualWork").Enabled = cSapDataStructures.CheckAnyAlive("StaticLinear")
+                .DropDown.Items("miNonlinearStaticCurves").Enabled = cSapDataStructures.CheckAnyAlive("StaticNLs")
+                .DropDown.Items("miJointTHResponseSpectra").Enabled = cSapDataStructures.CheckAnyAlive("ModalHistOrDynamic")
+                .DropDown.Items("miPlotFunctionTraces").Enabled = cSapDataStructures.CheckAnyAlive("ModalHistOrDynamicOrStaticNL")
             End With
         End With
     End Function
@@ -135,14 +135,14 @@ Partial Public Class xMdi
             .DropDown.Items("miBents").Enabled = True
             .DropDown.Items("miParametricVariations").Enabled = True
             ' VB And does not short-circuit, so both checks always run; both must be true.
-            .DropDown.Items("miBridgeObjects").Enabled = CheckAnyAlive("BridgeLayout") And CheckAnyAlive("BridgeSection")
+            .DropDown.Items("miBridgeObjects").Enabled = cSapDataStructures.CheckAnyAlive("BridgeLayout") And cSapDataStructures.CheckAnyAlive("BridgeSection")
             ' Needs both an unlocked model and at least one bridge object; in a locked model
             ' this stays off even when bridge objects exist.
-            .DropDown.Items("miUpdateLinkedBridge").Enabled = UnlockedModel And (CheckAnyAlive("BridgeObject"))
+            .DropDown.Items("miUpdateLinkedBridge").Enabled = UnlockedModel And (cSapDataStructures.CheckAnyAlive("BridgeObject"))
             .DropDown.Items("miBridgeAutoUpdate").Enabled = True
             .DropDown.Items("miLanes").Enabled = True
             .DropDown.Items("miVehicles").Enabled = True
-            .DropDown.Items("miVehicleClasses").Enabled = CheckAnyAlive("Vehicle")
+            .DropDown.Items("miVehicleClasses").Enabled = cSapDataStructures.CheckAnyAlive("Vehicle")
             .DropDown.Items("miBridgeLoadDefinitions").Enabled = True
             With DirectCast(.DropDown.Items("miBridgeLoadDefinitions"), ToolStripMenuItem)
                 .DropDown.Items("miBridgeTempGradient").Enabled = True

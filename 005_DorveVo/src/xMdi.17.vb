@@ -48,19 +48,19 @@ Partial Public Class xMdi
             ' plain ToolStripItem would throw here.
             lvl2 = CType(menuItem, ToolStripMenuItem)
             With lvl2
-                .DropDown.Items("miShowJointLoads").Enabled = CheckAnyAlive("PointObjects")
+                .DropDown.Items("miShowJointLoads").Enabled = cSapDataStructures.CheckAnyAlive("PointObjects")
                 lvl3 = .DropDown.Items("miShowJointLoads")
                 lvl3.Visible = True
-                .DropDown.Items("miShowFrameLoads").Enabled = CheckAnyAlive("LineObjects")
+                .DropDown.Items("miShowFrameLoads").Enabled = cSapDataStructures.CheckAnyAlive("LineObjects")
                 lvl3 = .DropDown.Items("miShowFrameLoads")
                 lvl3.Visible = True
-                .DropDown.Items("miShowAreaLoads").Enabled = CheckAnyAlive("AreaObjects")
+                .DropDown.Items("miShowAreaLoads").Enabled = cSapDataStructures.CheckAnyAlive("AreaObjects")
                 lvl3 = .DropDown.Items("miShowAreaLoads")
                 lvl3.Visible = True
-                .DropDown.Items("miShowSolidLoads").Enabled = CheckAnyAlive("SolidObjects")
+                .DropDown.Items("miShowSolidLoads").Enabled = cSapDataStructures.CheckAnyAlive("SolidObjects")
                 lvl3 = .DropDown.Items("miShowSolidLoads")
                 lvl3.Visible = True
-                .DropDown.Items("miShowLinkLoads").Enabled = CheckAnyAlive("NLLinkObjects")
+                .DropDown.Items("miShowLinkLoads").Enabled = cSapDataStructures.CheckAnyAlive("NLLinkObjects")
                 lvl3 = .DropDown.Items("miShowLinkLoads")
                 lvl3.Visible = True
 
@@ -77,24 +77,24 @@ Partial Public Class xMdi
             menuItem = ribbonMenu.DropDown.Items("miShowMiscAssigns")
             lvl2 = CType(menuItem, ToolStripMenuItem)
             With lvl2
-                .DropDown.Items("miShowJointAssigns").Enabled = CheckAnyAlive("PointObjects")
+                .DropDown.Items("miShowJointAssigns").Enabled = cSapDataStructures.CheckAnyAlive("PointObjects")
                 lvl3 = .DropDown.Items("miShowJointAssigns")
                 lvl3.Visible = True
-                .DropDown.Items("miShowFrameAssigns").Enabled = CheckAnyAlive("LineObjects")
+                .DropDown.Items("miShowFrameAssigns").Enabled = cSapDataStructures.CheckAnyAlive("LineObjects")
                 lvl3 = .DropDown.Items("miShowFrameAssigns")
                 lvl3.Visible = True
-                .DropDown.Items("miShowAreaAssigns").Enabled = CheckAnyAlive("AreaObjects")
+                .DropDown.Items("miShowAreaAssigns").Enabled = cSapDataStructures.CheckAnyAlive("AreaObjects")
                 lvl3 = .DropDown.Items("miShowAreaAssigns")
                 lvl3.Visible = True
-                .DropDown.Items("miShowSolidAssigns").Enabled = CheckAnyAlive("SolidObjects")
+                .DropDown.Items("miShowSolidAssigns").Enabled = cSapDataStructures.CheckAnyAlive("SolidObjects")
                 lvl3 = .DropDown.Items("miShowSolidAssigns")
                 lvl3.Visible = True
-                .DropDown.Items("miShowLinkAssigns").Enabled = CheckAnyAlive("NLLinkObjects")
+                .DropDown.Items("miShowLinkAssigns").Enabled = cSapDataStructures.CheckAnyAlive("NLLinkObjects")
                 lvl3 = .DropDown.Items("miShowLinkAssigns")
                 lvl3.Visible = True
             End With
 
-            .DropDown.Items("miShowLanes").Enabled = CheckAnyAlive("Lane")
+            .DropDown.Items("miShowLanes").Enabled = cSapDataStructures.CheckAnyAlive("Lane")
 
 
             ' The deformed shape and the forces submenu both need analysis results. While there
@@ -111,24 +111,24 @@ Partial Public Class xMdi
                 .DropDown.Items("miShowJointForces").Enabled = True
                 lvl3 = .DropDown.Items("miShowJointForces")
                 lvl3.Visible = True
-                .DropDown.Items("miShowFrameForces").Enabled = CheckAnyAlive("LineObjects")
+                .DropDown.Items("miShowFrameForces").Enabled = cSapDataStructures.CheckAnyAlive("LineObjects")
                 lvl3 = .DropDown.Items("miShowFrameForces")
                 lvl3.Visible = True
                 ' Area forces test "ShellObjects", not the "AreaObjects" used for area loads and
                 ' assigns. Plane and asolid stresses have their own checks below.
-                .DropDown.Items("miShowAreasForces/Stresses").Enabled = CheckAnyAlive("ShellObjects")
+                .DropDown.Items("miShowAreasForces/Stresses").Enabled = cSapDataStructures.CheckAnyAlive("ShellObjects")
                 lvl3 = .DropDown.Items("miShowAreasForces/Stresses")
                 lvl3.Visible = True
-                .DropDown.Items("miShowPlaneStresses").Enabled = CheckAnyAlive("PlaneObjects")
+                .DropDown.Items("miShowPlaneStresses").Enabled = cSapDataStructures.CheckAnyAlive("PlaneObjects")
                 lvl3 = .DropDown.Items("miShowPlaneStresses")
                 lvl3.Visible = True
-                .DropDown.Items("miShowAsolidStresses").Enabled = CheckAnyAlive("AsolidObjects")
+                .DropDown.Items("miShowAsolidStresses").Enabled = cSapDataStructures.CheckAnyAlive("AsolidObjects")
                 lvl3 = .DropDown.Items("miShowAsolidStresses")
                 lvl3.Visible = True
-                .DropDown.Items("miShowSolidStresses").Enabled = CheckAnyAlive("SolidObjects")
+                .DropDown.Items("miShowSolidStresses").Enabled = cSapDataStructures.CheckAnyAlive("SolidObjects")
                 lvl3 = .DropDown.Items("miShowSolidStresses")
                 lvl3.Visible = True
-                .DropDown.Items("miShowLinkForces").Enabled = CheckAnyAlive("NLLinkObjects")
+                .DropDown.Items("miShowLinkForces").Enabled = cSapDataStructures.CheckAnyAlive("NLLinkObjects")
                 lvl3 = .DropDown.Items("miShowLinkForces")
                 lvl3.Visible = True
 
@@ -149,7 +149,7 @@ Partial Public Class xMdi
 
             .DropDown.Items("miShowTables").Enabled = True
             .DropDown.Items("miSaveNamedDisplay").Enabled = True
-            .DropDown.Items("miShowNamedDisplay").Enabled = CheckAnyAlive("NamedDisplay")
+            .DropDown.Items("miShowNamedDisplay").Enabled = cSapDataStructures.CheckAnyAlive("NamedDisplay")
             ' Named View copies the enabled state just computed for Named Display. Keep this line
             ' after that one.
             .DropDown.Items("miShowNamedView").Enabled = .DropDown.Items("miShowNamedDisplay").Enabled
@@ -314,8 +314,8 @@ Partial Public Class xMdi
                 .DropDown.Items("miSelectSteelDesignCombo").Enabled = True
                 ' Lateral displacement targets need at least one linear static case, and time
                 ' period targets at least one modal case.
-                .DropDown.Items("miSetSteelLateralDisplacementTargets").Enabled = CheckAnyAlive("StaticLinear")
-                .DropDown.Items("miSetSteelTimePeriodTargets").Enabled = CheckAnyAlive("Modal")
+                .DropDown.Items("miSetSteelLateralDisplacementTargets").Enabled = cSapDataStructures.CheckAnyAlive("StaticLinear")
+                .DropDown.Items("miSetSteelTimePeriodTargets").Enabled = cSapDataStructures.CheckAnyAlive("Modal")
                 ' Starting a design needs steel members and ready analysis results. Interactive
                 ' design needs steel design results that already exist.
                 .DropDown.Items("miStartSteelDesign/CheckofStructure").Enabled = SteelMembersPresent And ResultsReady

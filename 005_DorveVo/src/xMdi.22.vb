@@ -340,7 +340,7 @@ Partial Public Class xMdi
             ' below still runs either way.
             CallBackObjectRibbon.RibbonCallBackBoolean("GetModelOpen", ModelLocked)
         Catch ex As Exception
-            If Not ProgramForRelease Then PgmMsgBox(ex)
+            If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
         End Try
 
         For Each tmpToolStripItem In MDIMe.tsMain.Items

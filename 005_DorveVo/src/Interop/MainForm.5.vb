@@ -32,7 +32,7 @@ Partial Public Class MainForm
 			Try
 				Return CType(FormInstance, DorveVo.MainForm).Left
 			Catch ex As Exception
-				If Not ProgramForRelease Then PgmMsgBox(ex)
+				If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
 				Return CType("", Integer)
 			End Try
 		End Get
@@ -40,7 +40,7 @@ Partial Public Class MainForm
 			Try
 				CType(FormInstance, DorveVo.MainForm).Left = Value
 			Catch ex As Exception
-				If Not ProgramForRelease Then PgmMsgBox(ex)
+				If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
 			End Try
 		End Set
 	End Property
@@ -49,7 +49,7 @@ Partial Public Class MainForm
 			Try
 				Return CType(FormInstance, DorveVo.MainForm).ShowInTaskbar
 			Catch ex As Exception
-				If Not ProgramForRelease Then PgmMsgBox(ex)
+				If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
 				Return CType("", Boolean)
 			End Try
 		End Get
@@ -57,7 +57,7 @@ Partial Public Class MainForm
 			Try
 				CType(FormInstance, DorveVo.MainForm).ShowInTaskbar = Value
 			Catch ex As Exception
-				If Not ProgramForRelease Then PgmMsgBox(ex)
+				If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
 			End Try
 		End Set
 	End Property
@@ -68,7 +68,7 @@ Partial Public Class MainForm
 			' the caller.
 			Return CType(FormInstance, DorveVo.MainForm).panStatus
 		Catch ex As Exception
-			If Not ProgramForRelease Then PgmMsgBox(ex)
+			If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
 		End Try
 	End Function
 	<System.Diagnostics.DebuggerStepThrough()> _
@@ -76,7 +76,7 @@ Partial Public Class MainForm
 		Try
 			Return CType(FormInstance, DorveVo.MainForm).lblStatus
 		Catch ex As Exception
-			If Not ProgramForRelease Then PgmMsgBox(ex)
+			If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
 		End Try
 	End Function
 	<System.Diagnostics.DebuggerStepThrough()> _
@@ -84,7 +84,7 @@ Partial Public Class MainForm
 		Try
 			Return CType(FormInstance, DorveVo.MainForm).hsbSpeed
 		Catch ex As Exception
-			If Not ProgramForRelease Then PgmMsgBox(ex)
+			If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
 		End Try
 	End Function
 	<System.Diagnostics.DebuggerStepThrough()> _
@@ -92,7 +92,7 @@ Partial Public Class MainForm
 		Try
 			Return CType(FormInstance, DorveVo.MainForm).cmdVectorDown
 		Catch ex As Exception
-			If Not ProgramForRelease Then PgmMsgBox(ex)
+			If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
 		End Try
 	End Function
 	<System.Diagnostics.DebuggerStepThrough()> _
@@ -100,7 +100,7 @@ Partial Public Class MainForm
 		Try
 			Return CType(FormInstance, DorveVo.MainForm).cmdVectorUp
 		Catch ex As Exception
-			If Not ProgramForRelease Then PgmMsgBox(ex)
+			If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
 		End Try
 	End Function
 	<System.Diagnostics.DebuggerStepThrough()> _
@@ -108,7 +108,7 @@ Partial Public Class MainForm
 		Try
 			Return CType(FormInstance, DorveVo.MainForm).cmdAnimation
 		Catch ex As Exception
-			If Not ProgramForRelease Then PgmMsgBox(ex)
+			If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
 		End Try
 	End Function
 	<System.Diagnostics.DebuggerStepThrough()> _
@@ -116,7 +116,7 @@ Partial Public Class MainForm
 		Try
 			Return CType(FormInstance, DorveVo.MainForm).lblXY
 		Catch ex As Exception
-			If Not ProgramForRelease Then PgmMsgBox(ex)
+			If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
 		End Try
 	End Function
 	<System.Diagnostics.DebuggerStepThrough()> _
@@ -130,7 +130,7 @@ Partial Public Class MainForm
 		Try
 			Return CType(FormInstance, DorveVo.MainForm).cmdRunMoreLess
 		Catch ex As Exception
-			If Not ProgramForRelease Then PgmMsgBox(ex)
+			If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
 		End Try
 	End Function
 	<System.Diagnostics.DebuggerStepThrough()> _
@@ -138,7 +138,7 @@ Partial Public Class MainForm
 		Try
 			Return CType(FormInstance, DorveVo.MainForm).cmdRunDetails
 		Catch ex As Exception
-			If Not ProgramForRelease Then PgmMsgBox(ex)
+			If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
 		End Try
 	End Function
 	<System.Diagnostics.DebuggerStepThrough()> _
@@ -146,7 +146,7 @@ Partial Public Class MainForm
 		Try
 			Return CType(FormInstance, DorveVo.MainForm).cmdRunCancel
 		Catch ex As Exception
-			If Not ProgramForRelease Then PgmMsgBox(ex)
+			If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
 		End Try
 	End Function
 	<System.Diagnostics.DebuggerStepThrough()> _
@@ -202,7 +202,7 @@ Partial Public Class MainForm
 					'Z  DO NOT CHANGE initilization
 			End Select
 		Catch ex As Exception
-			If Not ProgramForRelease Then PgmMsgBox(ex)
+			If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
 		End Try
 	End Sub
 	''' <summary>
@@ -248,7 +248,7 @@ Partial Public Class MainForm
 				End Select
 			End If
 		Catch ex As Exception
-			If Not ProgramForRelease Then PgmMsgBox(ex)
+			If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
 		End Try
 	End Function
 	Public Overridable Function StartAnimation(ByVal ipw As Integer, ByVal plottype As Integer, ByVal MarginFact As Double) As Boolean
@@ -258,7 +258,7 @@ Partial Public Class MainForm
 			If plottype = 0 Then Return True
 			cAnimate.StartAnimationDef(ipw, MarginFact)
 		Catch ex As Exception
-			If Not ProgramForRelease Then PgmMsgBox(ex)
+			If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
 		End Try
 		Return True
 	End Function
@@ -266,7 +266,7 @@ Partial Public Class MainForm
 		Try
 			cAnimate.StopAnimation(ipw)
 		Catch ex As Exception
-			If Not ProgramForRelease Then PgmMsgBox(ex)
+			If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
 		End Try
 		Return True
 	End Function
@@ -279,7 +279,7 @@ Partial Public Class MainForm
 			' narrowed to Single.
 			cGdiPlus.DrawMultiColorLine(ipw, x1, y1, x2, y2, Penx1, Peny1, PenX2, PenY2, PenA1, PenR1, penG1, Penb1, PenA2, PenR2, penG2, Penb2, CSng(width))
 		Catch ex As Exception
-			If Not ProgramForRelease Then PgmMsgBox(ex)
+			If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
 		End Try
 	End Sub
 
@@ -290,7 +290,7 @@ Partial Public Class MainForm
 			Dim C As Integer = Drawing.Color.FromArgb(a, r, g, b).ToArgb
 			cGdiPlus.DrawLine(ipw, x1, y1, x2, y2, C, CSng(width), False, a, False, 0, False)
 		Catch ex As Exception
-			If Not ProgramForRelease Then PgmMsgBox(ex)
+			If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
 		End Try
 	End Sub
 	<System.Diagnostics.DebuggerStepThrough()> _
@@ -298,14 +298,14 @@ Partial Public Class MainForm
 		Try
 			cGdiPlus.DrawQuadOnModalFormFromVB6(ipw, a, r, g, b, x1, y1, x2, y2, x3, y3, x4, y4, False)
 		Catch ex As Exception
-			If Not ProgramForRelease Then PgmMsgBox(ex)
+			If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
 		End Try
 	End Sub
 	Public Overridable Sub DrawMultiColorQuadOnModalFormFromVB6(ByVal ipw As Integer, ByVal CenA As Integer, ByVal CenR As Integer, ByVal CenG As Integer, ByVal CenB As Integer, ByVal a1 As Integer, ByVal r1 As Integer, ByVal g1 As Integer, ByVal b1 As Integer, ByVal a2 As Integer, ByVal r2 As Integer, ByVal g2 As Integer, ByVal b2 As Integer, ByVal a3 As Integer, ByVal r3 As Integer, ByVal g3 As Integer, ByVal b3 As Integer, ByVal a4 As Integer, ByVal r4 As Integer, ByVal g4 As Integer, ByVal b4 As Integer, ByVal x1 As Double, ByVal y1 As Double, ByVal x2 As Double, ByVal y2 As Double, ByVal x3 As Double, ByVal y3 As Double, ByVal x4 As Double, ByVal y4 As Double, Optional ByVal isScreenCoordinates As Boolean = False)
 		Try
 			cGdiPlus.DrawMultiColorQuadOnModalFormFromVB6(ipw, CenA, CenR, CenG, CenB, a1, r1, g1, b1, a2, r2, g2, b2, a3, r3, g3, b3, a4, r4, g4, b4, x1, y1, x2, y2, x3, y3, x4, y4, isScreenCoordinates)
 		Catch ex As Exception
-			If Not ProgramForRelease Then PgmMsgBox(ex)
+			If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
 		End Try
 	End Sub
 	<System.Diagnostics.DebuggerStepThrough()> _
@@ -325,7 +325,7 @@ Partial Public Class MainForm
 			Dim WS As SAP2000Form.WINDOWSTATEARRAY = CF.wsVB6
 			cGdiPlus.DrawnSided(ipw, xx, yy, n, ecolor, fcolor, TFactor, True, WS)
 		Catch ex As Exception
-			If Not ProgramForRelease Then PgmMsgBox(ex)
+			If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
 		End Try
 	End Sub
 	Public Overridable Sub DrawingStartFromVB6(ByVal ipw As Integer, ByVal ExtraMargin As Double, ByVal OrthoView As Integer, ByVal grid As Boolean, ByVal MARGINFACTor As Double, ByVal BackGround As Integer, ByVal BackGroundLowerLeft As Integer, ByVal BackGroundLowerRight As Integer, ByVal BackGroundUpperRight As Integer, ByVal XPmin As Double, ByVal XPmax As Double, ByVal YPMin As Double, ByVal YPMax As Double, ByVal BubbleSize As Double, ByVal UseAntiAliasing As Boolean)
@@ -341,7 +341,7 @@ Partial Public Class MainForm
 			CF.ShowingSelects = False
 			cGdiPlus.StartGDIPlusGraphics(ipw, 0, OrthoView, grid, MARGINFACTor, BackGround, BackGroundLowerLeft, BackGroundLowerRight, BackGroundUpperRight, BubbleSize, UseAntiAliasing)
 		Catch ex As Exception
-			If Not ProgramForRelease Then PgmMsgBox(ex)
+			If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
 		End Try
 	End Sub
 	Public Overridable Sub DrawingEndFromVB6(ByVal ipw As Integer, ByVal UpdateWindow As Boolean)
@@ -352,7 +352,7 @@ Partial Public Class MainForm
 			Dim CF As ChildForm = xMdi.GetChildForm(ipw)
 			CF.UpdatingWindow = False
 		Catch ex As Exception
-			If Not ProgramForRelease Then PgmMsgBox(ex)
+			If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
 		End Try
 	End Sub
 	<System.Diagnostics.DebuggerStepThrough()> _
@@ -361,7 +361,7 @@ Partial Public Class MainForm
 			' On failure the ByRef outputs are not reset here.
 			cGdiPlus.GetDrawDLLStructure(ipw, xMin, xMax, yMin, yMax, WXMin, WXMax, WYMin, WYMax, PixelsPerUnit)
 		Catch ex As Exception
-			If Not ProgramForRelease Then PgmMsgBox(ex)
+			If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
 		End Try
 	End Sub
 
@@ -371,7 +371,7 @@ Partial Public Class MainForm
 			Dim CF As ChildForm = xMdi.GetChildForm(ipw)
 			cGdiPlus.ShowingSelectionStart(ipw)
 		Catch ex As Exception
-			If Not ProgramForRelease Then PgmMsgBox(ex)
+			If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
 		End Try
 	End Sub
 	<System.Diagnostics.DebuggerStepThrough()> _
@@ -382,7 +382,7 @@ Partial Public Class MainForm
 			' width.
 			cGdiPlus.DrawLine(ipw, x1, y1, x2, y2, C, width, False, a, True, 0, False)
 		Catch ex As Exception
-			If Not ProgramForRelease Then PgmMsgBox(ex)
+			If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
 		End Try
 	End Sub
 	<System.Diagnostics.DebuggerStepThrough()> _
@@ -391,7 +391,7 @@ Partial Public Class MainForm
 			Dim CF As ChildForm = xMdi.GetChildForm(ipw)
 			cGdiPlus.ShowingSelectionEnd(ipw)
 		Catch ex As Exception
-			If Not ProgramForRelease Then PgmMsgBox(ex)
+			If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
 		End Try
 	End Sub
 	<System.Diagnostics.DebuggerStepThrough()> _
@@ -403,7 +403,7 @@ Partial Public Class MainForm
 				CF.ShowingSelects = ShowingSelects
 			End If
 		Catch ex As Exception
-			If Not ProgramForRelease Then PgmMsgBox(ex)
+			If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
 		End Try
 	End Sub
 	<System.Diagnostics.DebuggerStepThrough()> _
@@ -415,7 +415,7 @@ Partial Public Class MainForm
 				CF.UpdatingWindow = updatewindow
 			End If
 		Catch ex As Exception
-			If Not ProgramForRelease Then PgmMsgBox(ex)
+			If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
 		End Try
 	End Sub
 	Public Overridable Sub ActivateWindowFromVB6(ByVal ipw As Integer)
@@ -425,7 +425,7 @@ Partial Public Class MainForm
 				CF.Activate()
 			End If
 		Catch ex As Exception
-			If Not ProgramForRelease Then PgmMsgBox(ex)
+			If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
 		End Try
 	End Sub
 	Public Overridable Sub SetPresentWindowFromVB6(ByVal ipw As Integer, ByVal DoNotActivate As Boolean)
@@ -444,7 +444,7 @@ Partial Public Class MainForm
 				End If
 			End If
 		Catch ex As Exception
-			If Not ProgramForRelease Then PgmMsgBox(ex)
+			If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
 		End Try
 	End Sub
 	<System.Diagnostics.DebuggerStepThrough()> _
@@ -471,7 +471,7 @@ Partial Public Class MainForm
 				End If
 			End If
 		Catch ex As Exception
-			If Not ProgramForRelease Then PgmMsgBox(ex)
+			If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
 		End Try
 	End Sub
 

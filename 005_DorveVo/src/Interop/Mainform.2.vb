@@ -138,7 +138,7 @@ Namespace Interop
             Catch ex As Exception
                 ' Every failure is swallowed. The message box appears only when ProgramForRelease
                 ' is False, and the host receives no error either way.
-                If (Not ProgramForRelease) Then
+                If (Not xApplication.ProgramForRelease) Then
                     PgmMsgBox(ex)
                 End If
             End Try
@@ -243,7 +243,7 @@ Namespace Interop
                 End If
 
             Catch ex As Exception
-                If (Not ProgramForRelease) Then
+                If (Not xApplication.ProgramForRelease) Then
                     PgmMsgBox(ex)
                 End If
             End Try
@@ -259,7 +259,7 @@ Namespace Interop
                 DXD.FillTinyDraw(ipw, db.wsVB6, NN, xc, yc, zc, NE, IC, JC, LC, KC, FColor, IJEdge, IKEdge, JLEdge, KLEdge)
                 DXD.TinyDraw3D(ipw, NN, NE, refineorder, contours, edgeColor, TFactor, SuitableThickness, False, 0, 0, True, db.dx.UseNPatchTesselation)
             Catch ex As Exception
-                If (Not ProgramForRelease) Then
+                If (Not xApplication.ProgramForRelease) Then
                     PgmMsgBox(ex)
                 End If
             End Try
@@ -295,7 +295,7 @@ Namespace Interop
                     D3D.DrawNSidedForTriangles(ipw, NumPnts, x, y, z, FillColor, Trans)
                 End If
             Catch ex As Exception
-                If (Not ProgramForRelease) Then
+                If (Not xApplication.ProgramForRelease) Then
                     PgmMsgBox(ex)
                 End If
             End Try
@@ -329,7 +329,7 @@ Namespace Interop
                     End If
                 End If
             Catch ex As Exception
-                If (Not ProgramForRelease) Then
+                If (Not xApplication.ProgramForRelease) Then
                     PgmMsgBox(ex)
                 End If
             End Try
@@ -367,7 +367,7 @@ Namespace Interop
                 End If
 
             Catch ex As Exception
-                If (Not ProgramForRelease) Then
+                If (Not xApplication.ProgramForRelease) Then
                     PgmMsgBox(ex)
                 End If
             End Try
@@ -391,7 +391,7 @@ Namespace Interop
                     xFonts.DXDrawPersStickSymbol(ipw, SymbolNumber, x, y, z, FontDC, CHeight, Angle, clr, False, False, db.wsVB6, IsProjected)
                 End If
             Catch ex As Exception
-                If (Not ProgramForRelease) Then
+                If (Not xApplication.ProgramForRelease) Then
                     PgmMsgBox(ex)
                 End If
             End Try
@@ -415,7 +415,7 @@ Namespace Interop
                     xFonts.DXDrawPersStickFontOrtho(ipw, msg, x, y, z, FontDC, CHeight, Angle, Align, clr, db.wsVB6, True)
                 End If
             Catch ex As Exception
-                If (Not ProgramForRelease) Then
+                If (Not xApplication.ProgramForRelease) Then
                     PgmMsgBox(ex)
                 End If
             End Try
@@ -439,7 +439,7 @@ Namespace Interop
                     xFonts.DrawFromArrow(ipw, force, x, y, z, color, info, symbol, printvalue, TextColor, db.wsVB6)
                 End If
             Catch ex As Exception
-                If (Not ProgramForRelease) Then
+                If (Not xApplication.ProgramForRelease) Then
                     PgmMsgBox(ex)
                 End If
             End Try
@@ -460,7 +460,7 @@ Namespace Interop
                     xFonts.DrawToArrow(ipw, force, x, y, z, color, info, symbol, printvalue, TextColor, db.wsVB6)
                 End If
             Catch ex As Exception
-                If (Not ProgramForRelease) Then
+                If (Not xApplication.ProgramForRelease) Then
                     PgmMsgBox(ex)
                 End If
             End Try
@@ -486,7 +486,7 @@ Namespace Interop
 
                 End If
             Catch ex As Exception
-                If (Not ProgramForRelease) Then
+                If (Not xApplication.ProgramForRelease) Then
                     PgmMsgBox(ex)
                 End If
             End Try
@@ -506,7 +506,7 @@ Namespace Interop
                 UpdateObjects(D3D, ipw, False)
                 D3D.FinalizeObjectModel(ipw)
             Catch ex As Exception
-                If (Not ProgramForRelease) Then
+                If (Not xApplication.ProgramForRelease) Then
                     PgmMsgBox(ex)
                 End If
             End Try
@@ -522,7 +522,7 @@ Namespace Interop
                 D3D.FinalizeObjectModel(ipw)
 
             Catch ex As Exception
-                If (Not ProgramForRelease) Then
+                If (Not xApplication.ProgramForRelease) Then
                     PgmMsgBox(ex)
                 End If
             End Try
@@ -553,7 +553,7 @@ Namespace Interop
                     End If
                 End If
             Catch ex As Exception
-                If (Not ProgramForRelease) Then
+                If (Not xApplication.ProgramForRelease) Then
                     PgmMsgBox(ex)
                 End If
             End Try
@@ -576,7 +576,7 @@ Namespace Interop
                     End If
                 End If
             Catch ex As Exception
-                If (Not ProgramForRelease) Then
+                If (Not xApplication.ProgramForRelease) Then
                     PgmMsgBox(ex)
                 End If
                 Return False
@@ -597,7 +597,7 @@ Namespace Interop
                     db.dx.DXStoreDisplayLimits()
                 End If
             Catch ex As Exception
-                If (Not ProgramForRelease) Then
+                If (Not xApplication.ProgramForRelease) Then
                     PgmMsgBox(ex)
                 End If
             End Try
@@ -638,7 +638,7 @@ Namespace Interop
                     db.dx.PrepareSortedList(False, True)
                 End If
             Catch ex As Exception
-                If (Not ProgramForRelease) Then
+                If (Not xApplication.ProgramForRelease) Then
                     PgmMsgBox(ex)
                 End If
             End Try
