@@ -165,11 +165,17 @@ Partial Public Class MainForm
     End Function
 
     ''' <summary>
-    ''' Recent files (1-based) for the orb menu.
+    ''' Recent files (1-based) for the orb menu: RecentItems(0) is the caption, RecentItems(1 to N)
+    ''' the files, named OrbRecentFile1 to N so a click reports under the Orb tab.
     ''' </summary>
     Public Sub SetPreviousFilesFromVB6(ByVal NumberPreviousFiles As Integer, ByRef PreviousFiles() As String)
         xMdi.m_NumberPreviousFiles = NumberPreviousFiles
         xMdi.m_PreviousFile = PreviousFiles
+        Ribbon1.OrbDropDown.RecentItems.Clear()
+        Ribbon1.OrbDropDown.RecentItems.Add(New RibbonSeparator With {.Text = xForm.GetTranslation("Recent Documents", "Ribbon")})
+        For i As Integer = 1 To NumberPreviousFiles
+            Ribbon1.OrbDropDown.RecentItems.Add(New RibbonOrbMenuItem With {.Name = "OrbRecentFile" & i, .Text = PreviousFiles(i), .ToolTip = PreviousFiles(i)})
+        Next
     End Sub
 
     ''' <summary>

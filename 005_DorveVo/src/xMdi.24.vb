@@ -27,6 +27,7 @@ Partial Public Class xMdi
     ''' placed by the caller (Interop.MainForm.AddOneChildFormFromVB6).
     ''' </summary>
     Public Shared Function AddChildForm(ByVal InName As String) As Integer
+        m_ChildForms.RemoveAll(Function(f) f.IsDisposed)
         Dim mdi As MainForm = xApplication.MDIMe
         Dim n As Integer = 1
         While GetChildForm(n) IsNot Nothing

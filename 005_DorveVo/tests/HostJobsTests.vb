@@ -84,6 +84,29 @@ Public Class HostJobsTests
         End Try
     End Sub
 
+    ' The host's recent files show in the orb menu (a missing one disabled); a pick reaches the host under the Orb tab.
+    <Fact>
+    Public Sub OrbMenuListsTheHostsRecentFiles()
+        Start("ZenleLixBridge")
+        Dim was As IO.TextWriter = Console.Out
+        Dim out As New IO.StringWriter()
+        Try
+            Dim r As ZENLELIXRibbon.Ribbon = CType(Ctl("Ribbon1"), ZENLELIXRibbon.Ribbon)
+            Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+            GetType(Control).GetMethod("OnMouseClick", flags).Invoke(r, New Object() {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+            Assert.Equal(ModelFile, r.OrbDropDown.RecentItems(1).Text)
+            Assert.True(r.OrbDropDown.RecentItems(1).Enabled)
+            Assert.False(r.OrbDropDown.RecentItems(2).Enabled)
+            Dim menu As ContextMenuStrip = CType(GetType(ZENLELIXRibbon.Ribbon).GetField("m_OpenMenu", flags).GetValue(r), ContextMenuStrip)
+            Console.SetOut(out)
+            menu.Items.OfType(Of ToolStripMenuItem)().First(Function(m) CType(m.Tag, ZENLELIXRibbon.RibbonItem).Name = "OrbRecentFile1").PerformClick()
+            Assert.Contains("RibbonButtonClicked Orb  OrbRecentFile1", out.ToString())
+        Finally
+            Console.SetOut(was)
+            Finish()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub MenuItemsReachTheHostOnceByName()
         Dim p As DorveVo.Interop.MainForm = Start("SAP2000")

@@ -43,6 +43,9 @@ Public Module Host
         Proxy.SetResourcePathFromVB6(AppDomain.CurrentDomain.BaseDirectory)
         Proxy.SetProgramForReleaseFromVB6(True)
         Proxy.SetMdiFormSizeAndLocationFromVB6(700, 1000, 0, 0)
+        ' Recent files, 1-based: the model opened now, and an earlier one no longer on disk.
+        Dim previousFiles() As String = {"", modelFile, IO.Path.Combine(IO.Path.GetDirectoryName(modelFile), "earlier-model.txt")}
+        Proxy.SetPreviousFilesFromVB6(2, previousFiles)
         Return Proxy
     End Function
 
