@@ -64,6 +64,7 @@ Public Module Host
             Proxy.DXDrawOneLine(n, a.gx, a.gy, a.gz, b.gx, b.gy, b.gz, &HFFFF, 1)
         Next
         Proxy.DXFinalizeObjectModel(n)
+        Proxy.DXUpdateWindowFromVB6(n, True, 0, 0.1, 0, 0)
         ' Status bar for a model view with a model open.
         Proxy.SetStatusBarContolsFromVB6(0, False, False, False, 50, False, True)
         Return n
