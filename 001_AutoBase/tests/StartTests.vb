@@ -23,6 +23,8 @@ Public Class StartTests
                    Assert.True(f.DataGridBase.Rows.Count > 0)
                    Assert.True(f.DataGridBolt.Rows.Count > 0)
                    Assert.True(f.DataGridFp.Rows.Count > 0)
+                   ' Every plate-level point is a corner of the plate mesh, so each has a bearing area.
+                   Assert.DoesNotContain(f.DataGridFp.Rows.Cast(Of DataGridViewRow), Function(r) Double.IsNaN(CDbl(r.Cells(4).Value)) OrElse CDbl(r.Cells(3).Value) <= 0)
                    Assert.Equal(1, f.ListBox1.Items.Count)
                    Assert.Equal(0, f.ListBox1.SelectedIndex)
                    Assert.Equal(f.Connection.SAPModelling.BaseStress.SupportedPointNumber, f.Z1.GraphPane.CurveList.Count)

@@ -76,7 +76,7 @@ Public Class cAnalysisResults
     Public Function LinkDeformation(Name As String, ItemTypeElm As eItemTypeElm, ByRef NumberResults As Integer, ByRef Obj() As String, ByRef Elm() As String, ByRef LoadCase() As String, ByRef StepType() As String, ByRef StepNum() As Double, ByRef U1() As Double, ByRef U2() As Double, ByRef U3() As Double, ByRef R1() As Double, ByRef R2() As Double, ByRef R3() As Double) As Integer
         If M.FindLink(Name) Is Nothing Then Return 1
         Dim r = Rows("")
-        Dim b = New Body(M)
+        Dim b = If(M.Solved, New Body(M))
         NumberResults = r.Count
         Fill(Obj, r.Count, Function(i) Name)
         Fill(Elm, r.Count, Function(i) Name)
@@ -93,7 +93,7 @@ Public Class cAnalysisResults
         Dim l = M.FindLink(Name)
         If l Is Nothing Then Return 1
         Dim r = Rows("")
-        Dim b = New Body(M)
+        Dim b = If(M.Solved, New Body(M))
         NumberResults = 2 * r.Count
         Fill(Obj, 2 * r.Count, Function(i) Name)
         Fill(Elm, 2 * r.Count, Function(i) Name)
@@ -110,7 +110,7 @@ Public Class cAnalysisResults
     Public Function JointReact(Name As String, ItemTypeElm As eItemTypeElm, ByRef NumberResults As Integer, ByRef Obj() As String, ByRef Elm() As String, ByRef LoadCase() As String, ByRef StepType() As String, ByRef StepNum() As Double, ByRef F1() As Double, ByRef F2() As Double, ByRef F3() As Double, ByRef M1() As Double, ByRef M2() As Double, ByRef M3() As Double) As Integer
         If M.FindPoint(Name) Is Nothing Then Return 1
         Dim r = Rows("")
-        Dim b = New Body(M)
+        Dim b = If(M.Solved, New Body(M))
         NumberResults = r.Count
         Fill(Obj, r.Count, Function(i) Name)
         Fill(Elm, r.Count, Function(i) Name)
@@ -131,7 +131,7 @@ Public Class cAnalysisResults
         Dim a = M.FindArea(Name)
         If a Is Nothing OrElse a.Points.Length <> 4 Then Return 1
         Dim r = Rows("")
-        Dim b = New Body(M)
+        Dim b = If(M.Solved, New Body(M))
         Dim p = a.Points.Select(Function(x) M.FindPoint(x)).ToArray()
         Dim dist = Function(i As Integer, j As Integer) Math.Sqrt((p(j).X - p(i).X) ^ 2 + (p(j).Y - p(i).Y) ^ 2 + (p(j).Z - p(i).Z) ^ 2)
         Dim L1 = dist(0, 1), L2 = dist(1, 2)
@@ -141,7 +141,7 @@ Public Class cAnalysisResults
         For i = 0 To n - 1
             Dim c = r(i \ 4).Item1, k = r(i \ 4).Item2
             Dim pn = p(i Mod 4).Name
-            Dim meet = M.Areas.Where(Function(x) x.Points.Contains(pn)).Count()
+            Dim meet = M.AreasAt(pn).Count
             Dim R0 = NodeForce(b, p(i Mod 4), c, k) / meet
             If t > 0 AndAlso L1 > 0 AndAlso L2 > 0 Then
                 s11(i) = 6 * R0 * L1 / (L2 * t * t) * M.L() ^ 2 / M.F()
@@ -185,8 +185,9 @@ Public Class cAnalysisResults
     ' N, upward on the point, from its area springs
     Private Function SpringReaction(b As Body, Name As String, d() As Double) As Double
         Dim s = 0.0
-        For i = 0 To b.Springs - 1
-            If b.SP(i) = Name Then s += b.SupportForce(i, d)
+        If Not b.At.ContainsKey(Name) Then Return 0
+        For Each i In b.At(Name).Where(Function(x) x < b.Springs)
+            s += b.SupportForce(i, d)
         Next
         Return s
     End Function
@@ -195,11 +196,13 @@ Public Class cAnalysisResults
     ' lies inside an area takes the mean of that area's corners.
     Private Function NodeForce(b As Body, p As ModelPoint, c As ModelCase, k As Integer, Optional inner As Boolean = True) As Double
         Dim s = b.Load(p, c, c.Factors(k), 2)
-        For i = 0 To b.SP.Count - 1
-            If b.SP(i) = p.Name Then s += b.SupportForce(i, c.D(k))
-        Next
+        If b.At.ContainsKey(p.Name) Then
+            For Each i In b.At(p.Name)
+                s += b.SupportForce(i, c.D(k))
+            Next
+        End If
         If s = 0 AndAlso inner Then
-            Dim a = M.Areas.Find(Function(x) Not x.Points.Contains(p.Name) AndAlso b.Lies(p, x))
+            Dim a = b.Host(p)
             If a IsNot Nothing Then s = a.Points.Average(Function(n) NodeForce(b, M.FindPoint(n), c, k, False))
         End If
         Return s

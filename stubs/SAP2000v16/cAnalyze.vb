@@ -23,6 +23,7 @@ Public Class cAnalyze
 
     Public Function RunAnalysis() As Integer
         Dim b = New Body(M)
+        M.Solved = b
         For Each c In M.Cases
             c.Times.Clear() : c.Factors.Clear() : c.D.Clear() : c.Periods.Clear()
             c.Status = 4
@@ -69,6 +70,11 @@ Friend Class Body
     ' supports: point, stiffness k, factor c (w of the point times c is the spring's lengthening),
     ' kind 0 both ways, 1 only while c·w <= 0, 2 only while c·w >= 0
     Friend ReadOnly SP As New List(Of String), SK As New List(Of Double), SC As New List(Of Double), SKind As New List(Of Integer)
+    ' the supports of each point, by their place in SP
+    Friend ReadOnly At As New Dictionary(Of String, List(Of Integer))
+    ' the area each point lies inside of without being its corner (Nothing for none), as found
+    Private ReadOnly Inside As New Dictionary(Of String, ModelArea)
+    Private Boxes As List(Of Tuple(Of ModelArea, Double()))
 
     Friend Sub New(model As cSapModel)
         M = model
@@ -77,7 +83,7 @@ Friend Class Body
         Next
         For Each l In M.Links
             For Each n In {l.PointI, l.PointJ}
-                If M.Areas.Any(Function(a) Lies(M.FindPoint(n), a)) Then OnBody.Add(n)
+                If Not OnBody.Contains(n) AndAlso Host(M.FindPoint(n)) IsNot Nothing Then OnBody.Add(n)
             Next
         Next
         If OnBody.Count > 0 Then
@@ -102,7 +108,33 @@ Friend Class Body
             SC.Add(If(onI, -ez, ez))
             SKind.Add(If(M.LinkProps(l.Prop)(1).ToUpperInvariant() = "HOOK", 2, 0))
         Next
+        For s = 0 To SP.Count - 1
+            If Not At.ContainsKey(SP(s)) Then At(SP(s)) = New List(Of Integer)
+            At(SP(s)).Add(s)
+        Next
     End Sub
+
+    ' The first area that p lies on without being one of its corners, or Nothing; areas whose
+    ' corners' box (widened by 0.000001 mm) leaves p out are passed over.
+    Friend Function Host(p As ModelPoint) As ModelArea
+        If Boxes Is Nothing Then
+            Boxes = M.Areas.Select(Function(a)
+                                       Dim c = a.Points.Select(Function(n) M.FindPoint(n)).ToArray()
+                                       Return Tuple.Create(a, {c.Min(Function(q) q.X) - 0.000001, c.Max(Function(q) q.X) + 0.000001, c.Min(Function(q) q.Y) - 0.000001,
+                                                               c.Max(Function(q) q.Y) + 0.000001, c.Min(Function(q) q.Z) - 0.000001, c.Max(Function(q) q.Z) + 0.000001})
+                                   End Function).ToList()
+        End If
+        If Not Inside.ContainsKey(p.Name) Then
+            Dim found As ModelArea = Nothing
+            For Each x In Boxes
+                Dim bx = x.Item2
+                If p.X < bx(0) OrElse p.X > bx(1) OrElse p.Y < bx(2) OrElse p.Y > bx(3) OrElse p.Z < bx(4) OrElse p.Z > bx(5) Then Continue For
+                If Not x.Item1.Points.Contains(p.Name) AndAlso Lies(p, x.Item1) Then found = x.Item1 : Exit For
+            Next
+            Inside(p.Name) = found
+        End If
+        Return Inside(p.Name)
+    End Function
 
     ' True when point p lies on the face of the four-cornered area a.
     Friend Function Lies(p As ModelPoint, a As ModelArea) As Boolean

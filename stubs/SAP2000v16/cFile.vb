@@ -84,6 +84,7 @@ Public Class cFile
                     Case "AREA"
                         M.Areas.Add(New ModelArea With {.Name = f(1), .Prop = f(2), .Points = f.Skip(3).ToArray()})
                         M.NextArea = Math.Max(M.NextArea, Val(f(1)))
+                        M.AreasChanged()
                     Case "SPRING"
                         M.FindArea(f(1)).Spring = d(2)
                         M.FindArea(f(1)).SpringType = CInt(f(3))

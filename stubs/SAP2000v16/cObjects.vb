@@ -171,9 +171,8 @@ Public Class cPointObj
     Public Function GetConnectivity(Name As String, ByRef NumberItems As Integer, ByRef ObjectType() As Integer, ByRef ObjectName() As String, ByRef PointNumber() As Integer) As Integer
         If M.FindPoint(Name) Is Nothing Then Return 1
         Dim t As New List(Of Integer), n As New List(Of String), k As New List(Of Integer)
-        For Each a In M.Areas
-            Dim i = Array.IndexOf(a.Points, Name)
-            If i >= 0 Then t.Add(5) : n.Add(a.Name) : k.Add(i + 1)
+        For Each a In M.AreasAt(Name)
+            t.Add(5) : n.Add(a.Name) : k.Add(Array.IndexOf(a.Points, Name) + 1)
         Next
         For Each l In M.Links
             If l.PointI = Name Then t.Add(7) : n.Add(l.Name) : k.Add(1)
@@ -193,8 +192,8 @@ Public Class cSelect
     End Sub
 
     Public Function All(Optional DeSelect As Boolean = False) As Integer
-        For Each o In M.Points.Cast(Of Object)().Concat(M.Areas).Concat(M.Links)
-            Mark(o, DeSelect)
+        For Each l In New IList() {M.Points, M.Areas, M.Links}
+            If DeSelect Then M.Selected.ExceptWith(l.Cast(Of Object)) Else M.Selected.UnionWith(l.Cast(Of Object))
         Next
         Return 0
     End Function
@@ -266,25 +265,75 @@ Public Class cEditArea
         M = model
     End Sub
 
-    ' The area becomes N1 x N2 equal quads (N1 along side 1-2, N2 along side 1-4), named as new areas.
+    ' Mesh type 1: N1 x N2 equal quads (N1 along side 1-2, N2 along side 1-4); 2: each side in as
+    ' few equal parts as keep them no longer than MaxSize1 (side 1-2) and MaxSize2 (side 1-4);
+    ' 5: cut along both sides by lines through the selected points that lie on the area (an area
+    ' with no such point off its corners stays as it is). The sub-areas are named as new areas.
     Public Function Divide(Name As String, MeshType As Integer, ByRef NumberAreas As Integer, ByRef AreaName() As String, n1 As Integer, n2 As Integer, MaxSize1 As Double, MaxSize2 As Double,
                            PointOnEdgeFromGrid As Boolean, PointOnEdgeFromLine As Boolean, PointOnEdgeFromPoint As Boolean, ExtendCookieCutLines As Boolean,
                            Rotation As Double, MaxSizeGeneral As Double, LocalAxesOnEdge As Boolean, LocalAxesOnFace As Boolean,
                            RestraintsOnEdge As Boolean, RestraintsOnFace As Boolean) As Integer
         Dim a = M.FindArea(Name)
-        If a Is Nothing OrElse a.Points.Length <> 4 OrElse n1 < 1 OrElse n2 < 1 Then Return 1
+        If a Is Nothing OrElse a.Points.Length <> 4 Then Return 1
         Dim c = a.Points.Select(Function(n) M.FindPoint(n)).ToArray()
+        Dim xyz = {c.Select(Function(p) p.X).ToArray(), c.Select(Function(p) p.Y).ToArray(), c.Select(Function(p) p.Z).ToArray()}
         Dim at = Function(u As Double, v As Double, k As Integer)
-                     Dim q = c.Select(Function(p) If(k = 0, p.X, If(k = 1, p.Y, p.Z))).ToArray()
+                     Dim q = xyz(k)
                      Return q(0) + u * (q(1) - q(0)) + v * (q(3) - q(0)) + u * v * (q(0) - q(1) + q(2) - q(3))
                  End Function
-        Dim pt = Function(i As Integer, j As Integer) M.AddPoint(at(i / n1, j / n2, 0), at(i / n1, j / n2, 1), at(i / n1, j / n2, 2))
+        Dim side = Function(j As Integer) {c(j).X - c(0).X, c(j).Y - c(0).Y, c(j).Z - c(0).Z}
+        Dim e1 = side(1), e2 = side(3)
+        Dim dot = Function(p() As Double, q() As Double) p(0) * q(0) + p(1) * q(1) + p(2) * q(2)
+        Dim L1 = Math.Sqrt(dot(e1, e1)), L2 = Math.Sqrt(dot(e2, e2))
+        Dim us As New List(Of Double) From {0, 1}, vs As New List(Of Double) From {0, 1}
+        Select Case MeshType
+            Case 1, 2
+                If MeshType = 2 Then
+                    If MaxSize1 <= 0 OrElse MaxSize2 <= 0 Then Return 1
+                    n1 = CInt(Math.Ceiling(L1 / (MaxSize1 * M.L()) - 0.000000001))
+                    n2 = CInt(Math.Ceiling(L2 / (MaxSize2 * M.L()) - 0.000000001))
+                End If
+                If n1 < 1 OrElse n2 < 1 Then Return 1
+                us.AddRange(Enumerable.Range(1, n1 - 1).Select(Function(i) i / n1))
+                vs.AddRange(Enumerable.Range(1, n2 - 1).Select(Function(j) j / n2))
+            Case 5
+                ' (u, v) from the point's offset along the two sides; the point is on the area
+                ' when the area's own (u, v) place is the point.
+                Dim g11 = dot(e1, e1), g22 = dot(e2, e2), g12 = dot(e1, e2), g = g11 * g22 - g12 ^ 2
+                If g <= 0 Then Return 1
+                For Each p In M.Points
+                    Dim dx = p.X - c(0).X, dy = p.Y - c(0).Y, dz = p.Z - c(0).Z
+                    Dim d1 = dx * e1(0) + dy * e1(1) + dz * e1(2), d2 = dx * e2(0) + dy * e2(1) + dz * e2(2)
+                    Dim u = (d1 * g22 - d2 * g12) / g, v = (d2 * g11 - d1 * g12) / g
+                    If u < -0.000001 OrElse u > 1.000001 OrElse v < -0.000001 OrElse v > 1.000001 OrElse Not M.Selected.Contains(p) Then Continue For
+                    If Math.Abs(at(u, v, 0) - p.X) + Math.Abs(at(u, v, 1) - p.Y) + Math.Abs(at(u, v, 2) - p.Z) > 0.000001 Then Continue For
+                    us.Add(u) : vs.Add(v)
+                Next
+            Case Else
+                Return 1
+        End Select
+        ' cuts closer than the point-merging distance are one
+        Dim cuts = Function(t As List(Of Double), len As Double)
+                       Dim r As New List(Of Double)
+                       For Each x In t.Select(Function(y) Math.Min(1, Math.Max(0, y))).OrderBy(Function(y) y)
+                           If r.Count = 0 OrElse (x - r.Last()) * len > 0.000001 Then r.Add(x)
+                       Next
+                       r(r.Count - 1) = 1
+                       Return r
+                   End Function
+        us = cuts(us, L1) : vs = cuts(vs, L2)
+        If us.Count = 2 AndAlso vs.Count = 2 Then
+            NumberAreas = 1
+            AreaName = {a.Name}
+            Return 0
+        End If
+        Dim pt = Function(i As Integer, j As Integer) M.AddPoint(at(us(i), vs(j), 0), at(us(i), vs(j), 1), at(us(i), vs(j), 2))
         Dim names As New List(Of String)
-        Dim place = M.Areas.IndexOf(a)
         M.Areas.Remove(a)
+        M.AreasChanged()
         M.Selected.Remove(a)
-        For j = 0 To n2 - 1
-            For i = 0 To n1 - 1
+        For j = 0 To vs.Count - 2
+            For i = 0 To us.Count - 2
                 Dim b = M.AddArea(a.Prop, {pt(i, j), pt(i + 1, j), pt(i + 1, j + 1), pt(i, j + 1)})
                 b.Spring = a.Spring : b.SpringType = a.SpringType : b.Modifiers = a.Modifiers
                 names.Add(b.Name)

@@ -4,8 +4,9 @@
 '
 ' The model is kept in memory in N and mm; each call converts from and to the present units.
 ' Points are merged by coordinate. Points, areas and links are named "1", "2", … per kind in
-' creation order; Divide replaces an area by N1 x N2 equal sub-areas that keep its property,
-' spring and modifiers (mesh type and size limits are not looked at).
+' creation order; Divide replaces an area by quad sub-areas that keep its property, spring and
+' modifiers: mesh type 1 N1 x N2 equal parts, 2 equal parts no longer than the maximum sizes
+' along sides 1-2 and 1-4, 5 cut along both sides through the selected points lying on it.
 '
 ' Analysis rule (RunAnalysis), the same for every case:
 '   All points that belong to an area, or lie on one, move together as one rigid body that only
@@ -114,6 +115,8 @@ Public Class cSapModel
         LinkProps.Clear() : Patterns.Clear() : Cases.Clear() : Funcs.Clear() : Selected.Clear()
         OutputCases.Clear()
         NextPoint = 0 : NextArea = 0 : NextLink = 0
+        ByName.Clear() : ByPlace.Clear() : Indexed = 0
+        AreasChanged()
     End Sub
 
     ' mm per length unit and N per force unit of the present units
@@ -134,12 +137,61 @@ Public Class cSapModel
     End Function
 
     Friend Function FindPoint(name As String) As ModelPoint
-        Return Points.Find(Function(p) p.Name = name)
+        Index()
+        Dim p As ModelPoint = Nothing
+        Return If(ByName.TryGetValue(name, p), p, Nothing)
+    End Function
+
+    ' The points by name and by place (to 0.00001 mm), brought up to the list when looked at.
+    Private ReadOnly ByName As New Dictionary(Of String, ModelPoint), ByPlace As New Dictionary(Of Tuple(Of Long, Long, Long), ModelPoint)
+    Private Indexed As Integer
+
+    Private Sub Index()
+        For i = Indexed To Points.Count - 1
+            Dim p = Points(i)
+            If Not ByName.ContainsKey(p.Name) Then ByName(p.Name) = p
+            If Not ByPlace.ContainsKey(Place(p.X, p.Y, p.Z)) Then ByPlace(Place(p.X, p.Y, p.Z)) = p
+        Next
+        Indexed = Points.Count
+    End Sub
+
+    Private Shared Function Place(x As Double, y As Double, z As Double) As Tuple(Of Long, Long, Long)
+        Return Tuple.Create(CLng(Math.Round(x * 100000)), CLng(Math.Round(y * 100000)), CLng(Math.Round(z * 100000)))
     End Function
 
     Friend Function FindArea(name As String) As ModelArea
-        Return Areas.Find(Function(a) a.Name = name)
+        IndexAreas()
+        Dim a As ModelArea = Nothing
+        Return If(ByArea.TryGetValue(name, a), a, Nothing)
     End Function
+
+    ' The areas meeting at a point, in creation order.
+    Friend Function AreasAt(point As String) As List(Of ModelArea)
+        IndexAreas()
+        Dim r As List(Of ModelArea) = Nothing
+        Return If(AtPoint.TryGetValue(point, r), r, New List(Of ModelArea))
+    End Function
+
+    ' The areas by name and by point, made again after the areas change (AreasChanged), which
+    ' also lets go of the last analysis' body.
+    Private ByArea As Dictionary(Of String, ModelArea), AtPoint As Dictionary(Of String, List(Of ModelArea))
+    Friend Solved As Body
+
+    Friend Sub AreasChanged()
+        ByArea = Nothing : Solved = Nothing
+    End Sub
+
+    Private Sub IndexAreas()
+        If ByArea IsNot Nothing Then Return
+        ByArea = New Dictionary(Of String, ModelArea) : AtPoint = New Dictionary(Of String, List(Of ModelArea))
+        For Each a In Areas
+            If Not ByArea.ContainsKey(a.Name) Then ByArea(a.Name) = a
+            For Each n In a.Points.Distinct()
+                If Not AtPoint.ContainsKey(n) Then AtPoint(n) = New List(Of ModelArea)
+                AtPoint(n).Add(a)
+            Next
+        Next
+    End Sub
 
     Friend Function FindLink(name As String) As ModelLink
         Return Links.Find(Function(k) k.Name = name)
@@ -151,9 +203,9 @@ Public Class cSapModel
 
     ' coordinates in mm; an existing point at the same place is reused
     Friend Function AddPoint(x As Double, y As Double, z As Double) As String
-        For Each p In Points
-            If Math.Abs(p.X - x) < 0.000001 AndAlso Math.Abs(p.Y - y) < 0.000001 AndAlso Math.Abs(p.Z - z) < 0.000001 Then Return p.Name
-        Next
+        Index()
+        Dim p As ModelPoint = Nothing
+        If ByPlace.TryGetValue(Place(x, y, z), p) Then Return p.Name
         NextPoint += 1
         Points.Add(New ModelPoint With {.Name = CStr(NextPoint), .X = x, .Y = y, .Z = z})
         Return CStr(NextPoint)
@@ -163,6 +215,7 @@ Public Class cSapModel
         NextArea += 1
         Dim a As New ModelArea With {.Name = CStr(NextArea), .Prop = prop, .Points = pts}
         Areas.Add(a)
+        AreasChanged()
         Return a
     End Function
 
