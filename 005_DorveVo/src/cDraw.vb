@@ -1,4 +1,4 @@
-Option Explicit On
+﻿Option Explicit On
 
 Public Class cDraw
 
@@ -574,7 +574,37 @@ ErrorHandler:
 
 	End Sub
 
+	''' <summary>
+	''' Draws area r of window i as a slab of thickness T: its outline moved T/2 each way along the
+	''' area's local 3 axis (column 3 of its T matrix). Nodes 1 to n are the negative face, n + 1 to
+	''' 2n the positive one; the faces take NColor and Pcolor, the sides Pcolor, the edges Ecolor.
+	''' </summary>
 	Public Shared Sub ExtrudeAreaObject(ByVal i As Integer, ByVal r As Integer, ByVal Pcolor As Integer, ByVal NColor As Integer, ByVal Ecolor As Integer, ByVal T As Double, ByVal Tfactor As Integer, Optional ByVal bFill3DDataOnly As Boolean = False)
+		Dim childFrm As ChildForm = GetChildForm(i)
+		If childFrm Is Nothing Then Exit Sub
+		Dim n As Integer = AreaObjects(r).NumPnts
+		Dim dc(,) As Double = CType(CObj(AreaObjects(r).T), Double(,))
+		Dim X(2 * n), Y(2 * n), Z(2 * n), H, f As Double
+		Dim k, m, s As Integer
+		For s = 0 To 1
+			f = (s - 0.5) * T
+			For k = 1 To n
+				With PointObjects(AreaObjects(r).Point(k))
+					SetProjectedCoor(i, .gx + f * dc(1, 3), .gy + f * dc(2, 3), .gz + f * dc(3, 3), X(s * n + k), Y(s * n + k), Z(s * n + k), H, ws(i))
+				End With
+			Next k
+			Dim fx(n), fy(n), fz(n) As Double
+			Array.Copy(X, s * n + 1, fx, 1, n) : Array.Copy(Y, s * n + 1, fy, 1, n) : Array.Copy(Z, s * n + 1, fz, 1, n)
+			childFrm.DrawObjectModel.DrawNSided(i, n, fx, fy, fz, If(s = 0, NColor, Pcolor), Tfactor, True)
+		Next s
+		For k = 1 To n
+			m = k Mod n + 1
+			Dim q() As Integer = {0, k, m, n + m, n + k}
+			childFrm.DrawObjectModel.DrawNSided(i, 4, q.Select(Function(v) X(v)).ToArray, q.Select(Function(v) Y(v)).ToArray, q.Select(Function(v) Z(v)).ToArray, Pcolor, Tfactor, True)
+			childFrm.DrawObjectModel.DrawLine(i, X(k), Y(k), Z(k), X(m), Y(m), Z(m), Ecolor, 1, 1, 0)
+			childFrm.DrawObjectModel.DrawLine(i, X(n + k), Y(n + k), Z(n + k), X(n + m), Y(n + m), Z(n + m), Ecolor, 1, 1, 0)
+			childFrm.DrawObjectModel.DrawLine(i, X(k), Y(k), Z(k), X(n + k), Y(n + k), Z(n + k), Ecolor, 1, 1, 0)
+		Next k
 	End Sub
 
 	Public Shared Function InActiveGroup(ByVal i As Integer, ByVal r As Integer, ByVal ObjectType As Integer) As Integer

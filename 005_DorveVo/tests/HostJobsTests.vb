@@ -146,17 +146,23 @@ Public Class HostJobsTests
             For Each c As DrawCall In calls.FindAll(Function(d) TypeOf d.Vertices Is CustomVertex.PositionNormalColored())
                 mesh.AddRange(CType(c.Vertices, CustomVertex.PositionNormalColored()))
             Next
-            ' One extruded I section per frame: the columns 0.36 deep along x, the beams 0.45 deep about z = 3.
-            Assert.Equal(5, calls.FindAll(Function(d) TypeOf d.Vertices Is CustomVertex.PositionNormalColored()).Count)
+            ' One extruded I section per frame: the columns 0.36 deep along x, the beams 0.45 deep about z = 3;
+            ' and the slab, its shell section 0.2 thick about z = 3: two faces and four sides.
+            Assert.Equal(6, calls.FindAll(Function(d) TypeOf d.Vertices Is CustomVertex.PositionNormalColored()).Count)
             Assert.Equal(-0.18, mesh.Min(Function(v) v.X), 3)
             Assert.Equal(0, mesh.Min(Function(v) v.Z), 3)
             Assert.Equal(3.225, mesh.Max(Function(v) v.Z), 3)
-            ' The slab's four edges, then each point's six-triangle marker.
+            Dim slab() As CustomVertex.PositionNormalColored = CType(calls(1).Vertices, CustomVertex.PositionNormalColored())
+            Assert.Equal(2.9, slab.Min(Function(v) v.Z), 3)
+            Assert.Equal(3.1, slab.Max(Function(v) v.Z), 3)
+            Assert.Equal(6 * 2, calls(1).PrimitiveCount)
+            ' The slab's four edges, then its extruded edges (both faces and the four sides), then each point's six-triangle marker.
             Dim edges As New List(Of String)
             For Each v As CustomVertex.PositionColored In CType(calls(0).Vertices, CustomVertex.PositionColored())
                 edges.Add(v.X & "," & v.Y & "," & v.Z)
             Next
-            Assert.Equal({"0,0,3", "6,0,3", "6,0,3", "6,5,3", "6,5,3", "0,5,3", "0,5,3", "0,0,3"}, edges.ToArray)
+            Assert.Equal({"0,0,3", "6,0,3", "6,0,3", "6,5,3", "6,5,3", "0,5,3", "0,5,3", "0,0,3"}, edges.Take(8).ToArray)
+            Assert.Equal(8 + 3 * 4 * 2, edges.Count)
             Assert.Equal(6 * 6, calls.Find(Function(d) TypeOf d.Vertices Is CustomVertex.TransformedColored()).PrimitiveCount)
         Finally
             Finish()
@@ -183,15 +189,52 @@ Public Class HostJobsTests
         End Try
     End Sub
 
+    ''' <summary>Lines drawn by the window's device in its last frame, as model points.</summary>
+    Private Shared Function FrameLines(ByVal cf As ChildForm) As List(Of CustomVertex.PositionColored)
+        Dim v As New List(Of CustomVertex.PositionColored)
+        For Each c As DrawCall In cf.dx.m_D3DDev.DrawCalls.FindAll(Function(d) TypeOf d.Vertices Is CustomVertex.PositionColored())
+            v.AddRange(CType(c.Vertices, CustomVertex.PositionColored()))
+        Next
+        Return v
+    End Function
+
+    ' With the model file's deformed shape shown, the status bar's animation button reaches the host
+    ' once a click: the host starts the animation, each timer tick draws the next frame (the frames
+    ' moved by the displacements at a falling scale), hsbSpeed sets the pace and a second click stops it.
     <Fact>
     Public Sub StatusBarButtonsReachTheHostOnce()
         Dim p As DorveVo.Interop.MainForm = Start("SAP2000")
         Dim clicks As Integer = 0
         AddHandler p.CmdAnimationClicked, Sub() clicks += 1
         Try
-            CType(Ctl("cmdAnimation"), Button).PerformClick()
+            Dim n As Integer = Host005.Host.OpenModelWindow()
+            Host005.Host.ShowDeformedShape()
+            Dim button As Button = CType(Ctl("cmdAnimation"), Button)
+            button.PerformClick()
             Application.DoEvents()
             Assert.Equal(1, clicks)
+            Dim cf As ChildForm = xMdi.GetChildForm(n)
+            Dim frames As Integer = cf.ws.NumberOfAnimationFrames
+            Assert.Contains(frames, {5, 9})
+            Assert.True(cf.AnimationTimer.Enabled)
+            Assert.Equal((110 - cf.ws.speed) * If(frames = 9, 1, 2), cf.AnimationTimer.Interval)
+            Dim tick As Reflection.MethodInfo = GetType(ChildForm).GetMethod("AnimationTimer_Tick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            ' Frame 1 at the file's scale 50: point 6 (6, 5, 3) moved by 50 x (0.014, 0, -0.002); frame 2 at 3/4 of it.
+            tick.Invoke(cf, New Object() {Nothing, EventArgs.Empty})
+            Assert.Equal(6.7, FrameLines(cf).Max(Function(v) v.X), 3)
+            Assert.Equal(2.9, FrameLines(cf).Where(Function(v) v.Z > 1).Min(Function(v) v.Z), 3)
+            tick.Invoke(cf, New Object() {Nothing, EventArgs.Empty})
+            Assert.Equal(6 + 0.014 * 38, FrameLines(cf).Max(Function(v) v.X), 3)
+            Dim speed As HScrollBar = CType(Ctl("hsbSpeed"), HScrollBar)
+            speed.Value = 80
+            GetType(ScrollBar).GetMethod("OnScroll", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(speed, New Object() {New ScrollEventArgs(ScrollEventType.EndScroll, 80)})
+            Assert.Equal(30, cf.AnimationTimer.Interval)
+            button.PerformClick()
+            Application.DoEvents()
+            Assert.Equal(2, clicks)
+            Assert.False(cf.AnimationTimer.Enabled)
+            Assert.Equal(0, cf.ws.NumberOfAnimationFrames)
+            Assert.True(button.Visible)
         Finally
             Finish()
         End Try

@@ -8,6 +8,10 @@ Public Module Host
 
     Public Proxy As DorveVo.Interop.MainForm
     Public Model As HostModel
+    ''' <summary>The model window the host opened, and the colour and margin it draws frames with.</summary>
+    Public ModelWindow As Integer
+    Public Const FrameColor As Integer = &HFFFF
+    Public Const MarginFact As Double = 0.1
 
     Private Sub Print(ByVal text As String)
         Console.WriteLine(text)
@@ -21,6 +25,7 @@ Public Module Host
         Model.Load(modelFile)
         Proxy = New DorveVo.Interop.MainForm
         AddHandler Proxy.MainMenuClicked, Sub(name) Print("MainMenuClicked " & name)
+        AddHandler Proxy.MainMenuClicked, AddressOf MenuClicked
         AddHandler Proxy.StatusBarAction, Sub(action, value) Print("StatusBarAction " & action & " " & value)
         AddHandler Proxy.MdiFormClosing, Sub(ByRef cancel As Boolean) Print("MdiFormClosing")
         AddHandler Proxy.MdiFormDisposed, Sub() Print("MdiFormDisposed")
@@ -34,6 +39,7 @@ Public Module Host
         AddHandler Proxy.CboUnitsSelectedIndexChanged, Sub(i) Print("CboUnitsSelectedIndexChanged " & i)
         AddHandler Proxy.CboCsysSelectedIndexChanged, Sub(i) Print("CboCsysSelectedIndexChanged " & i)
         AddHandler Proxy.CmdAnimationClicked, Sub() Print("CmdAnimationClicked")
+        AddHandler Proxy.CmdAnimationClicked, AddressOf AnimationClicked
         AddHandler Proxy.CmdVectorUpClicked, Sub() Print("CmdVectorUpClicked")
         AddHandler Proxy.CmdVectorDownClicked, Sub() Print("CmdVectorDownClicked")
         AddHandler Proxy.CmdRunCancelClicked, Sub() Print("CmdRunCancelClicked")
@@ -55,8 +61,9 @@ Public Module Host
     Public Function OpenModelWindow() As Integer
         Dim n As Integer
         Proxy.AddOneChildFormFromVB6("Model", n)
+        ModelWindow = n
         Dim ppu As Single
-        Proxy.DXInitializeObjectModel(n, False, 0, 0.1, "Arial", False, False, False, 0, 0, ppu)
+        Proxy.DXInitializeObjectModel(n, False, 0, MarginFact, "Arial", False, False, False, 0, 0, ppu)
         For i As Integer = 1 To Model.NumberLineObjects
             Dim l As SAP2000Form.S_LINEOBJECTS = Model.GetLineObject(i)
             Dim a As SAP2000Form.S_POINTOBJECTS = Model.GetPointObject(l.point(1))
@@ -64,11 +71,53 @@ Public Module Host
             Proxy.DXDrawOneLine(n, a.gx, a.gy, a.gz, b.gx, b.gy, b.gz, &HFFFF, 1)
         Next
         Proxy.DXFinalizeObjectModel(n)
-        Proxy.DXUpdateWindowFromVB6(n, True, 0, 0.1, 0, 0)
+        Proxy.DXUpdateWindowFromVB6(n, True, 0, MarginFact, 0, 0)
         ' Status bar for a model view with a model open.
         Proxy.SetStatusBarContolsFromVB6(0, False, False, False, 50, False, True)
         Return n
     End Function
+
+    ''' <summary>
+    ''' Display > Show Deformed Shape: the model window plots the model file's displacements (plot
+    ''' type 1) at their scale, and the status bar offers the animation. Without displacements the
+    ''' host has no deformed shape to show.
+    ''' </summary>
+    Private Sub MenuClicked(ByVal name As String)
+        If name = "miShowDeformedShape" Then ShowDeformedShape()
+    End Sub
+    Public Sub ShowDeformedShape()
+        If ModelWindow = 0 Then Return
+        Dim ok As Boolean
+        Model.GetVectors(ModelWindow, ok)
+        If Not ok Then Return
+        Dim w As SAP2000Form.WINDOWSTATEARRAY = Model.GetOneWs(ModelWindow)
+        w.PlotType = 1
+        w.DeformedShape.ScaleFactor = Model.ScaleFactor
+        Model.SetOneWs(ModelWindow, w)
+        Model.PlotDeformed = 1 : Model.PlotUnDeformed = 0
+        Dim ppu As Single
+        Proxy.DXInitializeObjectModel(ModelWindow, True, 0, MarginFact, "Arial", False, False, False, 0, 0, ppu)
+        Model.FrameDispTrans(ModelWindow, Model.ScaleFactor)
+        Model.UpdateAniObjects(ModelWindow)
+        Proxy.DXFinalizeObjectModel(ModelWindow)
+        Proxy.SetStatusBarContolsFromVB6(0, False, True, False, w.speed, False, True)
+    End Sub
+
+    ''' <summary>
+    ''' The status bar's animation button: stops the model window's animation when it runs, else
+    ''' starts it for the plot shown.
+    ''' </summary>
+    Private Sub AnimationClicked()
+        If ModelWindow = 0 Then Return
+        Dim w As SAP2000Form.WINDOWSTATEARRAY = Model.GetOneWs(ModelWindow)
+        If w.Animate <> 0 Then
+            Proxy.StopAnimation(ModelWindow)
+            Proxy.SetStatusBarContolsFromVB6(0, False, True, False, Model.GetOneWs(ModelWindow).speed, False, True)
+        Else
+            Model.SetAnimateVariable(ModelWindow, True)
+            Proxy.StartAnimation(ModelWindow, w.PlotType, MarginFact)
+        End If
+    End Sub
 
     <STAThread>
     Public Sub Main(ByVal args() As String)

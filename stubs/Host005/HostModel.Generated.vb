@@ -1206,9 +1206,6 @@ Partial Public Class HostModel
             SetV("NumberFOffsets", value)
         End Set
     End Property
-    Public Sub SetAnimateVariable(ByVal ipw As Integer, ByRef value As Boolean) Implements IComCallBack.SetAnimateVariable
-        SetV(K("animatevariable", ipw), value)
-    End Sub
     Public Sub SetPlotVariables(ByVal ipw As Integer, ByVal ws As WINDOWSTATEARRAY) Implements IComCallBack.SetPlotVariables
         SetV(K("plotvariables", ipw), ws)
     End Sub

@@ -10,6 +10,11 @@ Partial Public Class HostModel
 
     Private ReadOnly m_Store As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
     Public ReadOnly Sections As New List(Of SECTIONARRAY)
+    Public ReadOnly ShellSections As New List(Of SHELLSECTIONARRAY)
+    ''' <summary>Point displacements of the case shown deformed (D lines), 1-based; none without D lines.</summary>
+    Public Displacements() As S_VECT
+    ''' <summary>Displaced point coordinates at the scale of the last FrameDispTrans, 1-based.</summary>
+    Private m_FramePoints() As S_VECT
     Public ModelLoaded As Boolean
 
     Private Shared Function K(ByVal name As String, ByVal ParamArray index() As Object) As String
@@ -32,8 +37,9 @@ Partial Public Class HostModel
 
 #Region " Model file "
     ''' <summary>
-    ''' Reads the model file: P name x y z, F name p1 p2 section, A name p1 p2 p3 [p4],
-    ''' S name [shape depth width flange web], V item ... (window items shown).
+    ''' Reads the model file: P name x y z, F name p1 p2 section, A name p1 p2 p3 [p4] [shell section],
+    ''' S name [shape depth width flange web], H name thickness, V item ... (window items shown),
+    ''' D point ux uy uz and D scale factor (the deformed shape).
     ''' Frames get their local axes (T) and length (XL), areas their local axes (T).
     ''' </summary>
     Public Sub Load(ByVal fileName As String)
@@ -43,6 +49,7 @@ Partial Public Class HostModel
         Dim pointIndex As New Dictionary(Of String, Integer)
         Dim inv As Globalization.CultureInfo = Globalization.CultureInfo.InvariantCulture
         Dim showItems As New List(Of String)
+        Dim disps As New List(Of KeyValuePair(Of String, S_VECT))
         For Each raw As String In IO.File.ReadAllLines(fileName)
             Dim t() As String = raw.Split(New Char() {" "c, ControlChars.Tab}, StringSplitOptions.RemoveEmptyEntries)
             If t.Length = 0 OrElse t(0).StartsWith("#") Then Continue For
@@ -57,8 +64,16 @@ Partial Public Class HostModel
                         sec.T2B = sec.T2 : sec.tfb = sec.TF
                     End If
                     Sections.Add(sec)
+                Case "H"
+                    ShellSections.Add(New SHELLSECTIONARRAY With {.Name = t(1), .Thickness = Double.Parse(t(2), inv)})
                 Case "V"
                     showItems.AddRange(t.Skip(1))
+                Case "D"
+                    If t(1).ToLowerInvariant() = "scale" Then
+                        ScaleFactor = CInt(Double.Parse(t(2), inv))
+                    Else
+                        disps.Add(New KeyValuePair(Of String, S_VECT)(t(1), New S_VECT With {.x = Double.Parse(t(2), inv), .y = Double.Parse(t(3), inv), .z = Double.Parse(t(4), inv)}))
+                    End If
                 Case "P"
                     Dim p As New S_POINTOBJECTS
                     p.Name = t(1)
@@ -92,7 +107,8 @@ Partial Public Class HostModel
                 Case "A"
                     Dim a As New S_AREAOBJECTS
                     a.name = t(1)
-                    a.numpnts = t.Length - 2
+                    a.prop = ShellSections.FindIndex(Function(x) x.Name = t(t.Length - 1)) + 1
+                    a.numpnts = t.Length - If(a.prop > 0, 3, 2)
                     ReDim a.point(a.numpnts)
                     For i As Integer = 1 To a.numpnts
                         a.point(i) = pointIndex(t(i + 1))
@@ -108,6 +124,17 @@ Partial Public Class HostModel
             End Select
         Next
         NumberSecttions = Sections.Count
+        NumberShellSections = ShellSections.Count
+        For i As Integer = 1 To ShellSections.Count
+            SetShellSection(i, ShellSections(i - 1))
+        Next
+        If disps.Count > 0 Then
+            ReDim Displacements(points.Count)
+            For Each d As KeyValuePair(Of String, S_VECT) In disps
+                Displacements(pointIndex(d.Key)) = d.Value
+            Next
+        End If
+        SetVect(Displacements)
         NumberPointObjects = points.Count
         For i As Integer = 1 To points.Count
             SetPointObject(i, points(i - 1))
@@ -291,8 +318,19 @@ Partial Public Class HostModel
     Public Sub CheckMemoryClear(ByVal Arrayname As String, ByRef size As Integer, ByRef MaxNum As Integer, Optional ByVal v_bShareMem As Boolean = False, Optional ByVal v_pSrc As Integer = 0) Implements IComCallBack.CheckMemoryClear
         size = 0 : MaxNum = 0
     End Sub
+    ''' <summary>
+    ''' The displacement vectors of the case shown deformed: there are some only when the model file
+    ''' gives D lines.
+    ''' </summary>
     Public Sub GetVectors(ByVal ipw As Integer, ByRef lRet As Boolean) Implements IComCallBack.GetVectors
-        lRet = False
+        SetVect(Displacements)
+        lRet = Displacements IsNot Nothing
+    End Sub
+    ''' <summary>Records whether window ipw animates in its state (Animate 1 or 0).</summary>
+    Public Sub SetAnimateVariable(ByVal ipw As Integer, ByRef value As Boolean) Implements IComCallBack.SetAnimateVariable
+        Dim w As WINDOWSTATEARRAY = GetOneWs(ipw)
+        w.Animate = If(value, 1, 0)
+        SetOneWs(ipw, w)
     End Sub
     Public Sub AssembleSpring(ByVal ipw As Integer) Implements IComCallBack.AssembleSpring
         Log("AssembleSpring " & ipw)
@@ -300,11 +338,31 @@ Partial Public Class HostModel
     Public Sub UpdatePaintOrder(ByVal ipw As Integer) Implements IComCallBack.UpdatePaintOrder
         Log("UpdatePaintOrder " & ipw)
     End Sub
+    ''' <summary>
+    ''' Moves every point by its displacement times ScaleFactor, for the next UpdateAniObjects.
+    ''' </summary>
     Public Sub FrameDispTrans(ByVal ipw As Integer, ByVal ScaleFactor As Double) Implements IComCallBack.FrameDispTrans
         Log("FrameDispTrans " & ipw & " " & ScaleFactor)
+        ReDim m_FramePoints(NumberPointObjects)
+        For r As Integer = 1 To NumberPointObjects
+            Dim p As S_POINTOBJECTS = GetPointObject(r)
+            Dim d As S_VECT = If(Displacements Is Nothing, Nothing, Displacements(r))
+            m_FramePoints(r) = New S_VECT With {.x = p.gx + d.x * ScaleFactor, .y = p.gy + d.y * ScaleFactor, .z = p.gz + d.z * ScaleFactor}
+        Next
     End Sub
+    ''' <summary>
+    ''' Draws the frames of window ipw at the points FrameDispTrans moved, one model a frame, into
+    ''' the window's DirectX object model.
+    ''' </summary>
     Public Sub UpdateAniObjects(ByVal ipw As Integer) Implements IComCallBack.UpdateAniObjects
         Log("UpdateAniObjects " & ipw)
+        If m_FramePoints Is Nothing Then Return
+        For i As Integer = 1 To NumberLineObjects
+            Dim l As S_LINEOBJECTS = GetLineObject(i)
+            Dim a As S_VECT = m_FramePoints(l.point(1)), b As S_VECT = m_FramePoints(l.point(2))
+            Host.Proxy.DXSetOneGraphicsModel(ipw, "Line", i)
+            Host.Proxy.DXDrawOneLine(ipw, a.x, a.y, a.z, b.x, b.y, b.z, Host.FrameColor, 1)
+        Next
     End Sub
     Public Sub CleanHouse(ByVal reason As Integer) Implements IComCallBack.CleanHouse
         Log("CleanHouse " & reason)
