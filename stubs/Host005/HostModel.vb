@@ -438,8 +438,9 @@ Partial Public Class HostModel
         Next
     End Sub
     ''' <summary>
-    ''' The host's state flags: initialised, idle (not active), a model open and unlocked; the
-    ''' bridge-rating licence is not held. Any other flag is False.
+    ''' The host's state flags: initialised, idle (not active), a model open and unlocked, results
+    ''' when the model file gives displacements; the bridge-rating licence is not held. Any other
+    ''' flag is False.
     ''' </summary>
     Public Sub RibbonCallBackBoolean(ByVal CurrentType As String, ByRef Item As Boolean) Implements IComCallBackRibbon.RibbonCallBackBoolean
         Select Case CurrentType
@@ -447,6 +448,7 @@ Partial Public Class HostModel
             Case "GetProgramActive" : Item = False
             Case "GetModelOpen", "GetModelIsUnlocked", "GetAnalysisModelReady" : Item = ModelLoaded
             Case "GetBridgeRatingLicenseAvailable" : Item = False
+            Case "GetSapResultsReady" : Item = Displacements IsNot Nothing
             Case Else : Item = GetV(Of Boolean)(CurrentType)
         End Select
     End Sub
