@@ -68,7 +68,7 @@ Public Module Host
             Dim l As SAP2000Form.S_LINEOBJECTS = Model.GetLineObject(i)
             Dim a As SAP2000Form.S_POINTOBJECTS = Model.GetPointObject(l.point(1))
             Dim b As SAP2000Form.S_POINTOBJECTS = Model.GetPointObject(l.point(2))
-            Proxy.DXDrawOneLine(n, a.gx, a.gy, a.gz, b.gx, b.gy, b.gz, &HFFFF, 1)
+            Proxy.DXDrawOneLine(n, a.gx, a.gy, a.gz, b.gx, b.gy, b.gz, FrameColor, 1)
         Next
         Proxy.DXFinalizeObjectModel(n)
         Proxy.DXUpdateWindowFromVB6(n, True, 0, MarginFact, 0, 0)
@@ -77,14 +77,14 @@ Public Module Host
         Return n
     End Function
 
+    Private Sub MenuClicked(ByVal name As String)
+        If name = "miShowDeformedShape" Then ShowDeformedShape()
+    End Sub
     ''' <summary>
     ''' Display > Show Deformed Shape: the model window plots the model file's displacements (plot
     ''' type 1) at their scale, and the status bar offers the animation. Without displacements the
     ''' host has no deformed shape to show.
     ''' </summary>
-    Private Sub MenuClicked(ByVal name As String)
-        If name = "miShowDeformedShape" Then ShowDeformedShape()
-    End Sub
     Public Sub ShowDeformedShape()
         If ModelWindow = 0 Then Return
         Dim ok As Boolean
