@@ -140,9 +140,6 @@ Partial Public Class MainForm
             tmrToolbarClick.Start()
         End If
 
-        If e.ClickedItem.Name <> m_ItemClickRaised Then RaiseEvent MainMenuClicked(String.Format(e.ClickedItem.Name))
-        m_ItemClickRaised = ""
-
     End Sub
 
     Private Sub mnuDesign_DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles mnuDesign.DropDownItemClicked
@@ -156,9 +153,6 @@ Partial Public Class MainForm
         m_ClickedItemName = e.ClickedItem.Name
         tmrToolbarClick.Enabled = True
         tmrToolbarClick.Start()
-
-        If e.ClickedItem.Name <> m_ItemClickRaised Then RaiseEvent MainMenuClicked(String.Format(e.ClickedItem.Name))
-        m_ItemClickRaised = ""
 
     End Sub
 

@@ -120,8 +120,13 @@ Public Class HostJobsTests
             While names.Count < 2 AndAlso Date.Now < until
                 Application.DoEvents()
             End While
-            Application.DoEvents()
-            Assert.Equal(New String() {"miNewModel", "miRunAnalysis"}, names.OrderBy(Function(n) n).ToArray())
+            ' A Display item is told on the toolbar timer's tick; waiting past it shows it is told once.
+            Menu("mnuDisplay").DropDownItems("miShowUndeformedShape").PerformClick()
+            until = Date.Now.AddSeconds(1)
+            While Date.Now < until
+                Application.DoEvents()
+            End While
+            Assert.Equal(New String() {"miNewModel", "miRunAnalysis", "miShowUndeformedShape"}, names.OrderBy(Function(n) n).ToArray())
         Finally
             Finish()
         End Try
