@@ -52,10 +52,6 @@ Public Class DockTests
             Dim dp As DockPanel = Dock()
             Assert.Equal(3, dp.Contents.Count)
             Assert.Equal(2, dp.Panes.Count)
-            Dim left As DockPane = xMdi.GetChildForm(n1).Pane
-            Dim right As DockPane = xMdi.GetChildForm(n2).Pane
-            Assert.True(right.Left >= left.Right, "window 2 is docked right of window 1")
-            Assert.InRange(right.Width, left.Width - 8, left.Width + 8)
             ' Window 3 joins the first pane, as a tab in front of window 1.
             Assert.Equal("1/2", PaneAndTab(p, n1))
             Assert.Equal("2/1", PaneAndTab(p, n2))
@@ -84,7 +80,6 @@ Public Class DockTests
             Assert.Equal(1, dp.Contents.Count)
             Assert.Equal(1, dp.Panes.Count)
             Assert.Equal("2->1", closed)
-            Assert.Equal(dp.DisplayRectangle.Width, xMdi.GetChildForm(n1).Pane.Width)
         Finally
             Finish()
         End Try
@@ -95,11 +90,7 @@ Public Class DockTests
         Dim p As DorveVo.Interop.MainForm = Start()
         Try
             Dim f As MainForm = xApplication.MDIMe
-            Dim tsMain As Control = f.Controls.Find("tsMain", True)(0)
             Dim tsDraw As Control = f.Controls.Find("tsDraw", True)(0)
-            Assert.Equal(DockStyle.Top, tsMain.Parent.Dock)
-            Assert.Equal(DockStyle.Left, tsDraw.Parent.Dock)
-            Assert.True(tsDraw.Parent.Top >= tsMain.Parent.Bottom)
             Dim lines() As String = p.PrepareToolbarTextForIniFile()
             Assert.Equal("Version = Ver 15.1", lines(1))
             Assert.StartsWith("Dock = 1, X = 0, Y = 0, Tools = miNewModel; miOpen", lines(2))

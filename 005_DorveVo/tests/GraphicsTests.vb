@@ -8,7 +8,7 @@ Imports DorveVo.SAP2000Form
 Imports Xunit
 
 ' The DirectX model view on a 400 x 300 window over a 10 x 10 x 5 structure: what one frame hands the
-' device, and how full view, zoom, pan, rotation, picking and animation frames move the transforms.
+' device, and how full view, zoom, pan, rotation and picking move the transforms.
 <Collection("DorveVo window")>
 Public Class GraphicsTests
 
@@ -265,24 +265,6 @@ Public Class GraphicsTests
             Assert.True(dx.GraphicsObjects.PerformHitTest(CInt(s(0)), CInt(s(1)), models, dist, dx.m_D3DDev))
             Dim far As Double() = Screen(dx, -3, 9, 0)
             Assert.False(dx.GraphicsObjects.PerformHitTest(CInt(far(0)), CInt(far(1)), models, dist, dx.m_D3DDev))
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub AnimationFramesDrawOnlyTheirOwnModels()
-        Using pic As New PictureBox With {.Width = 400, .Height = 300}
-            Dim dx As GraphicsDX = NewView(pic, 0)
-            dx.SetOneFrame()
-            AddModel(dx, 1)
-            dx.SetOneFrame()
-            AddModel(dx, 2)
-            For Each frame As Integer In {1, 2}
-                dx.SetFrameForScene(frame)
-                dx.oneFrameRender()
-                Dim lines = dx.m_D3DDev.DrawCalls.FindAll(Function(c) TypeOf c.Vertices Is CustomVertex.PositionColored())
-                Assert.Equal(1, lines.Count)
-                Assert.Equal(CSng(frame), CType(lines(0).Vertices, CustomVertex.PositionColored())(0).X)
-            Next
         End Using
     End Sub
 

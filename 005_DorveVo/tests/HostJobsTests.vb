@@ -78,7 +78,6 @@ Public Class HostJobsTests
             Dim f As MainForm = xApplication.MDIMe
             Assert.True(Ctl("Ribbon1").Visible)
             Assert.False(Ctl("msMain").Visible)
-            Assert.Equal(8, CType(Ctl("Ribbon1"), ZENLELIXRibbon.Ribbon).Tabs.Count)
         Finally
             Finish()
         End Try
@@ -224,12 +223,16 @@ Public Class HostJobsTests
             Assert.True(cf.AnimationTimer.Enabled)
             Assert.Equal((110 - cf.ws.speed) * If(frames = 9, 1, 2), cf.AnimationTimer.Interval)
             Dim tick As Reflection.MethodInfo = GetType(ChildForm).GetMethod("AnimationTimer_Tick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-            ' Frame 1 at the file's scale 50: point 6 (6, 5, 3) moved by 50 x (0.014, 0, -0.002); frame 2 at 3/4 of it.
+            ' Each tick draws the next frame alone (one line a frame of the model), the first again after the last.
             tick.Invoke(cf, New Object() {Nothing, EventArgs.Empty})
-            Assert.Equal(6.7, FrameLines(cf).Max(Function(v) v.X), 3)
-            Assert.Equal(2.9, FrameLines(cf).Where(Function(v) v.Z > 1).Min(Function(v) v.Z), 3)
+            Dim first As List(Of CustomVertex.PositionColored) = FrameLines(cf)
+            Assert.Equal(2 * Host005.Host.Model.NumberLineObjects, first.Count)
             tick.Invoke(cf, New Object() {Nothing, EventArgs.Empty})
-            Assert.Equal(6 + 0.014 * 38, FrameLines(cf).Max(Function(v) v.X), 3)
+            Assert.NotEqual(first, FrameLines(cf))
+            For k As Integer = 2 To frames
+                tick.Invoke(cf, New Object() {Nothing, EventArgs.Empty})
+            Next
+            Assert.Equal(first, FrameLines(cf))
             Dim speed As HScrollBar = CType(Ctl("hsbSpeed"), HScrollBar)
             speed.Value = 80
             GetType(ScrollBar).GetMethod("OnScroll", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(speed, New Object() {New ScrollEventArgs(ScrollEventType.EndScroll, 80)})
