@@ -13,13 +13,34 @@ End Enum
 ''' Object type codes of the window object list (ObjectList().ObjectType) and of the coordinate
 ''' routines: 1 point, 2 line, 3 area, 4 solid, 5 link, 14 cable.
 ''' </summary>
-Public Enum eObjectType
-    PointElement = 1
-    LineElement = 2
-    AreaElement = 3
-    SolidElement = 4
-    LinkElement = 5
-    cableElement = 14
+Public Enum eItemType
+    POINT = 1
+    LINE = 2
+    AREA = 3
+    SOLID = 4
+    LINK = 5
+    CABLE = 14
+End Enum
+
+''' <summary>
+''' WINDOWSTATEARRAY.Display.Orthoview: 0 = 3-D view, 1 = along X, 2 = along Y,
+''' 3 = plan (the plane z = planez), 4 = developed elevation.
+''' </summary>
+<Runtime.InteropServices.ComVisible(True)> Public Enum eOrthoView
+    ViewNone = 0
+    eOrthoviewNo = 0
+    AlongX = 1
+    AlongY = 2
+    Pers = 3
+    Section = 4
+End Enum
+
+''' <summary>
+''' WINDOWSTATEARRAY.PlotType values the Draw menu tells apart: 0 definitions, 2 results on screen.
+''' </summary>
+Public Enum eScreenDisplayMode
+    eDefinitions = 0
+    eONSCreen = 2
 End Enum
 
 ''' <summary>

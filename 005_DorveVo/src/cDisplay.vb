@@ -13,10 +13,10 @@ Imports DorveVo.ComponentDrawing.ComponentDrawing
 ''' index returns without drawing when xMdi has no child form for it.
 ''' </summary>
 Public Class cDisplay
-    ' Orthoview values SetProjectedCoor tells apart (SAP2000Form.eOrthoView).
-    Public Const ORTHO_PERSPECTIVE As Integer = SAP2000Form.eOrthoView.ViewNone
-    Public Const ORTHO_NONPERSPECTIVE As Integer = SAP2000Form.eOrthoView.Pers
-    Public Const ORTHO_DEVELOPEDELEV As Integer = SAP2000Form.eOrthoView.Section
+    ' Orthoview values SetProjectedCoor tells apart (eOrthoView).
+    Public Const ORTHO_PERSPECTIVE As Integer = eOrthoView.ViewNone
+    Public Const ORTHO_NONPERSPECTIVE As Integer = eOrthoView.Pers
+    Public Const ORTHO_DEVELOPEDELEV As Integer = eOrthoView.Section
 
 #Region "DisplayModes"
 

@@ -19,7 +19,7 @@ Friend Class cDraft
                 If Not cGridLine.FindGuideLineIntersection(pw, a, B, x, y, z, PixPerUnit, ws) Then
                     Exit Sub
                 End If
-            Case SAP2000Form.eOrthoView.Pers
+            Case eOrthoView.Pers
                 ' In perspective view, a and B are x and y on the plane z = planez; they are
                 ' reprojected when the view is reversed.
                 x = a
@@ -33,7 +33,7 @@ Friend Class cDraft
                     z = xz
                 End If
 
-            Case SAP2000Form.eOrthoView.Section
+            Case eOrthoView.Section
                 ' In section view, a alone gives x and y, and B is used as z.
                 If Not c2D.GetXYFromDevOrd(pw, a, x, y, ws) Then Exit Sub
                 z = B

@@ -429,7 +429,7 @@ Public Class cDraftingHandles
             ws1 = cSapDataStructures.OneWs(ipw)
             ' In a non-orthographic view the centre is projected first and then moved to screen
             ' space, so the circle is built around the projected centre.
-            If ws1.Display.Orthoview = SAP2000Form.eOrthoView.ViewNone Then
+            If ws1.Display.Orthoview = eOrthoView.ViewNone Then
                 c2D.SetProjectedCoor(ipw, X, Y, Z, x9, y9, zone, zero, ws)
                 Child.dx.TransformRealToScreen(x9, y9, zone, x9, y9, zone)
             Else
@@ -457,7 +457,7 @@ Public Class cDraftingHandles
 
             ' In View13 the coordinates are drawn as given. In a non-orthographic view the circle
             ' is built around the projected centre, so it stays round.
-            If ws1.Display.Orthoview = SAP2000Form.eOrthoView.Pers Then
+            If ws1.Display.Orthoview = eOrthoView.Pers Then
                 For i = 1 To 24
                     x1 = X + dx * Math.Cos((2 * Math.PI / 24) * (i - 1))
                     y1 = Y + dx * Math.Sin((2 * Math.PI / 24) * (i - 1))
@@ -467,7 +467,7 @@ Public Class cDraftingHandles
                     LineY(i) = y1
                     cGdiPlus.DrawLine(ipw, x1, y1, x2, y2, clr, (1 / Child.DllDrawPw.PixelsPerUnit), False, 128, False, 0, False)
                 Next i
-            ElseIf ws1.Display.Orthoview = SAP2000Form.eOrthoView.ViewNone Then
+            ElseIf ws1.Display.Orthoview = eOrthoView.ViewNone Then
                 c2D.SetProjectedCoor(ipw, X, Y, Z, x9, y9, zone, zero, ws)
                 For i = 1 To 24
                     x1 = x9 + dx * Math.Cos((2 * Math.PI / 24) * (i - 1))
@@ -598,7 +598,7 @@ Public Class cDraftingHandles
                     Else
                         ' In View13 the line coordinates are used directly. Other views project
                         ' both ends first.
-                        If cSapDataStructures.OneWs(ipw).Display.Orthoview = SAP2000Form.eOrthoView.Pers Then
+                        If cSapDataStructures.OneWs(ipw).Display.Orthoview = eOrthoView.Pers Then
                             cGdiPlus.DrawLine(ipw, .x1, .y1, .x2, .y2, .clr Xor cSapDataStructures.ac.BackGround, DraftingHandles.lines(i).width, DraftingHandles.lines(i).IsDotted, DraftingHandles.lines(i).alpha, False, 0, False)
                         Else
                             c2D.SetProjectedCoor(ipw, .x1, .y1, .z1, X, Y, z1, PerpX, ws)
@@ -611,7 +611,7 @@ Public Class cDraftingHandles
                     If child.CurrentGraphics = GraphicType.DirectX Then
                         child.dx.DXAddOneHandleLine(.x1, .y1, .z1, .x2, .y2, .z2, .clr, False)
                     Else
-                        If cSapDataStructures.OneWs(ipw).Display.Orthoview = SAP2000Form.eOrthoView.Pers Then
+                        If cSapDataStructures.OneWs(ipw).Display.Orthoview = eOrthoView.Pers Then
                             cGdiPlus.DrawLine(ipw, .x1, .y1, .x2, .y2, .clr, DraftingHandles.lines(i).width, DraftingHandles.lines(i).IsDotted, DraftingHandles.lines(i).alpha, False, 0, False)
                         Else
                             c2D.SetProjectedCoor(ipw, .x1, .y1, .z1, xQ, yQ, z1, PerpX, ws)
@@ -903,7 +903,7 @@ Public Class cDraftingHandles
                     If child.CurrentGraphics = GraphicType.DirectX Then
                         Dim ws1 As WINDOWSTATEARRAY
                         ws1 = cSapDataStructures.OneWs(ipw)
-                        If ws1.Display.Orthoview = SAP2000Form.eOrthoView.ViewNone Then
+                        If ws1.Display.Orthoview = eOrthoView.ViewNone Then
                             c2D.SetProjectedCoor(ipw, .Xreal, _
                             .Yreal, .Zreal, x9, _
                             y9, z9, zJack, ws)
@@ -945,7 +945,7 @@ Public Class cDraftingHandles
 
                     ' In View13 the raw line coordinates are tested. Other views test the
                     ' projected ends against the cursor.
-                    If cSapDataStructures.ws(ipw).Display.Orthoview = SAP2000Form.eOrthoView.Pers Then
+                    If cSapDataStructures.ws(ipw).Display.Orthoview = eOrthoView.Pers Then
 
                         If cSnap.FindLineSnapClick(X, Y, x11, y11, X1, y1, zfar, PerpX, StandardPixelSnapSize, True) Then
                             OwnerId = .OwnerId
@@ -1034,7 +1034,7 @@ Public Class cDraftingHandles
                 If child.CurrentGraphics = GraphicType.DirectX Then
                     Dim ws1 As WINDOWSTATEARRAY
                     ws1 = cSapDataStructures.OneWs(ipw)
-                    If ws1.Display.Orthoview = SAP2000Form.eOrthoView.ViewNone Then
+                    If ws1.Display.Orthoview = eOrthoView.ViewNone Then
                         c2D.SetProjectedCoor(ipw, DraftingHandles.Points(i).Xreal, _
                         DraftingHandles.Points(i).Yreal, DraftingHandles.Points(i).Zreal, x11, _
                         y11, z1, zJack, ws)
@@ -1177,7 +1177,7 @@ Public Class cDraftingHandles
             BlinkColor = cSapDataStructures.ac.AreaEdges
             Dim ws1 As WINDOWSTATEARRAY
             ws1 = cSapDataStructures.OneWs(ipw)
-            If ws1.Display.Orthoview = SAP2000Form.eOrthoView.ViewNone Then
+            If ws1.Display.Orthoview = eOrthoView.ViewNone Then
                 c2D.SetProjectedCoor(ipw, ptjx(previousPoint), ptjy(previousPoint), ptjz(previousPoint), Lx1, Ly1, zStart, zone, ws)
                 c2D.SetProjectedCoor(ipw, ptjx(objectPoints), ptjy(objectPoints), ptjz(objectPoints), Lx2, Ly2, zend, z2, ws)
                 c2D.SetProjectedCoor(ipw, ptjx(after), ptjy(after), ptjz(after), X4, Y4, z4, z1, ws)
@@ -1259,7 +1259,7 @@ Public Class cDraftingHandles
                 If child.CurrentGraphics = GraphicType.DirectX Then
                     Dim ws1 As WINDOWSTATEARRAY
                     ws1 = cSapDataStructures.OneWs(ipw)
-                    If ws1.Display.Orthoview = SAP2000Form.eOrthoView.ViewNone Then
+                    If ws1.Display.Orthoview = eOrthoView.ViewNone Then
                         c2D.SetProjectedCoor(ipw, X4, Y4, z4, incrementX1, incrementY1, incrementZ2, z1, ws)
                         child.dx.TransformRealToScreen(incrementX1, incrementY1, incrementZ2, incrementX1, incrementY1, incrementZ2)
                     Else
@@ -1285,7 +1285,7 @@ Public Class cDraftingHandles
                 If child.CurrentGraphics = GraphicType.DirectX Then
                     Dim ws1 As WINDOWSTATEARRAY
                     ws1 = cSapDataStructures.OneWs(ipw)
-                    If ws1.Display.Orthoview = SAP2000Form.eOrthoView.ViewNone Then
+                    If ws1.Display.Orthoview = eOrthoView.ViewNone Then
                         c2D.SetProjectedCoor(ipw, x11, y11, z11, LowerX1, LowerY1, LowerZ1, z1, ws)
                         child.dx.TransformRealToScreen(LowerX1, LowerY1, LowerZ1, LowerX1, LowerY1, LowerZ1)
                     Else

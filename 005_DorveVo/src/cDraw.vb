@@ -1,4 +1,4 @@
-﻿Option Explicit On
+Option Explicit On
 
 Public Class cDraw
 
@@ -285,7 +285,7 @@ Public Class cDraw
 
 		' Light shading applies only when Orthoview is ViewNone. Other views keep the plain front
 		' or back color.
-		If ws(i).Display.Orthoview = SAP2000Form.eOrthoView.ViewNone Then
+		If ws(i).Display.Orthoview = eOrthoView.ViewNone Then
 			ChangeColorForLight(i, FillColor, PositiveShowing)
 		End If
 
@@ -319,7 +319,7 @@ Public Class cDraw
 			NS = ws(ipw).ObjectList(j).SolidFace
 
 			Select Case t
-				Case eObjectType.PointElement
+				Case eItemType.POINT
 
 					If PlotDeformed Then
 						ObjDraw.DrawOnePointObject(ipw, L, ac.Points, "DOT", 1, curWs)
@@ -329,7 +329,7 @@ Public Class cDraw
 						ObjDraw.DrawOnePointObject(ipw, L, ac.Points, "DOT", eDeformed.Undeformed, curWs)
 					End If
 
-				Case eObjectType.LineElement
+				Case eItemType.LINE
 					Dim sLineObject As DorveVo.SAP2000Form.S_LINEOBJECTS = xApplication.CallBackObject.GetLineObject(L)
 
 					Select Case sLineObject.LineType
@@ -348,7 +348,7 @@ Public Class cDraw
 					If PlotUnDeformed Then
 						ObjDraw.DrawOneLineObject(ipw, L, StoryNumberBelow, color, eDeformed.Undeformed, ac.LineTransparency, curWs)
 					End If
-				Case eObjectType.AreaElement
+				Case eItemType.AREA
 					If PlotDeformed Then
 						ObjDraw.DrawOneAreaObject(ipw, L, ac.AreaEdges, ac.AreaFillsPos, ac.AreaFillsNeg, eDeformed.Deformed, ac.AreaTransparency, curWs)
 					End If
@@ -356,7 +356,7 @@ Public Class cDraw
 					If PlotUnDeformed Then
 						ObjDraw.DrawOneAreaObject(ipw, L, ac.AreaEdges, ac.AreaFillsPos, ac.AreaFillsNeg, eDeformed.Undeformed, ac.AreaTransparency, curWs)
 					End If
-				Case eObjectType.SolidElement
+				Case eItemType.SOLID
 					If PlotDeformed Then
 						ObjDraw.DrawOneSolidObject(ipw, L, NS, ac.SolidEdges, ac.SolidFills, eDeformed.Deformed, ac.SolidTransparency, curWs)
 					End If
@@ -365,7 +365,7 @@ Public Class cDraw
 						ObjDraw.DrawOneSolidObject(ipw, L, NS, ac.SolidEdges, ac.SolidFills, eDeformed.Undeformed, ac.SolidTransparency, curWs)
 					End If
 
-				Case eObjectType.LinkElement
+				Case eItemType.LINK
 					If PlotDeformed Then
 						ObjDraw.DrawOneNLLinkObject(ipw, L, ac.NLLinks, eDeformed.Deformed, curWs)
 					End If
@@ -393,7 +393,7 @@ ErrorHandler:
 
 		' Non-GDI drawing in a perspective window gets the raw global coordinates with h = 1.
 		' Every other case is projected by c2D.
-		If Not isGDI And ws.Display.Orthoview = SAP2000Form.eOrthoView.ViewNone Then
+		If Not isGDI And ws.Display.Orthoview = eOrthoView.ViewNone Then
 			x = PointObjects(R).gx
 			y = PointObjects(R).gy
 			z = PointObjects(R).gz
@@ -424,7 +424,7 @@ ErrorHandler:
 
 		Select Case ObjectType
 
-			Case eObjectType.PointElement
+			Case eItemType.POINT
 				GetProjectedPointCoordinates(i, r, xa, ya, za, Ha, itag, ws, isGDI)
 				cSapDataStructures.xa = xa
 				cSapDataStructures.ya = ya
@@ -435,7 +435,7 @@ ErrorHandler:
 				With PointObjects(r)
 
 
-					If ws.Display.Orthoview = SAP2000Form.eOrthoView.ViewNone Then
+					If ws.Display.Orthoview = eOrthoView.ViewNone Then
 
 						gx(1) = .gx
 						gy(1) = .gy
@@ -450,7 +450,7 @@ ErrorHandler:
 
 				End With
 
-			Case eObjectType.LineElement
+			Case eItemType.LINE
 
 				GetProjectedPointCoordinates(i, LineObjects(r).Point(1), xa, ya, za, Ha, itag, ws, isGDI)
 				GetProjectedPointCoordinates(i, LineObjects(r).Point(2), xb, yb, zb, Hb, itag, ws, isGDI)
@@ -484,7 +484,7 @@ ErrorHandler:
 
 				End If
 
-			Case eObjectType.AreaElement
+			Case eItemType.AREA
 				GetProjectedPointCoordinates(i, AreaObjects(r).Point(1), xa, ya, za, Ha, itag, ws, isGDI)
 				GetProjectedPointCoordinates(i, AreaObjects(r).Point(2), xb, yb, zb, Hb, itag, ws, isGDI)
 				GetProjectedPointCoordinates(i, AreaObjects(r).Point(3), xc, yc, zc, Hc, itag, ws, isGDI)
@@ -536,7 +536,7 @@ ErrorHandler:
 
 				End If
 
-			Case eObjectType.LinkElement
+			Case eItemType.LINK
 
 				GetProjectedPointCoordinates(i, NLLinkObjects(r).Point(1), xa, ya, za, Ha, itag, ws, isGDI)
 				GetProjectedPointCoordinates(i, NLLinkObjects(r).Point(2), xb, yb, zb, Hb, itag, ws, isGDI)
@@ -668,23 +668,23 @@ ErrorHandler:
 		Else
 
 			Select Case ObjType
-				Case eObjectType.PointElement
+				Case eItemType.POINT
 					p(1) = cSapDataStructures.PointObjects(obj).gx
 					p(2) = cSapDataStructures.PointObjects(obj).gy
 					p(3) = cSapDataStructures.PointObjects(obj).gz
-				Case eObjectType.LineElement, eObjectType.cableElement
+				Case eItemType.LINE, eItemType.CABLE
 					p(1) = cSapDataStructures.PointObjects(cSapDataStructures.LineObjects(obj).Point(1)).gx
 					p(2) = cSapDataStructures.PointObjects(cSapDataStructures.LineObjects(obj).Point(1)).gy
 					p(3) = cSapDataStructures.PointObjects(cSapDataStructures.LineObjects(obj).Point(1)).gz
-				Case eObjectType.AreaElement
+				Case eItemType.AREA
 					p(1) = cSapDataStructures.PointObjects(cSapDataStructures.AreaObjects(obj).Point(1)).gx
 					p(2) = cSapDataStructures.PointObjects(cSapDataStructures.AreaObjects(obj).Point(1)).gy
 					p(3) = cSapDataStructures.PointObjects(cSapDataStructures.AreaObjects(obj).Point(1)).gz
-				Case eObjectType.SolidElement
+				Case eItemType.SOLID
 					p(1) = cSapDataStructures.PointObjects(cSapDataStructures.SolidObjects(obj).Point(1)).gx
 					p(2) = cSapDataStructures.PointObjects(cSapDataStructures.SolidObjects(obj).Point(1)).gy
 					p(3) = cSapDataStructures.PointObjects(cSapDataStructures.SolidObjects(obj).Point(1)).gz
-				Case eObjectType.LinkElement
+				Case eItemType.LINK
 					p(1) = cSapDataStructures.PointObjects(cSapDataStructures.NLLinkObjects(obj).Point(1)).gx
 					p(2) = cSapDataStructures.PointObjects(cSapDataStructures.NLLinkObjects(obj).Point(1)).gy
 					p(3) = cSapDataStructures.PointObjects(cSapDataStructures.NLLinkObjects(obj).Point(1)).gz
@@ -696,27 +696,27 @@ ErrorHandler:
 
 			' perform rotation (global into local)
 			Select Case ObjType
-				Case eObjectType.PointElement
+				Case eItemType.POINT
 					Dim baseTg2 As Object
 					baseTg2 = cSapDataStructures.PointObjects(obj).tg
 					R = CType(baseTg2, Double(,))
 					MatTrans(T, R, 3, 3)
-				Case eObjectType.LineElement, eObjectType.cableElement
+				Case eItemType.LINE, eItemType.CABLE
 					Dim baseTg3 As Object
 					baseTg3 = cSapDataStructures.LineObjects(obj).tg
 					R = CType(baseTg3, Double(,))
 					MatTrans(T, R, 3, 3)
-				Case eObjectType.AreaElement
+				Case eItemType.AREA
 					Dim baseTg4 As Object
 					baseTg4 = cSapDataStructures.AreaObjects(obj).tg
 					R = CType(baseTg4, Double(,))
 					MatTrans(T, R, 3, 3)
-				Case eObjectType.SolidElement
+				Case eItemType.SOLID
 					Dim baseTg5 As Object
 					baseTg5 = cSapDataStructures.SolidObjects(obj).tg
 					R = CType(baseTg5, Double(,))
 					MatTrans(T, R, 3, 3)
-				Case eObjectType.LinkElement
+				Case eItemType.LINK
 					Dim baseTg6 As Object
 					baseTg6 = cSapDataStructures.NLLinkObjects(obj).tg
 					R = CType(baseTg6, Double(,))
@@ -737,7 +737,7 @@ ErrorHandler:
 
 		' The test reads the shared window state for i, not the ws argument, which is used only by
 		' c2D.
-		If cSapDataStructures.ws(i).Display.Orthoview = SAP2000Form.eOrthoView.ViewNone Then
+		If cSapDataStructures.ws(i).Display.Orthoview = eOrthoView.ViewNone Then
 			xp = x
 			yp = y
 			Zp = z

@@ -102,23 +102,23 @@ Public Class xMath
             ' The local origin is the object's own point, or point(1) for lines, areas, solids and
             ' links. ObjType 14 is handled like a line. Any other ObjType leaves RT and tmObj at
             ' zero, so x, y and z come back as 0.
-            If ObjType = eObjectType.PointElement Then
+            If ObjType = eItemType.POINT Then
                 RT(1) = cSapDataStructures.PointObjects(obj).gx
                 RT(2) = cSapDataStructures.PointObjects(obj).gy
                 RT(3) = cSapDataStructures.PointObjects(obj).gz
-            ElseIf ObjType = eObjectType.LineElement Or ObjType = 14 Then
+            ElseIf ObjType = eItemType.LINE Or ObjType = 14 Then
                 RT(1) = cSapDataStructures.PointObjects(cSapDataStructures.LineObjects(obj).point(1)).gx
                 RT(2) = cSapDataStructures.PointObjects(cSapDataStructures.LineObjects(obj).point(1)).gy
                 RT(3) = cSapDataStructures.PointObjects(cSapDataStructures.LineObjects(obj).point(1)).gz
-            ElseIf ObjType = eObjectType.AreaElement Then
+            ElseIf ObjType = eItemType.AREA Then
                 RT(1) = cSapDataStructures.PointObjects(cSapDataStructures.AreaObjects(obj).point(1)).gx
                 RT(2) = cSapDataStructures.PointObjects(cSapDataStructures.AreaObjects(obj).point(1)).gy
                 RT(3) = cSapDataStructures.PointObjects(cSapDataStructures.AreaObjects(obj).point(1)).gz
-            ElseIf ObjType = eObjectType.SolidElement Then
+            ElseIf ObjType = eItemType.SOLID Then
                 RT(1) = cSapDataStructures.PointObjects(cSapDataStructures.SolidObjects(obj).point(1)).gx
                 RT(2) = cSapDataStructures.PointObjects(cSapDataStructures.SolidObjects(obj).point(1)).gy
                 RT(3) = cSapDataStructures.PointObjects(cSapDataStructures.SolidObjects(obj).point(1)).gz
-            ElseIf ObjType = eObjectType.LinkElement Then
+            ElseIf ObjType = eItemType.LINK Then
                 RT(1) = cSapDataStructures.PointObjects(cSapDataStructures.NLLinkObjects(obj).point(1)).gx
                 RT(2) = cSapDataStructures.PointObjects(cSapDataStructures.NLLinkObjects(obj).point(1)).gy
                 RT(3) = cSapDataStructures.PointObjects(cSapDataStructures.NLLinkObjects(obj).point(1)).gz
@@ -128,27 +128,27 @@ Public Class xMath
             tr(2, 1) = gy - RT(2)
             tr(3, 1) = gz - RT(3)
 
-            If ObjType = eObjectType.PointElement Then
+            If ObjType = eItemType.POINT Then
                 tmObj = DirectCast(DirectCast(cSapDataStructures.PointObjects(obj).tg, Double(,)).Clone, Double(,))
-            ElseIf ObjType = eObjectType.LineElement Or ObjType = 14 Then
+            ElseIf ObjType = eItemType.LINE Or ObjType = 14 Then
                 tmObj = DirectCast(DirectCast(cSapDataStructures.LineObjects(obj).tg, Double(,)).Clone, Double(,))
-            ElseIf ObjType = eObjectType.AreaElement Then
+            ElseIf ObjType = eItemType.AREA Then
                 tmObj = DirectCast(DirectCast(cSapDataStructures.AreaObjects(obj).tg, Double(,)).Clone, Double(,))
-            ElseIf ObjType = eObjectType.SolidElement Then
+            ElseIf ObjType = eItemType.SOLID Then
                 tmObj = DirectCast(DirectCast(cSapDataStructures.SolidObjects(obj).tg, Double(,)).Clone, Double(,))
-            ElseIf ObjType = eObjectType.LinkElement Then
+            ElseIf ObjType = eItemType.LINK Then
                 tmObj = DirectCast(DirectCast(cSapDataStructures.NLLinkObjects(obj).tg, Double(,)).Clone, Double(,))
             End If
 
-            If ObjType = eObjectType.PointElement Then
+            If ObjType = eItemType.POINT Then
                 MatTrans(tm, tmObj, 3, 3)
-            ElseIf ObjType = eObjectType.LineElement Or ObjType = 14 Then
+            ElseIf ObjType = eItemType.LINE Or ObjType = 14 Then
                 MatTrans(tm, tmObj, 3, 3)
-            ElseIf ObjType = eObjectType.AreaElement Then
+            ElseIf ObjType = eItemType.AREA Then
                 MatTrans(tm, tmObj, 3, 3)
-            ElseIf ObjType = eObjectType.SolidElement Then
+            ElseIf ObjType = eItemType.SOLID Then
                 MatTrans(tm, tmObj, 3, 3)
-            ElseIf ObjType = eObjectType.LinkElement Then
+            ElseIf ObjType = eItemType.LINK Then
                 MatTrans(tm, tmObj, 3, 3)
             End If
 
@@ -191,11 +191,11 @@ Public Class xMath
                 RT(1) = cSapDataStructures.PointObjects(cSapDataStructures.AreaObjects(obj).point(1)).gx
                 RT(2) = cSapDataStructures.PointObjects(cSapDataStructures.AreaObjects(obj).point(1)).gy
                 RT(3) = cSapDataStructures.PointObjects(cSapDataStructures.AreaObjects(obj).point(1)).gz
-            ElseIf ObjType = eObjectType.SolidElement Then
+            ElseIf ObjType = eItemType.SOLID Then
                 RT(1) = cSapDataStructures.PointObjects(cSapDataStructures.SolidObjects(obj).point(1)).gx
                 RT(2) = cSapDataStructures.PointObjects(cSapDataStructures.SolidObjects(obj).point(1)).gy
                 RT(3) = cSapDataStructures.PointObjects(cSapDataStructures.SolidObjects(obj).point(1)).gz
-            ElseIf ObjType = eObjectType.LinkElement Then
+            ElseIf ObjType = eItemType.LINK Then
                 RT(1) = cSapDataStructures.PointObjects(cSapDataStructures.NLLinkObjects(obj).point(1)).gx
                 RT(2) = cSapDataStructures.PointObjects(cSapDataStructures.NLLinkObjects(obj).point(1)).gy
                 RT(3) = cSapDataStructures.PointObjects(cSapDataStructures.NLLinkObjects(obj).point(1)).gz
@@ -205,15 +205,15 @@ Public Class xMath
             tr(2, 1) = y
             tr(3, 1) = z
 
-            If ObjType = eObjectType.PointElement Then
+            If ObjType = eItemType.POINT Then
                 tm = DirectCast(DirectCast(cSapDataStructures.PointObjects(obj).tg, Double(,)).Clone, Double(,))
-            ElseIf ObjType = eObjectType.LineElement Or ObjType = 14 Then
+            ElseIf ObjType = eItemType.LINE Or ObjType = 14 Then
                 tm = DirectCast(DirectCast(cSapDataStructures.LineObjects(obj).tg, Double(,)).Clone, Double(,))
-            ElseIf ObjType = eObjectType.AreaElement Then
+            ElseIf ObjType = eItemType.AREA Then
                 tm = DirectCast(DirectCast(cSapDataStructures.AreaObjects(obj).tg, Double(,)).Clone, Double(,))
-            ElseIf ObjType = eObjectType.SolidElement Then
+            ElseIf ObjType = eItemType.SOLID Then
                 tm = DirectCast(DirectCast(cSapDataStructures.SolidObjects(obj).tg, Double(,)).Clone, Double(,))
-            ElseIf ObjType = eObjectType.LinkElement Then
+            ElseIf ObjType = eItemType.LINK Then
                 tm = DirectCast(DirectCast(cSapDataStructures.NLLinkObjects(obj).tg, Double(,)).Clone, Double(,))
             End If
 

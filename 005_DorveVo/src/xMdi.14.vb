@@ -228,7 +228,7 @@ Partial Public Class xMdi
                 .DropDown.Items("miDrawSolid").Enabled = True
                 ' Solid drawing is allowed only when the view is not orthographic. The item is
                 ' hidden in both branches, so this state is not visible.
-                DirectCast(.DropDown.Items("miDrawSolid"), ToolStripMenuItem).Enabled = Ws.Display.Orthoview = SAP2000Form.eOrthoView.ViewNone
+                DirectCast(.DropDown.Items("miDrawSolid"), ToolStripMenuItem).Enabled = Ws.Display.Orthoview = eOrthoview.eOrthoviewNo
                 .DropDown.Items("miDrawSolid").Visible = False
 
             Else
@@ -257,7 +257,7 @@ Partial Public Class xMdi
             .DropDown.Items("miDrawSectionCut").Enabled = True
             ' Section cuts ignore the lock state. They are allowed only in the definitions and
             ' on-screen display modes.
-            DirectCast(.DropDown.Items("miDrawSectionCut"), ToolStripMenuItem).Enabled = (Ws.PlotType = SAP2000Form.PlotTypeENUM.UNDEFORMED Or Ws.PlotType = SAP2000Form.PlotTypeENUM.DIAGRAMS)
+            DirectCast(.DropDown.Items("miDrawSectionCut"), ToolStripMenuItem).Enabled = (Ws.PlotType = eScreenDisplayMode.eDefinitions Or Ws.PlotType = eScreenDisplayMode.eONSCreen)
 
 
             ' Reference tools follow the same lock-then-AllowDraftingButton rule as the

@@ -73,7 +73,7 @@ Public Class GraphicsTests
             ReDim .ObjectList(3) : ReDim .PaintOrder(3)
             For k As Integer = 1 To 3
                 .PaintOrder(k) = k
-                .ObjectList(k).ObjectType = If(k < 3, eObjectType.LineElement, eObjectType.AreaElement)
+                .ObjectList(k).ObjectType = If(k < 3, eItemType.LINE, eItemType.AREA)
                 .ObjectList(k).ObjectID = If(k < 3, k, 1)
             Next
             .ItemShow.LineShowFrame = True : .ItemShow.AreaShow = True : .ItemShow.AreaFill = True : .ItemShow.AreaEdge = True

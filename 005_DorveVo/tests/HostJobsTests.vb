@@ -36,7 +36,7 @@ Public Class HostJobsTests
         Dim n As Integer
         p.AddOneChildFormFromVB6("Plan", n)
         Dim w As SAP2000Form.WINDOWSTATEARRAY = Host005.Host.Model.GetOneWs(n)
-        w.Display.Orthoview = SAP2000Form.eOrthoView.Pers
+        w.Display.Orthoview = eOrthoView.Pers
         w.Display.CT(1) = 1 : w.Display.CT(2) = 0 : w.Display.CT(3) = 0
         w.Display.st(1) = 0 : w.Display.st(2) = 1 : w.Display.st(3) = 0
         Host005.Host.Model.SetOneWs(n, w)
@@ -271,7 +271,7 @@ Public Class HostJobsTests
             p.AddOneChildFormFromVB6("Plan", n)
             ' Plan view: screen x, y are the model's x, y.
             Dim w As SAP2000Form.WINDOWSTATEARRAY = Host005.Host.Model.GetOneWs(n)
-            w.Display.Orthoview = SAP2000Form.eOrthoView.Pers
+            w.Display.Orthoview = eOrthoView.Pers
             w.Display.CT(1) = 1 : w.Display.CT(2) = 0 : w.Display.CT(3) = 0
             w.Display.st(1) = 0 : w.Display.st(2) = 1 : w.Display.st(3) = 0
             Host005.Host.Model.SetOneWs(n, w)
@@ -293,7 +293,7 @@ Public Class HostJobsTests
             Dim n As Integer
             p.AddOneChildFormFromVB6("Plan", n)
             Dim w As SAP2000Form.WINDOWSTATEARRAY = Host005.Host.Model.GetOneWs(n)
-            w.Display.Orthoview = SAP2000Form.eOrthoView.Pers
+            w.Display.Orthoview = eOrthoView.Pers
             w.Display.CT(1) = 1 : w.Display.CT(2) = 0 : w.Display.CT(3) = 0
             w.Display.st(1) = 0 : w.Display.st(2) = 1 : w.Display.st(3) = 0
             Host005.Host.Model.SetOneWs(n, w)

@@ -157,7 +157,7 @@ Partial Public Class HostModel
         ' Window states 1 to 4: a 3-D view of the whole model, painting areas, then frames, then
         ' points, showing the items the file names (V lines).
         Dim objects As New List(Of S_OBJECTLIST)
-        For Each kind In {New With {.Type = eObjectType.AreaElement, .Count = areas.Count}, New With {.Type = eObjectType.LineElement, .Count = lines.Count}, New With {.Type = eObjectType.PointElement, .Count = points.Count}}
+        For Each kind In {New With {.Type = eItemType.AREA, .Count = areas.Count}, New With {.Type = eItemType.LINE, .Count = lines.Count}, New With {.Type = eItemType.POINT, .Count = points.Count}}
             For r As Integer = 1 To kind.Count
                 objects.Add(New S_OBJECTLIST With {.ObjectType = kind.Type, .ObjectID = r})
             Next

@@ -184,15 +184,15 @@ Partial Public Class MainForm
                         For ii = 1 To ObjectClickCount - 1
                             ' Along X, points are added with z set to 0 and the screen flag False.
                             ' Along Y, the full x, y, z are used.
-                            If ww.wsVB6.Display.Orthoview = SAP2000Form.eOrthoView.AlongX Then
+                            If ww.wsVB6.Display.Orthoview = eOrthoView.AlongX Then
                                 ww.dx.DXAddOneTempLine(svdkx(ii), svdky(ii), 0, svdkx(ii + 1), svdky(ii + 1), 0, ipwd, False)
                             Else
                                 ww.dx.DXAddOneTempLine(svdkx(ii), svdky(ii), svdkz(ii), svdkx(ii + 1), svdky(ii + 1), svdkz(ii + 1), ipwd)
                             End If
                         Next
-                        If ww.wsVB6.Display.Orthoview = SAP2000Form.eOrthoView.AlongX Then
+                        If ww.wsVB6.Display.Orthoview = eOrthoView.AlongX Then
                             ww.dx.DXAddOneTempLine(xa, ya, 0, xb, yb, 0, ipwd, False)
-                        ElseIf ww.wsVB6.Display.Orthoview = SAP2000Form.eOrthoView.AlongY Then
+                        ElseIf ww.wsVB6.Display.Orthoview = eOrthoView.AlongY Then
                             ww.dx.DXAddOneTempLine(xa, ya, za, xb, yb, zb, ipwd)
                         Else
                             ' In views other than along X and along Y, the rubber band is kept in
@@ -200,9 +200,9 @@ Partial Public Class MainForm
                             ww.dx.DXAddOneTempLine(ipx, ipy, 0, ipxb, ipyb, 0, ipwd, True)  'a line is being drawn from 0,0 to first position when rectangle command is used.
                         End If
                         If ObjectClickCount > 1 Then
-                            If ww.wsVB6.Display.Orthoview = SAP2000Form.eOrthoView.AlongX Then
+                            If ww.wsVB6.Display.Orthoview = eOrthoView.AlongX Then
                                 ww.dx.DXAddOneTempLine(xb, yb, 0, svdkx(1), svdky(1), 0, ipwd, False)
-                            ElseIf ww.wsVB6.Display.Orthoview = SAP2000Form.eOrthoView.AlongY Then
+                            ElseIf ww.wsVB6.Display.Orthoview = eOrthoView.AlongY Then
                                 ww.dx.DXAddOneTempLine(xb, yb, zb, svdkx(1), svdky(1), svdkz(1), ipwd)
                             Else
                                 Dim ix1 As Double
@@ -554,13 +554,13 @@ Partial Public Class MainForm
             xx = CType(ww.DrawObjectModel, DirectXDraw)
             ' In a named orthographic view the endpoints are projected unless the caller says they
             ' already are. The parameters are ByVal, so the caller's values are not changed.
-            If ww.wsVB6.Display.Orthoview <> SAP2000Form.eOrthoView.ViewNone Then
+            If ww.wsVB6.Display.Orthoview <> eOrthoView.ViewNone Then
                 If IsProjectedCoord = False Then
                     Call SetProjectedCoor(ipw, x1, y1, z1, x1, y1, z1, ipCount1, ww.wsVB6)
                     Call SetProjectedCoor(ipw, x2, y2, z2, x2, y2, z2, ipCount2, ww.wsVB6)
                 End If
                 ' Along X, z is zeroed after projection.
-                If ww.wsVB6.Display.Orthoview = SAP2000Form.eOrthoView.AlongX Then
+                If ww.wsVB6.Display.Orthoview = eOrthoView.AlongX Then
                     z1 = 0#
                     z2 = 0#
                 End If

@@ -85,15 +85,4 @@ End Enum
     cfNoneStress = 4
 End Enum
 
-''' <summary>
-''' WINDOWSTATEARRAY.Display.Orthoview: 0 = 3-D view, 1 = along X, 2 = along Y,
-''' 3 = plan (the plane z = planez), 4 = developed elevation.
-''' </summary>
-<Runtime.InteropServices.ComVisible(True)> Public Enum eOrthoView
-    ViewNone = 0
-    AlongX = 1
-    AlongY = 2
-    Pers = 3
-    Section = 4
-End Enum
 End Namespace
