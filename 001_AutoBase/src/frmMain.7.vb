@@ -77,7 +77,11 @@ Partial Public Class frmMain
                 End With
             End With
         End Using
-        System.Diagnostics.Process.Start(path)
+        Try
+            System.Diagnostics.Process.Start(path)
+        Catch ex As System.ComponentModel.Win32Exception
+            ' No program here opens a Word document: the report stays written in the documents folder.
+        End Try
     End Sub
 
     Private Function DocOk(ByVal good As Boolean) As String
