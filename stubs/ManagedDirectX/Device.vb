@@ -61,8 +61,6 @@ Namespace Microsoft.DirectX.Direct3D
         Public Property Position As Vector3
         Public Property Range As Single
         Public Property Attenuation0 As Single
-        Public Property Attenuation1 As Single
-        Public Property Attenuation2 As Single
         Public Property Falloff As Single
         Public Property InnerConeAngle As Single
         Public Property OuterConeAngle As Single
@@ -101,7 +99,6 @@ Namespace Microsoft.DirectX.Direct3D
         Public Property AlphaDestinationBlend As Blend = Blend.Zero
         Public Property AlphaTestEnable As Boolean
         Public Property Ambient As Color
-        Public Property AmbientColor As Integer
         Public Property AntiAliasedLineEnable As Boolean
         Public Property BlendOperation As BlendOperation = BlendOperation.Add
         Public Property SourceBlend As Blend = Blend.One
@@ -135,10 +132,6 @@ Namespace Microsoft.DirectX.Direct3D
         Public Property ZBufferEnable As Boolean = True
         Public Property ZBufferFunction As Compare = Compare.LessEqual
         Public Property ZBufferWriteEnable As Boolean = True
-        Public Property DepthBias As Single
-        Public Property SlopeScaleDepthBias As Single
-        Public Property PointSize As Single = 1
-        Public Property MultiSampleAntiAlias As Boolean = True
     End Class
 
     Public Class SamplerStateManager
@@ -187,7 +180,6 @@ Namespace Microsoft.DirectX.Direct3D
 
         Public Event DeviceLost As EventHandler
         Public Event DeviceReset As EventHandler
-        Public Event DeviceResizing As System.ComponentModel.CancelEventHandler
         Public Event Disposing As EventHandler
 
         ''' <summary>Every draw call since the last BeginScene.</summary>
@@ -229,13 +221,9 @@ Namespace Microsoft.DirectX.Direct3D
             If s_IsUsingEventHandlers AndAlso renderWindow IsNot Nothing Then AddHandler renderWindow.Resize, AddressOf RenderWindowResized
         End Sub
 
-        ' With event handlers on, a resized window resizes the back buffer through a reset
-        ' (DeviceResizing may cancel it).
+        ' With event handlers on, a resized window resizes the back buffer through a reset.
         Private Sub RenderWindowResized(ByVal sender As Object, ByVal e As EventArgs)
             If m_Disposed OrElse _Target.ClientSize.Width <= 0 OrElse _Target.ClientSize.Height <= 0 Then Return
-            Dim c As New System.ComponentModel.CancelEventArgs()
-            RaiseEvent DeviceResizing(Me, c)
-            If c.Cancel Then Return
             m_PresentParameters.BackBufferWidth = _Target.ClientSize.Width
             m_PresentParameters.BackBufferHeight = _Target.ClientSize.Height
             Reset(m_PresentParameters)
@@ -387,23 +375,9 @@ Namespace Microsoft.DirectX.Direct3D
             End Select
         End Sub
 
-        Public Function GetTransform(ByVal state As TransformType) As Matrix
-            Select Case state
-                Case TransformType.View : Return Transform.View
-                Case TransformType.Projection : Return Transform.Projection
-                Case Else : Return Transform.World
-            End Select
-        End Function
-
         Public Sub SetRenderTarget(ByVal renderTargetIndex As Integer, ByVal renderTarget As Surface)
             m_RenderTargets(renderTargetIndex) = renderTarget
         End Sub
-
-        Public Function GetRenderTarget(ByVal renderTargetIndex As Integer) As Surface
-            Dim s As Surface = Nothing
-            m_RenderTargets.TryGetValue(renderTargetIndex, s)
-            Return If(s, If(renderTargetIndex = 0, GetBackBuffer(0, 0, BackBufferType.Mono), Nothing))
-        End Function
 
         Private m_BackBuffer As Surface
 

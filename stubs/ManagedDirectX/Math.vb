@@ -41,10 +41,6 @@ Namespace Microsoft.DirectX
             Return CSng(Math.Sqrt(CDbl(X) * X + CDbl(Y) * Y + CDbl(Z) * Z))
         End Function
 
-        Public Function LengthSq() As Single
-            Return X * X + Y * Y + Z * Z
-        End Function
-
         Public Sub Normalize()
             Dim n As Vector3 = Normalize(Me)
             X = n.X : Y = n.Y : Z = n.Z
@@ -88,12 +84,6 @@ Namespace Microsoft.DirectX
             Dim w As Double = source.X * m.M14 + source.Y * m.M24 + source.Z * m.M34 + m.M44
             If w = 0 Then w = 1
             Return New Vector3(CSng(x / w), CSng(y / w), CSng(z / w))
-        End Function
-
-        Public Shared Function TransformNormal(ByVal source As Vector3, ByVal m As Matrix) As Vector3
-            Return New Vector3(source.X * m.M11 + source.Y * m.M21 + source.Z * m.M31, _
-                               source.X * m.M12 + source.Y * m.M22 + source.Z * m.M32, _
-                               source.X * m.M13 + source.Y * m.M23 + source.Z * m.M33)
         End Function
 
         ''' <summary>Model space to screen: through world, view and projection, then onto the viewport (in place).</summary>

@@ -488,9 +488,6 @@ Namespace Microsoft.DirectX.Direct3D
 
     Public MustInherit Class BaseTexture
         Inherits Resource
-
-        Public Property LevelOfDetail As Integer
-        Public ReadOnly Property LevelCount As Integer = 1
     End Class
 
     Public Class Texture

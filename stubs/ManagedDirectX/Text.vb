@@ -75,9 +75,6 @@ Namespace Microsoft.DirectX.Direct3D
             _InBegin = True
         End Sub
 
-        Public Sub Flush()
-        End Sub
-
         Public Sub [End]()
             _InBegin = False
         End Sub

@@ -221,23 +221,6 @@ End Class
 ''' <summary>An object built from vertices and triangles, or holding spheres.</summary>
 Public Class [Object]
     Inherits ObjectBase
-    Public Function AddVertex(ByVal x As Double, ByVal y As Double, ByVal z As Double) As rtPoint
-        Dim p As New rtPoint(x, y, z)
-        vertexArray.Add(p)
-        UpdateBoundingSphere()
-        Return p
-    End Function
-    Public Sub AddElement(ByVal e As ElementBase)
-        elementArray.Add(e)
-        If TypeOf e Is Sphere Then
-            Dim s As Sphere = CType(e, Sphere)
-            vertexArray.Add(New rtPoint(s.cx - s.radius, s.cy, s.cz))
-            vertexArray.Add(New rtPoint(s.cx + s.radius, s.cy, s.cz))
-            UpdateBoundingSphere()
-            boundingSphere.radius = Max(boundingSphere.radius, s.radius)
-            vertexArray.RemoveRange(vertexArray.Count - 2, 2)
-        End If
-    End Sub
 End Class
 
 ''' <summary>One square cell of the grid (column m_i along x, row m_j along z).</summary>
