@@ -243,7 +243,7 @@ Public Class ChildForm
         xApplication.MDIMe.RaiseEvent_ChildFormMouseDblClick(ipw, VB6Button(e.Button), VB6Shift(), e.X, e.Y)
     End Sub
 
-    Private Sub Surface_MouseWheel(ByVal sender As Object, ByVal e As MouseEventArgs) Handles pic.MouseWheel, picDX.MouseWheel
+    Private Sub Surface_MouseWheel(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Me.MouseWheel
         xApplication.MDIMe.RaiseEvent_ChildFormMouseWheel(ipw, VB6Shift(), e.X, e.Y, e.Delta)
     End Sub
 

@@ -808,7 +808,7 @@ Partial Public Class GraphicsDX
 
     ''' <summary>
     ''' Shifts the projection window so the model follows the drag from (MouseDownX, MouseDownY) to
-    ''' (EX, EY). newr and newt return the new right and top edges.
+    ''' (EX, EY) and draws the frame. newr and newt return the new right and top edges.
     ''' </summary>
     Public Function PerformPan(ByVal picDX As PictureBox, ByVal EX As Integer, ByVal EY As Integer, ByVal MouseDownX As Double, ByVal MouseDownY As Double, Optional ByRef newr As Single = 0.0, Optional ByRef newt As Single = 0.0) As Boolean
 
@@ -890,6 +890,7 @@ Partial Public Class GraphicsDX
 
         'update the picture to accommodate the latest change
         ChangeProjection(matp)
+        oneFrameRender()
 
         ' The stored offset already includes this drag, so the next call adds its own EX -
         ' MouseDownX on top of it.

@@ -18,8 +18,8 @@ Partial Public Class xMDIBridge
 
     ''' <summary>
     ''' Fills the Quick Access drop-down with one tickable entry per ShowQuickAccessDropDown flag,
-    ''' then a colour-scheme submenu. Entries appear in the order they are added. Each item's Name
-    ''' is its flag's name without the leading "Show".
+    ''' then the minimize entry and a colour-scheme submenu. Entries appear in the order they are
+    ''' added. Each flag entry's Name is its flag's name without the leading "Show".
     ''' </summary>
     Private Shared Function LoadRibbonQuickAccessDropDownItems(ByRef mdiMe As MainForm) As Boolean
         Const gtik_ribbon As String = "Ribbon"
@@ -370,6 +370,18 @@ Partial Public Class xMDIBridge
         miSep = New RibbonSeparator
         miSep.Text = xForm.GetTranslation("Ribbon Appearance", gtik_ribbon)
         QuickAccessDropDownButton.DropDownItems.Add(miSep)
+        miItem = New RibbonButton
+        miItem.Text = xForm.GetTranslation("Minimize the Ribbon", gtik_ribbon)
+        miItem.Name = "QuickAccessDropDownMinimizeRibbon"
+        miItem.AltKey = ""
+        If RibbonIsMinimized = True Then
+            miItem.SmallImage = CheckBoxImage
+        Else
+            miItem.SmallImage = EmptyImage
+        End If
+        miItem.ToolTipTitle = xForm.GetTranslation("Minimize the Ribbon", gtik_ribbon)
+        miItem.ToolTip = xForm.GetTranslation("Show only the tab names on the ribbon.", gtik_ribbon)
+        QuickAccessDropDownButton.DropDownItems.Add(miItem)
         miItem = New RibbonButton
         miItem.Text = xForm.GetTranslation("Ribbon Color Scheme", gtik_ribbon)
         miItem.Name = "QuickAccessDropDownRibbonColorScheme"

@@ -112,6 +112,7 @@ Partial Public Class xMdi
         mdi.cmdRunDetails.Visible = Running
         mdi.cmdRunMoreLess.Visible = Running
         mdi.ProgressBar.Visible = Running
+        mdi.lblXY.Visible = Not Running
         mdi.cboUnits.Visible = Not Running AndAlso ModelOpen
         mdi.cboCSys.Visible = Not Running AndAlso ModelOpen AndAlso Not OCXModelViewerIsOpen
         If Running Then

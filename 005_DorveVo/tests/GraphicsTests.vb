@@ -95,7 +95,6 @@ Public Class GraphicsTests
             Dim ppu As Single
             proxy.DXInitializeObjectModel(n, False, 0, 0.1, "Arial", False, False, False, 0, 0, ppu)
             proxy.DXUpdateWindowFromVB6(n, True, 0, 0.1, 0, 0)
-            proxy.RefreshWithoutSelectionFromVB6(n)
             Dim dev As Device = xMdi.GetChildForm(n).dx.m_D3DDev
             Dim lines As New List(Of String)
             For Each c As DrawCall In dev.DrawCalls.FindAll(Function(d) TypeOf d.Vertices Is CustomVertex.PositionColored())
