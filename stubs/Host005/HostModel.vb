@@ -98,6 +98,8 @@ Partial Public Class HostModel
                     l.XL = Math.Sqrt(Dot(d1, d1))
                     l.T = Axes(d1, If(Math.Abs(d1(3)) >= 0.999 * l.XL, New Double() {0, 1, 0, 0}, New Double() {0, 0, 0, 1}))
                     l.CardinalPoint = 10
+                    ' Its label is its number, which names its drawing in the model window.
+                    l.DesignID = lines.Count + 1
                     l.alive = True
                     ReDim l.inwindow(4) : ReDim l.visible(4)
                     For w As Integer = 1 To 4
@@ -167,6 +169,15 @@ Partial Public Class HostModel
             Dim f As Reflection.FieldInfo = GetType(SHOWARRAY).GetField(item, Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.IgnoreCase)
             f.SetValue(show, If(f.FieldType Is GetType(Boolean), CObj(True), CObj(-1)))
         Next
+        ' The view seen from plan angle 30 and elevation angle 25: the direction cosines of the
+        ' screen's x, its y and the line toward the eye, and the model's limits on the screen, which
+        ' the display limits show whole.
+        Dim pa As Double = 30 * Math.PI / 180, ea As Double = 25 * Math.PI / 180
+        Dim CT() As Double = {0, -Math.Sin(pa), Math.Cos(pa), 0}
+        Dim st() As Double = {0, -Math.Sin(ea) * Math.Cos(pa), -Math.Sin(ea) * Math.Sin(pa), Math.Cos(ea)}
+        Dim ht() As Double = {0, Math.Cos(ea) * Math.Cos(pa), Math.Cos(ea) * Math.Sin(pa), Math.Sin(ea)}
+        Dim sx() As Double = points.Select(Function(p) Dot(New Double() {0, p.gx, p.gy, p.gz}, CT)).DefaultIfEmpty().ToArray()
+        Dim sy() As Double = points.Select(Function(p) Dot(New Double() {0, p.gx, p.gy, p.gz}, st)).DefaultIfEmpty().ToArray()
         Dim ws(4) As WINDOWSTATEARRAY
         For i As Integer = 1 To 4
             ws(i).Loaded = 1
@@ -174,10 +185,12 @@ Partial Public Class HostModel
             ws(i).Display.PlanAngle = 30
             ws(i).Display.ElevAngle = 25
             ws(i).Display.AperAngle = 60
-            ReDim ws(i).Display.CT(3) : ReDim ws(i).Display.st(3) : ReDim ws(i).Display.ht(3)
+            ws(i).Display.CT = CType(CT.Clone(), Double()) : ws(i).Display.st = CType(st.Clone(), Double()) : ws(i).Display.ht = CType(ht.Clone(), Double())
             ReDim ws(i).Display.F(3) : ReDim ws(i).Display.FocusPoint(3) : ReDim ws(i).Display.LightDir(3)
-            ws(i).Display.XMmin = size.xMin : ws(i).Display.XMmax = size.xMax
-            ws(i).Display.YMmin = size.yMin : ws(i).Display.YMmax = size.yMax
+            ws(i).Display.XMmin = sx.Min() : ws(i).Display.XMmax = sx.Max()
+            ws(i).Display.YMmin = sy.Min() : ws(i).Display.YMmax = sy.Max()
+            ws(i).Display.XPmin = sx.Min() : ws(i).Display.XPmax = sx.Max()
+            ws(i).Display.YPmin = sy.Min() : ws(i).Display.YPmax = sy.Max()
             ws(i).speed = 50
             ws(i).ItemShow = CType(show, SHOWARRAY)
             ReDim ws(i).DisplayInteger(3)
@@ -191,6 +204,12 @@ Partial Public Class HostModel
         Dim dims As New S_Dimensions
         dims.LengthTol = 0.001 : dims.PixelClickSize = 5 : dims.PixelSnapSize = 8 : dims.ZoomStep = 10 : dims.ShrinkFact = 70
         SetDimensions(dims)
+        ' The colour table (OLE colours): dark items on a white background, frames in the host's
+        ' frame colour, selections in red; faces half shaded by the light.
+        SetAC(New S_Colors With {.BackGround = &HFFFFFF, .Texts = 0, .Guidelines = &H808080, .Axes = &HFF, .Points = &H800080,
+              .LinesFrame = Host.FrameColor, .LinesCable = &H8000, .LinesTendon = &H808000, .AreaEdges = &H404040, .AreaFillsPos = &HC0C0C0,
+              .AreaFillsNeg = &HA0A0A0, .SolidEdges = &H404040, .SolidFills = &HC0C0C0, .NLLinks = &H8000, .Springs = &H8000,
+              .Restraints = &H800000, .releases = &H8000, .ShadowLines = &HC0C0C0, .Selection = &HFF, .Highlight = &HFF, .ColorDarkness = 0.5})
         ModelLoaded = True
     End Sub
 
@@ -416,6 +435,7 @@ Partial Public Class HostModel
 #Region " Ribbon callbacks (IComCallBackRibbon) "
     Public Sub RibbonButtonClicked(ByVal TabName As String, ByVal PanelName As String, ByVal ButtonName As String) Implements IComCallBackRibbon.RibbonButtonClicked
         Log("RibbonButtonClicked " & TabName & " " & PanelName & " " & ButtonName)
+        Host.MenuClicked(ButtonName)
     End Sub
     Public Sub HelpRequestedClicked(ByVal HelpContextID As Integer) Implements IComCallBackRibbon.HelpRequestedClicked
         Log("HelpRequestedClicked " & HelpContextID)
@@ -452,7 +472,9 @@ Partial Public Class HostModel
             Case Else : Item = GetV(Of Boolean)(CurrentType)
         End Select
     End Sub
+    ''' <summary>Flags of window pw: the deformed shape shows when its plot type is 1.</summary>
     Public Sub RibbonCallBackBoolean2(ByVal CurrentType As String, ByVal pw As Integer, ByRef Item As Boolean) Implements IComCallBackRibbon.RibbonCallBackBoolean2
+        If CurrentType = "GetDeformedShowing" Then Item = GetOneWs(pw).PlotType = 1 : Return
         Item = GetV(Of Boolean)(K(CurrentType, pw))
     End Sub
     Public Sub RibbonCallBackBoolean3(ByVal CurrentType As String, ByVal CurrentSubType As String, ByVal pw As Integer, ByRef Item As Boolean) Implements IComCallBackRibbon.RibbonCallBackBoolean3
