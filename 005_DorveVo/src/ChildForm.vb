@@ -143,6 +143,7 @@ Public Class ChildForm
         picDX = New PictureBox
         picDX.Dock = DockStyle.Fill
         picDX.Visible = False
+        picDX.BackColor = ChildFormBackGroundColor
         Me.Controls.Add(picDX)
         Me.Controls.Add(pic)
         AnimationTimer = New System.Windows.Forms.Timer
