@@ -24,12 +24,6 @@ Public Class DockTests
         Return p
     End Function
 
-    Private Shared Sub Finish()
-        Dim f As MainForm = xApplication.MDIMe
-        If f IsNot Nothing AndAlso Not f.IsDisposed Then f.Close()
-        Application.DoEvents()
-    End Sub
-
     Private Shared Function Dock() As DockPanel
         Return xApplication.MDIMe.Controls.OfType(Of DockPanel)().Single()
     End Function
@@ -61,7 +55,7 @@ Public Class DockTests
             Assert.True(xMdi.GetChildForm(n1).Visible)
             Assert.False(xMdi.GetChildForm(n3).Visible)
         Finally
-            Finish()
+            HostJobsTests.Finish()
         End Try
     End Sub
 
@@ -81,7 +75,7 @@ Public Class DockTests
             Assert.Equal(1, dp.Panes.Count)
             Assert.Equal("2->1", closed)
         Finally
-            Finish()
+            HostJobsTests.Finish()
         End Try
     End Sub
 
@@ -107,7 +101,7 @@ Public Class DockTests
             Assert.Equal(New Point(200, 150), floating.Location)
             Assert.StartsWith("Dock = 0, X = 200, Y = 150, Tools = ", p.PrepareToolbarTextForIniFile()(7))
         Finally
-            Finish()
+            HostJobsTests.Finish()
         End Try
     End Sub
 

@@ -8,7 +8,7 @@ Public Class HostJobsTests
 
     Private Shared ReadOnly ModelFile As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "model.txt")
 
-    Private Shared Function Start(ByVal edition As String) As DorveVo.Interop.MainForm
+    Friend Shared Function Start(ByVal edition As String) As DorveVo.Interop.MainForm
         Dim p As DorveVo.Interop.MainForm = Host005.Host.StartHost(edition, ModelFile)
         p.Show()
         p.ShowFromBannerForm()
@@ -45,7 +45,7 @@ Public Class HostJobsTests
         Return n
     End Function
 
-    Private Shared Sub Finish()
+    Friend Shared Sub Finish()
         Dim f As MainForm = xApplication.MDIMe
         If f IsNot Nothing AndAlso Not f.IsDisposed Then f.Close()
         Application.DoEvents()

@@ -8,24 +8,11 @@ Public Class ModelWindowTests
 
     Private Shared ReadOnly Flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
 
-    Private Shared Function Start(ByVal edition As String) As DorveVo.Interop.MainForm
-        Dim p As DorveVo.Interop.MainForm = Host005.Host.StartHost(edition, IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "model.txt"))
-        p.Show()
-        p.ShowFromBannerForm()
-        Application.DoEvents()
-        Return p
-    End Function
-
-    Private Shared Sub Finish()
-        If xApplication.MDIMe IsNot Nothing AndAlso Not xApplication.MDIMe.IsDisposed Then xApplication.MDIMe.Close()
-        Application.DoEvents()
-    End Sub
-
     ' Display > Show Deformed Shape: the window's next frame is the deformed model, point 6 (6, 5, 3)
     ' moved by 50 x 0.014 along x.
     <Fact>
     Public Sub DeformedShapeIsDrawnWhenShown()
-        Start("SAP2000")
+        HostJobsTests.Start("SAP2000")
         Try
             Dim cf As ChildForm = xMdi.GetChildForm(Host005.Host.OpenModelWindow())
             Host005.Host.ShowDeformedShape()
@@ -35,13 +22,13 @@ Public Class ModelWindowTests
             Next
             Assert.Equal(6.7, x.Max(), 3)
         Finally
-            Finish()
+            HostJobsTests.Finish()
         End Try
     End Sub
 
     <Fact>
     Public Sub WheelOnTheModelWindowReachesTheHost()
-        Dim p As DorveVo.Interop.MainForm = Start("SAP2000")
+        Dim p As DorveVo.Interop.MainForm = HostJobsTests.Start("SAP2000")
         Dim wheels As New List(Of Integer)
         AddHandler p.ChildFormMouseWheel, Sub(ipw, s, x, y, d) wheels.Add(d)
         Try
@@ -49,13 +36,13 @@ Public Class ModelWindowTests
             GetType(Control).GetMethod("OnMouseWheel", Flags).Invoke(cf, New Object() {New MouseEventArgs(MouseButtons.None, 0, 50, 40, -120)})
             Assert.Equal({-120}, wheels.ToArray())
         Finally
-            Finish()
+            HostJobsTests.Finish()
         End Try
     End Sub
 
     <Fact>
     Public Sub RunButtonsAreOnTopDuringARun()
-        Dim p As DorveVo.Interop.MainForm = Start("SAP2000")
+        Dim p As DorveVo.Interop.MainForm = HostJobsTests.Start("SAP2000")
         Try
             p.SetStatusBarContolsFromVB6(1, False, False, False, 50, False, True)
             For Each b As Control In xApplication.MDIMe.Controls.Find("panStatus", True)(0).Controls.OfType(Of Button)().Where(Function(c) c.Name.StartsWith("cmdRun"))
@@ -63,13 +50,13 @@ Public Class ModelWindowTests
                 Assert.Same(b, b.Parent.GetChildAtPoint(at, GetChildAtPointSkip.Invisible))
             Next
         Finally
-            Finish()
+            HostJobsTests.Finish()
         End Try
     End Sub
 
     <Fact>
     Public Sub QuickAccessItemMinimizesTheRibbon()
-        Start("ZenleLixBridge")
+        HostJobsTests.Start("ZenleLixBridge")
         Try
             Dim r As ZENLELIXRibbon.Ribbon = CType(xApplication.MDIMe.Controls.Find("Ribbon1", True)(0), ZENLELIXRibbon.Ribbon)
             r.DrawToBitmap(New Bitmap(r.Width, r.Height), r.ClientRectangle)
@@ -80,7 +67,7 @@ Public Class ModelWindowTests
             Assert.True(r.Minimized)
         Finally
             xMDIBridge.RibbonIsMinimized = False
-            Finish()
+            HostJobsTests.Finish()
         End Try
     End Sub
 

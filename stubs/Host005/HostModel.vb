@@ -178,6 +178,7 @@ Partial Public Class HostModel
         Dim ht() As Double = {0, Math.Cos(ea) * Math.Cos(pa), Math.Cos(ea) * Math.Sin(pa), Math.Sin(ea)}
         Dim sx() As Double = points.Select(Function(p) Dot(New Double() {0, p.gx, p.gy, p.gz}, CT)).DefaultIfEmpty().ToArray()
         Dim sy() As Double = points.Select(Function(p) Dot(New Double() {0, p.gx, p.gy, p.gz}, st)).DefaultIfEmpty().ToArray()
+        Dim xMin As Double = sx.Min(), xMax As Double = sx.Max(), yMin As Double = sy.Min(), yMax As Double = sy.Max()
         Dim ws(4) As WINDOWSTATEARRAY
         For i As Integer = 1 To 4
             ws(i).Loaded = 1
@@ -187,10 +188,10 @@ Partial Public Class HostModel
             ws(i).Display.AperAngle = 60
             ws(i).Display.CT = CType(CT.Clone(), Double()) : ws(i).Display.st = CType(st.Clone(), Double()) : ws(i).Display.ht = CType(ht.Clone(), Double())
             ReDim ws(i).Display.F(3) : ReDim ws(i).Display.FocusPoint(3) : ReDim ws(i).Display.LightDir(3)
-            ws(i).Display.XMmin = sx.Min() : ws(i).Display.XMmax = sx.Max()
-            ws(i).Display.YMmin = sy.Min() : ws(i).Display.YMmax = sy.Max()
-            ws(i).Display.XPmin = sx.Min() : ws(i).Display.XPmax = sx.Max()
-            ws(i).Display.YPmin = sy.Min() : ws(i).Display.YPmax = sy.Max()
+            ws(i).Display.XMmin = xMin : ws(i).Display.XMmax = xMax
+            ws(i).Display.YMmin = yMin : ws(i).Display.YMmax = yMax
+            ws(i).Display.XPmin = xMin : ws(i).Display.XPmax = xMax
+            ws(i).Display.YPmin = yMin : ws(i).Display.YPmax = yMax
             ws(i).speed = 50
             ws(i).ItemShow = CType(show, SHOWARRAY)
             ReDim ws(i).DisplayInteger(3)
