@@ -35,6 +35,7 @@ Public Class clsConnection
     ''' </summary>
     Public Sub LoadForce_SAP2000()
         Force = New SForce
+        Try
         frmMain.xlWorkSheet = frmMain.xlWorkBook.Worksheets("Joint Reactions") ' نام ورق اکسل
         ' Before the increment, NumberItems + 4 is the same row that NumberItems + 3 reads after
         ' it, so the row tested is the row loaded.
@@ -66,8 +67,10 @@ Public Class clsConnection
         Loop
         ' The workbook is closed and Excel quit here, so frmMain.xlWorkSheet cannot be used after
         ' any of these loaders returns.
+        Finally
         frmMain.xlWorkBook.Close()
         frmMain.xlApp.Quit()
+        End Try
     End Sub
     ''' <summary>
     ''' Same sheet name and start row as the SAP2000 loader, but the columns differ. The joint is in
@@ -76,6 +79,7 @@ Public Class clsConnection
     ''' </summary>
     Public Sub LoadForce_ETABS()
         Force = New SForce
+        Try
         frmMain.xlWorkSheet = frmMain.xlWorkBook.Worksheets("Joint Reactions") ' نام ورق اکسل
         Do Until frmMain.xlWorkSheet.Cells(Force.NumberItems + 4, 1).value = Nothing
             Force.NumberItems = Force.NumberItems + 1
@@ -102,8 +106,10 @@ Public Class clsConnection
             ' joint and combination get the same name.
             Force.CmbGenerateName(Force.NumberItems - 1) = Force.JointName(Force.NumberItems - 1) & "-" & Force.CmbName(Force.NumberItems - 1)
         Loop
+        Finally
         frmMain.xlWorkBook.Close()
         frmMain.xlApp.Quit()
+        End Try
     End Sub
     ''' <summary>
     ''' Reads "Sheet1" with one header row. The row tested is the one before the row loaded, so the
@@ -111,6 +117,7 @@ Public Class clsConnection
     ''' </summary>
     Public Sub LoadForce_ETABS9()
         Force = New SForce
+        Try
         frmMain.xlWorkSheet = frmMain.xlWorkBook.Worksheets("Sheet1") ' نام ورق اکسل
         Do Until frmMain.xlWorkSheet.Cells(Force.NumberItems + 1, 1).value = Nothing
             Force.NumberItems = Force.NumberItems + 1
@@ -137,22 +144,26 @@ Public Class clsConnection
         ' Drops that trailing empty item from the count. The arrays keep one extra element. If row
         ' 1 is empty, the count ends at -1.
         Force.NumberItems = Force.NumberItems - 1
+        Finally
         frmMain.xlWorkBook.Close()
         frmMain.xlApp.Quit()
+        End Try
     End Sub
 #End Region
 
 #Region "LoadForce"
     ''' <summary>
     ''' Grid row i is matched to force item i, so the grid must list the items in the same order
-    ''' with at least NumberItems rows. Column 3 is the special flag. Flags are only ever set to
-    ''' True here, never cleared, until Force is rebuilt.
+    ''' with at least NumberItems rows. Column 3 is the special flag. Each flag is set or cleared
+    ''' from the grid on every call.
     ''' </summary>
     Public Sub CheckLoadIsSpecial()
         Dim i As Integer
         For i = 0 To Force.NumberItems - 1
             If frmMain.DataGridLoads.Rows(i).Cells(3).Value = True Then
                 Force.IsSpecial(i) = True
+            Else
+                Force.IsSpecial(i) = False
             End If
         Next
     End Sub

@@ -61,6 +61,20 @@ Public Class ImportTests
     End Sub
 
     <Fact>
+    Public Sub UntickedLoadIsNoLongerSpecial()
+        Ui.Run(Sub()
+                   Dim f As frmMain = Ui.Main()
+                   Import(f, f.btnSAPLoading, "SAP2000.xlsx")
+                   f.DataGridLoads.Rows(0).Cells(3).Value = True
+                   f.Connection.CheckLoadIsSpecial()
+                   Assert.True(f.Connection.Force.IsSpecial(0))
+                   f.DataGridLoads.Rows(0).Cells(3).Value = False
+                   f.Connection.CheckLoadIsSpecial()
+                   Assert.False(f.Connection.Force.IsSpecial(0))
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub WorkbookWithoutTheSheetGivesTheMessage()
         Ui.Run(Sub()
                    Dim f As frmMain = Ui.Main()
