@@ -482,6 +482,8 @@ Public Class clsGeneratSAPModel
         Dim allPoints() As String
         Dim I As Integer
         Dim DateType As Long
+        Dim NumberNames As Integer
+        Dim AreaNames() As String
         ret = SapModel.SelectObj.All(False)
 
         If frmMain.Connection.ColSec.type = Sectype.I Then
@@ -500,13 +502,15 @@ Public Class clsGeneratSAPModel
         Next
 
         ret = SapModel.SelectObj.All(False)
-        ' Every name from 400 down to 1 is then divided with a second mesh option, whether or not
-        ' an area has that name.
-        For Step1 = 400 To 1 Step -1
+        ' Every area present after the first pass is then divided with a second mesh option,
+        ' taken from the current name list and counting down.
+        ret = SapModel.AreaObj.GetNameList(NumberNames, AreaNames)
+        FrmMesh.ProgressBar1.Maximum = NumberNames
+        For Step1 = NumberNames - 1 To 0 Step -1
             ret = SapModel.SelectObj.All(False)
-            ret = SapModel.EditArea.Divide(Step1.ToString, 5, DateType, allPoints, 2, 2, 0, 0, False, False, False, False, 0, 0, False, False, False, False)
-            ' The bar runs from 0 to 399 as Step1 counts down.
-            FrmMesh.ProgressBar1.Value = 400 - Step1
+            ret = SapModel.EditArea.Divide(AreaNames(Step1), 5, DateType, allPoints, 2, 2, 0, 0, False, False, False, False, 0, 0, False, False, False, False)
+            ' The bar runs from 0 to NumberNames - 1 as Step1 counts down.
+            FrmMesh.ProgressBar1.Value = NumberNames - 1 - Step1
             FrmMesh.Refresh()
         Next
         ret = SapModel.SelectObj.ClearSelection()
@@ -661,7 +665,7 @@ Public Class clsGeneratSAPModel
             ' Both tests use the same limit, so for any finite N exactly one of them sets
             ' FcrNominal.
             If N <= 4.71 * ((196133 / Fy) ^ (1 / 2)) Then
-                FcrNominal = 0.658 ^ (Fy / Fcr1) * Fy * 9.806 / 100
+                FcrNominal = 0.658 ^ (Fy / Fcr1) * Fy
             End If
             If N > 4.71 * ((196133 / Fy) ^ (1 / 2)) Then
                 FcrNominal = 0.877 * Fcr1
@@ -670,6 +674,7 @@ Public Class clsGeneratSAPModel
         End If
 
 
+        For I = 0 To frmMain.Connection.Force_Analysis.NumberItems - 1
         With frmMain.Connection
             If .DesignType = DsignType.ASD Then
                 ' The divisors 1000 and 1000000 bring the products to the kN and kN·m used in
@@ -697,7 +702,6 @@ Public Class clsGeneratSAPModel
         End With
 
         'Checking Dynamic Forces
-        For I = 0 To frmMain.Connection.Force_Analysis.NumberItems - 1
             ' For combinations flagged IsSpecial, each force is limited to the caps computed
             ' above. P, M1 and M2 keep their sign, while V1 and V2 are set to the positive cap
             ' whatever their sign.
@@ -1274,12 +1278,12 @@ Public Class clsGeneratSAPModel
             ' With IsShearConsidered off, the full limits of 0.75 and 0.5 of Fnt apply whatever
             ' the shear.
             If frmMain.Connection.IsShearConsidered = True Then
-                ' Bolt shear reduces the tension limit. If the reduced term goes negative, the
-                ' unreduced limits are used for both ASD and LRFD, and that test uses the LRFD
+                ' Bolt shear reduces the tension limit. If the reduced term goes negative, no
+                ' tension is allowed for either ASD or LRFD, and that test uses the LRFD
                 ' form of the term.
                 If (1.3 * BoltStress.Fnt - (BoltStress.Fnt * BoltStress.fv(I) / 0.75 / BoltStress.Fnv)) < 0 Then
-                    BoltStress.AllowedFtLRFD(I) = 0.75 * BoltStress.Fnt
-                    BoltStress.AllowedFtASD(I) = 0.5 * BoltStress.Fnt
+                    BoltStress.AllowedFtLRFD(I) = 0
+                    BoltStress.AllowedFtASD(I) = 0
                 Else
                     ' Example: Fu = 400 gives Fnt = 300 and Fnv = 160. With fv = 35.8, the LRFD
                     ' term is 0.75 × (390 − 89.5) = 225.4, held to the cap 0.75 × 300 = 225.
@@ -1288,8 +1292,8 @@ Public Class clsGeneratSAPModel
 
                     ' The ASD form uses fv × 2 in place of fv / 0.75. With the same numbers, 0.5 ×
                     ' (390 − 134.25) = 127.9, which is below the cap of 150.
-                    BoltStress.AllowedFtASD(I) = Math.Min(0.5 * ((1.3 * BoltStress.Fnt) - (BoltStress.Fnt * BoltStress.fv(I) * 2 / BoltStress.Fnv)), _
-                                                      0.5 * BoltStress.Fnt)
+                    BoltStress.AllowedFtASD(I) = Math.Max(Math.Min(0.5 * ((1.3 * BoltStress.Fnt) - (BoltStress.Fnt * BoltStress.fv(I) * 2 / BoltStress.Fnv)), _
+                                                      0.5 * BoltStress.Fnt), 0)
                 End If
             Else
                 BoltStress.AllowedFtLRFD(I) = 0.75 * BoltStress.Fnt

@@ -30,4 +30,23 @@ Public Class StartTests
                    Assert.Equal(f.Connection.SAPModelling.BaseStress.SupportedPointNumber, f.Z1.GraphPane.CurveList.Count)
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub AsdBoltInTensionFailsUnderHighShear()
+        Ui.Run(Sub()
+                   Dim f As frmMain = Ui.Main()
+                   Dim c = f.Connection
+                   f.rdoASD.Checked = True
+                   f.txtP.Text = "500"
+                   f.txtM1.Text = "300"
+                   ' Bolt shear stress 0.8 of Fnv: the ASD tension term is below zero.
+                   f.txtV1.Text = CStr(Math.Round(0.8 * 0.4 * c.Material.Fu * c.Bolts.Area * c.Bolts.Number / 1000))
+                   f.TabControl1.SelectedTab = f.TabPage2
+                   f.Button3.PerformClick()
+                   Assert.True(c.SAPModelling.BoltStress.Ratio_Max > 1)
+                   f.txtV1.Text = "0"
+                   f.txtM1.Text = "0"
+                   f.rdoLRFD.Checked = True
+               End Sub)
+    End Sub
 End Class

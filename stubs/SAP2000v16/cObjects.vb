@@ -110,6 +110,12 @@ Public Class cAreaObj
         Return 0
     End Function
 
+    Public Function GetNameList(ByRef NumberNames As Integer, ByRef MyName() As String) As Integer
+        MyName = M.Areas.Select(Function(a) a.Name).ToArray()
+        NumberNames = MyName.Length
+        Return 0
+    End Function
+
     Private Function Targets(Name As String, ItemType As eItemType) As List(Of ModelArea)
         If ItemType = eItemType.SelectedObjects Then Return M.Areas.Where(Function(a) M.Selected.Contains(a)).ToList()
         Return M.Areas.Where(Function(a) a.Name = Name).ToList()
@@ -192,6 +198,8 @@ Public Class cSelect
     End Sub
 
     Public Function All(Optional DeSelect As Boolean = False) As Integer
+        ' Only model objects are ever selected, so as many selected as there are objects is all of them.
+        If Not DeSelect AndAlso M.Selected.Count = M.Points.Count + M.Areas.Count + M.Links.Count Then Return 0
         For Each l In New IList() {M.Points, M.Areas, M.Links}
             If DeSelect Then M.Selected.ExceptWith(l.Cast(Of Object)) Else M.Selected.UnionWith(l.Cast(Of Object))
         Next
@@ -301,7 +309,9 @@ Public Class cEditArea
                 ' when the area's own (u, v) place is the point.
                 Dim g11 = dot(e1, e1), g22 = dot(e2, e2), g12 = dot(e1, e2), g = g11 * g22 - g12 ^ 2
                 If g <= 0 Then Return 1
+                Dim lo = xyz.Select(Function(q) q.Min() - 0.000001).ToArray(), hi = xyz.Select(Function(q) q.Max() + 0.000001).ToArray()
                 For Each p In M.Points
+                    If p.X < lo(0) OrElse p.X > hi(0) OrElse p.Y < lo(1) OrElse p.Y > hi(1) OrElse p.Z < lo(2) OrElse p.Z > hi(2) Then Continue For
                     Dim dx = p.X - c(0).X, dy = p.Y - c(0).Y, dz = p.Z - c(0).Z
                     Dim d1 = dx * e1(0) + dy * e1(1) + dz * e1(2), d2 = dx * e2(0) + dy * e2(1) + dz * e2(2)
                     Dim u = (d1 * g22 - d2 * g12) / g, v = (d2 * g11 - d1 * g12) / g
