@@ -57,7 +57,7 @@ Public Class clsSharedParam
         Sections(0).tw = 4.1
         Sections(0).k = 13
         Sections(0).s = 34200
-        Sections(0).W = 5781.81818181818
+        Sections(0).W = 39400
         Sections(0).A = 1030
         Sections(0).type = Sectype.I
 
@@ -78,7 +78,7 @@ Public Class clsSharedParam
         Sections(2).tf = 6.9
         Sections(2).tw = 4.7
         Sections(2).k = 14
-        Sections(2).s = 7285.7142857143
+        Sections(2).s = 77285.7142857143
         Sections(2).W = 88300
         Sections(2).A = 1640
         Sections(2).type = Sectype.I
@@ -509,7 +509,7 @@ Public Class clsSharedParam
         Sections(41).tw = 4.1
         Sections(41).k = 13
         Sections(41).s = 68400
-        Sections(41).W = 11563.63636
+        Sections(41).W = 78800
         Sections(41).A = 2060
         Sections(41).type = Sectype.II
 
@@ -530,7 +530,7 @@ Public Class clsSharedParam
         Sections(43).tf = 6.9
         Sections(43).tw = 4.7
         Sections(43).k = 14
-        Sections(43).s = 14571.42857
+        Sections(43).s = 154571.4286
         Sections(43).W = 176600
         Sections(43).A = 3280
         Sections(43).type = Sectype.II
@@ -1204,7 +1204,7 @@ Public Class clsSharedParam
 
         LSections(10).Name = "L45X4"
         LSections(10).H = 45
-        LSections(10).tw = 7
+        LSections(10).tw = 4
         LSections(10).k = 11
 
         LSections(11).Name = "L40X5"
@@ -1214,7 +1214,7 @@ Public Class clsSharedParam
 
         LSections(12).Name = "L35X6"
         LSections(12).H = 35
-        LSections(12).tw = 11
+        LSections(12).tw = 6
         LSections(12).k = 11
 
         LSections(13).Name = "L50X4"
