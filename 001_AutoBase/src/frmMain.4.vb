@@ -93,10 +93,11 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Expects a selected row: SelectedRows(0) is read without checking that one exists.
+    ''' Expects a selected row: when none is selected, nothing is removed.
     ''' </summary>
     Private Sub btnDeleteStiff_Click(sender As Object, e As EventArgs) Handles btnDeleteStiff.Click
         If Connection.Stiffners.GuideLines.NumberItem > 0 Then
+            If DataGrid1.SelectedRows.Count = 0 Then Exit Sub
             Connection.Stiffners.GuideLines.NumberItem -= 1
             ' The count is decremented before the row is removed, so the renumbering loop covers
             ' exactly the remaining rows.
@@ -439,14 +440,16 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
+        Dim frm As frmMeshing = Nothing
         Try
-            ' frmMeshing is shown while the report is written and closed once WriteDoc returns.
+            ' frmMeshing is shown while the report is written and closed once WriteDoc returns or fails.
             ' Any exception from WriteDoc is reported with the same Word-related message.
-            Dim frm As New frmMeshing(4)
+            frm = New frmMeshing(4)
             frm.Show()
             WriteDoc()
             frm.Close()
         Catch ex As Exception
+            If frm IsNot Nothing Then frm.Close()
             MsgBox("لطفا ماکروسافت ورد را نصب کنید")
         End Try
     End Sub

@@ -339,13 +339,15 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub نمایشگزارشToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles نمایشگزارشToolStripMenuItem.Click
+        Dim frm As frmMeshing = Nothing
         Try
-            ' frm stays open only while WriteDoc runs.
-            Dim frm = New frmMeshing(4)
+            ' frm stays open only while WriteDoc runs, and is closed when it fails.
+            frm = New frmMeshing(4)
             frm.Show()
             WriteDoc()
             frm.Close()
         Catch Ex As Exception
+            If frm IsNot Nothing Then frm.Close()
             MsgBox("خطايي در ساخت گزارش رخ داد") : Exit Sub
         End Try
     End Sub

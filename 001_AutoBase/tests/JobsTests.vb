@@ -100,6 +100,20 @@ Public Class JobsTests
     End Sub
 
     <Fact>
+    Public Sub DeletingWithNoStiffenerSelectedKeepsTheRows()
+        Ui.Run(Sub()
+                   Dim f As frmMain = Ui.Main()
+                   f.Connection.Stiffners.ClearStiffners()
+                   f.Button1.PerformClick()
+                   f.DataGrid1.ClearSelection()
+                   f.btnDeleteStiff.PerformClick()
+                   Assert.Equal(4, f.Connection.Stiffners.GuideLines.NumberItem)
+                   Assert.Equal(4, f.DataGrid1.Rows.Count)
+                   f.Connection.Stiffners.ClearStiffners()
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ManualLoadsGoToTheHandForce()
         Ui.Run(Sub()
                    Dim f As frmMain = Ui.Main()
