@@ -34,21 +34,24 @@ Public Class frmSection
 #End Region
 #Region "ست کردن"
     ''' <summary>
-    ''' CDbl throws on non-numeric text. Fields are written in order, so one bad box leaves the
-    ''' earlier fields already saved and the dialog open.
+    ''' CDbl throws on non-numeric text. All boxes are converted before any field is written, so
+    ''' one bad box leaves nothing saved and the dialog open.
     ''' </summary>
     Private Sub SetConnection()
+        Dim vH As Double = CDbl(txtH.Text), vB As Double = CDbl(txtB.Text), vtf As Double = CDbl(txttf.Text)
+        Dim vtw As Double = CDbl(txttw.Text), vk As Double = CDbl(txtk.Text), ve As Double = CDbl(txte.Text)
+        Dim vs As Double = CDbl(txtS.Text), vW As Double = CDbl(txtW.Text), vA As Double = CDbl(txtA.Text)
 
         frmMain.Connection.ColSec.Name = ComboBox1.Text
-        frmMain.Connection.ColSec.H = CDbl(txtH.Text)
-        frmMain.Connection.ColSec.B = CDbl(txtB.Text)
-        frmMain.Connection.ColSec.tf = CDbl(txttf.Text)
-        frmMain.Connection.ColSec.tw = CDbl(txttw.Text)
-        frmMain.Connection.ColSec.k = CDbl(txtk.Text)
-        frmMain.Connection.ColSec.e = CDbl(txte.Text)
-        frmMain.Connection.ColSec.s = CDbl(txtS.Text)
-        frmMain.Connection.ColSec.W = CDbl(txtW.Text)
-        frmMain.Connection.ColSec.A = CDbl(txtA.Text)
+        frmMain.Connection.ColSec.H = vH
+        frmMain.Connection.ColSec.B = vB
+        frmMain.Connection.ColSec.tf = vtf
+        frmMain.Connection.ColSec.tw = vtw
+        frmMain.Connection.ColSec.k = vk
+        frmMain.Connection.ColSec.e = ve
+        frmMain.Connection.ColSec.s = vs
+        frmMain.Connection.ColSec.W = vW
+        frmMain.Connection.ColSec.A = vA
         frmMain.Connection.ColSec.type = CType(PictureBox1.Image.Tag, Sectype)
 
     End Sub
@@ -117,7 +120,15 @@ Public Class frmSection
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
-        SetConnection()
+        Try
+            SetConnection()
+        Catch ex As InvalidCastException
+            MessageBox.Show(ex.Message)
+            Exit Sub
+        Catch ex As OverflowException
+            MessageBox.Show(ex.Message)
+            Exit Sub
+        End Try
         frmMain.BtnCol.Text = ComboBox1.Text
 
         Me.Close()
