@@ -33,11 +33,12 @@ Public Class SoftwareUpdatesForm
 
         ' Add any initialization after the InitializeComponent() call.
         InitializeDPIScale()
-        ' type must be set before initializeUpdatesDataGrid, which reads it. The DPI factors must
-        ' exist before it sets column widths.
+        ' StandardForm runs before the grid's columns exist, since initializeUpdatesDataGrid
+        ' scales their widths itself. type must be set before initializeUpdatesDataGrid, which
+        ' reads it. The DPI factors must exist before it sets column widths.
+        StandardForm(Me)
         type = t
         initializeUpdatesDataGrid()
-        StandardForm(Me)
 
     End Sub
 
@@ -123,7 +124,7 @@ Public Class SoftwareUpdatesForm
                 End If
             Catch ex As Exception
                 Dim cell As DataGridViewCell = updatesDataGridView.Rows(e.RowIndex).Cells(0)
-                Dim zenlelixSoftware As String = CType(updatesDataGridView.Rows(e.RowIndex).Cells(0).Value, String)
+                Dim zenlelixSoftware As String = updatesDataGridView.Rows(e.RowIndex).Cells(0).Value.ToString()
 
                 ' A name containing "Utilities" picks the utilities readme; any other name picks
                 ' the main readme.

@@ -73,6 +73,17 @@ Public Class UpdatesTests
     End Sub
 
     <Fact>
+    Public Sub ViewLinkThatCannotOpenRaisesTheReadmeEvent()
+        Dim form As New SoftwareUpdatesForm("wizard")
+        form.checkForSoftwareUpdates()
+        CType(form.updatesDataGridView.Rows(1).Cells(0).Value, Product).readMeURL = ""
+        Dim actions As New List(Of String)
+        AddHandler form.OnWizardLinkClick, Sub(s, a) actions.Add(a.action)
+        GetType(SoftwareUpdatesForm).GetMethod("updateDataGridView_CellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, {form, New DataGridViewCellEventArgs(3, 1)})
+        Assert.Equal({"show lmutil readme"}, actions.ToArray())
+    End Sub
+
+    <Fact>
     Public Sub KnownIssuesOfTheProductAreShown()
         Dim form As New SoftwareUpdatesForm("product")
         form.checkForSoftwareUpdates(productName:="DemoProduct")
@@ -104,4 +115,5 @@ Public Class UpdatesTests
         Assert.True(IO.File.Exists(Path.Combine(folder, "Modeling basics.jpg")))
         Assert.Equal(2, doc.SelectNodes("/startPageData/techTips/tip").Count)
     End Sub
+
 End Class
