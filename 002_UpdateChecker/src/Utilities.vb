@@ -79,6 +79,14 @@ Public Module Utilities
         proc.StartInfo.Verb = "runas"
         proc.Start()
 
+        'Read messages while the process runs so its output buffer does not fill up.
+        Dim readOutput As Func(Of String) = Nothing
+        Dim readResult As IAsyncResult = Nothing
+        If useShellExecute = False Then
+            readOutput = AddressOf proc.StandardOutput.ReadToEnd
+            readResult = readOutput.BeginInvoke(Nothing, Nothing)
+        End If
+
         While proc.HasExited = False
             Application.DoEvents()
             m.Cursor = Cursors.WaitCursor
@@ -89,7 +97,7 @@ Public Module Utilities
         Dim output As String = " "
         If useShellExecute = False Then
             'This is used to capture messages.
-            output = proc.StandardOutput.ReadToEnd
+            output = readOutput.EndInvoke(readResult)
         End If
 
         'Wait until process is finished running.
@@ -203,12 +211,14 @@ Public Module Utilities
                 request = System.Net.HttpWebRequest.Create("http://www.vendor.example/product-embedded-content/feed/software-updates")
                 request.Timeout = 15000
 
-                Dim res As System.Net.WebResponse = request.GetResponse()
-                Dim ResponseStream As IO.Stream = res.GetResponseStream()
-                tempdoc.XmlResolver = Nothing
-                tempdoc.Load(ResponseStream)
-                ResponseStream.Close()
-                res.Close()
+                Using res As System.Net.WebResponse = request.GetResponse()
+                    Using ResponseStream As IO.Stream = res.GetResponseStream()
+                        tempdoc.XmlResolver = Nothing
+                        tempdoc.Load(ResponseStream)
+                        ResponseStream.Close()
+                    End Using
+                    res.Close()
+                End Using
                 request = Nothing
             Catch ex As Exception
                 request = Nothing
@@ -239,12 +249,14 @@ Public Module Utilities
             Try
                 request = System.Net.HttpWebRequest.Create("http://www.vendor.example/product-embedded-content/feed/zenlelix-news-media")
                 request.Timeout = 15000
-                Dim r As System.Net.WebResponse = request.GetResponse()
-                Dim ResponseStream As IO.Stream = r.GetResponseStream()
-                tempdoc.XmlResolver = Nothing
-                tempdoc.Load(ResponseStream)
-                ResponseStream.Close()
-                r.Close()
+                Using r As System.Net.WebResponse = request.GetResponse()
+                    Using ResponseStream As IO.Stream = r.GetResponseStream()
+                        tempdoc.XmlResolver = Nothing
+                        tempdoc.Load(ResponseStream)
+                        ResponseStream.Close()
+                    End Using
+                    r.Close()
+                End Using
                 request = Nothing
             Catch ex As Exception
                 request = Nothing
@@ -381,12 +393,14 @@ Public Module Utilities
             Try
                 request = System.Net.HttpWebRequest.Create("http://www.vendor.example/product-embedded-content/feed/etabs-watch-and-learn")
                 request.Timeout = 15000
-                Dim resp As System.Net.WebResponse = request.GetResponse()
-                Dim ResponseStream As IO.Stream = resp.GetResponseStream()
-                tempdoc.XmlResolver = Nothing
-                tempdoc.Load(ResponseStream)
-                ResponseStream.Close()
-                resp.Close()
+                Using resp As System.Net.WebResponse = request.GetResponse()
+                    Using ResponseStream As IO.Stream = resp.GetResponseStream()
+                        tempdoc.XmlResolver = Nothing
+                        tempdoc.Load(ResponseStream)
+                        ResponseStream.Close()
+                    End Using
+                    resp.Close()
+                End Using
                 request = Nothing
             Catch ex As Exception
                 request = Nothing
@@ -431,12 +445,14 @@ Public Module Utilities
             Try
                 request = System.Net.HttpWebRequest.Create("http://www.vendor.example/export/wiki/tech-tips?program=etabs")
                 request.Timeout = 15000
-                Dim resp As System.Net.WebResponse = request.GetResponse()
-                Dim ResponseStream As IO.Stream = resp.GetResponseStream()
-                tempdoc.XmlResolver = Nothing
-                tempdoc.Load(ResponseStream)
-                ResponseStream.Close()
-                resp.Close()
+                Using resp As System.Net.WebResponse = request.GetResponse()
+                    Using ResponseStream As IO.Stream = resp.GetResponseStream()
+                        tempdoc.XmlResolver = Nothing
+                        tempdoc.Load(ResponseStream)
+                        ResponseStream.Close()
+                    End Using
+                    resp.Close()
+                End Using
                 request = Nothing
             Catch ex As Exception
                 request = Nothing
@@ -621,7 +637,7 @@ Public Module Utilities
             X = doc.SelectNodes(query)
             i = 0
             For Each node In X
-                s = node.ChildNodes.Item(i).InnerText
+                s = node.ChildNodes.Item(0).InnerText
                 i = i + 1
             Next
         Catch e As Exception
@@ -665,7 +681,7 @@ Public Module Utilities
         End If
 
         ' proceed as there is Internet connection
-        If allProducts Is Nothing Then Call downloadAndBuildProductCatalog(product)
+        If configFile Is Nothing Then Call downloadAndBuildProductCatalog(product) Else Call buildProductCatalog(configFile, product)
 
         Dim dict As System.Collections.IDictionaryEnumerator = allProducts.GetEnumerator()
         Dim aProduct As Product
@@ -690,7 +706,7 @@ Public Module Utilities
         End If
 
         ' proceed as there is Internet connection
-        If allProducts Is Nothing Then Call downloadAndBuildProductCatalog(product)
+        If configFile Is Nothing Then Call downloadAndBuildProductCatalog(product) Else Call buildProductCatalog(configFile, product)
 
         Dim dict As System.Collections.IDictionaryEnumerator = allProducts.GetEnumerator()
         Dim aProduct As Product
@@ -717,7 +733,9 @@ Public Module Utilities
         End If
 
         ' proceed as there is Internet connection
-        If selectedKnownIssue Is Nothing Then Call downloadAndBuildProductCatalog(product)
+        selectedKnownIssue = Nothing
+        If configFile Is Nothing Then Call downloadAndBuildProductCatalog(product) Else Call buildProductCatalog(configFile, product)
+        If selectedKnownIssue Is Nothing Then Return String.Empty
 
         Return selectedKnownIssue.knownIsusesUpdatedDate
 

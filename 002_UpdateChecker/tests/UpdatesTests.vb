@@ -104,6 +104,13 @@ Public Class UpdatesTests
     End Sub
 
     <Fact>
+    Public Sub QueriesAnswerForEachProductInTurn()
+        Assert.Equal("2014-03-01", Utilities.LatestKnownIssuesDate("DemoProduct"))
+        Assert.Equal("3.1", Utilities.LatestVersion("DemoUtilities"))
+        Assert.Equal("", Utilities.LatestKnownIssuesDate("DemoUtilities"))
+    End Sub
+
+    <Fact>
     Public Sub CacheFeedDataWritesTheStartPageCache()
         Utilities.CacheFeedData()
         Dim folder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "Example Vendor", "ETABS 2013", "Start Page")
@@ -116,4 +123,9 @@ Public Class UpdatesTests
         Assert.Equal(2, doc.SelectNodes("/startPageData/techTips/tip").Count)
     End Sub
 
+    <Fact>
+    Public Sub ExecuteProcessReturnsOutputLargerThanThePipe()
+        Dim output As String = Utilities.executeProcess(New Form(), "timeout", "10 seq 20000", False)
+        Assert.Equal(20000, output.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Length)
+    End Sub
 End Class
