@@ -244,6 +244,10 @@ Module Module1
             ' now.
             ret = SapModel.Results.Setup.DeselectAllCasesAndCombosForOutput
             ret = SapModel.Results.Setup.SetCaseSelectedForOutput(modalCaseName)
+            If ret <> 0 Then
+                Console.WriteLine("ERROR: Cannot find modal loadcase. Exiting...")
+                GoTo theEnd
+            End If
             Dim numVals As Long
             Dim Period() As Double
             Dim LoadCase() As String
@@ -253,6 +257,10 @@ Module Module1
             Dim CircFreq() As Double
             Dim EigVal() As Double
             ret = SapModel.Results.ModalPeriod(numVals, LoadCase, StepTypeModal, StepNumModal, Period, Frequency, CircFreq, EigVal)
+            If ret <> 0 Or Period Is Nothing Then
+                Console.WriteLine("ERROR: Cannot get modal periods. Exiting...")
+                GoTo theEnd
+            End If
 
             ' TrimEnd drops any trailing '.', 'c', 's' or 'v' characters one at a time, not a
             ' whole suffix. For C:\test.s2k nothing is dropped, so the file is
@@ -361,6 +369,10 @@ Module Module1
         End If
 
 theEnd:
+        If SapObject IsNot Nothing Then
+            SapObject.ApplicationExit(False)
+            SapObject = Nothing
+        End If
         Console.WriteLine("Execution ended without errors.")
 
     End Sub

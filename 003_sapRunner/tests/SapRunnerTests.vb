@@ -76,4 +76,10 @@ Public Class SapRunnerTests
         Assert.Contains("ERROR: Please specify the TH case name.", output)
         Assert.False(File.Exists(Model & "-LINKS.csv"))
     End Sub
+
+    <Fact>
+    Public Sub ReportsUnknownModalCase()
+        Assert.Contains("ERROR: Cannot find modal loadcase.", Run("""" & Model & """ -m NONE"))
+        Assert.False(File.Exists(Model & "-PERIODS.csv"))
+    End Sub
 End Class
