@@ -130,6 +130,7 @@ Public Class ShadowVolume
         ' Lock index/vertex buffers
         verts = CType(mesh.LockVertexBuffer(GetType(MeshVertex), CType(0, LockFlags), numMeshVertices), MeshVertex())
         indices = CType(mesh.LockIndexBuffer(GetType(Int16), CType(0, LockFlags), numFaces * 3), Int16())
+        Try
 
         ' Find and extract edges
         For i = 0 To numFaces - 1
@@ -141,9 +142,9 @@ Public Class ShadowVolume
             v1 = indices(3 * i + 1)
             v2 = indices(3 * i + 2)
 
-            p0 = verts(v0).p
-            p1 = verts(v1).p
-            p2 = verts(v2).p
+            p0 = verts(v0 And &HFFFF).p
+            p1 = verts(v1 And &HFFFF).p
+            p2 = verts(v2 And &HFFFF).p
 
             edge01 = Vector3.Subtract(p2, p1)
             edge12 = Vector3.Subtract(p1, p0)
@@ -165,8 +166,8 @@ Public Class ShadowVolume
             Dim v2, v3 As Vector3
 
             ' Edge i keeps its two vertex indices at 2*i and 2*i+1.
-            v0 = verts(edges(2 * i + 0)).p
-            v1 = verts(edges(2 * i + 1)).p
+            v0 = verts(edges(2 * i + 0) And &HFFFF).p
+            v1 = verts(edges(2 * i + 1) And &HFFFF).p
 
             ' Project along the light direction
             v2 = Vector3.Subtract(v0, Vector3.Multiply(light, 10.0F))
@@ -188,9 +189,11 @@ Public Class ShadowVolume
             numVertices += 1
         Next
 
+        Finally
         ' Cleanup
         mesh.UnlockVertexBuffer()
         mesh.UnlockIndexBuffer()
+        End Try
     End Sub
 
     Public Sub BuildFromSAFEMesh(light As Vector3)
