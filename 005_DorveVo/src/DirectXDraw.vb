@@ -406,8 +406,10 @@ NotChanged:
                     Z2 = PointElement(elmno).z + Vect(elmno).z * ScaleFactor
                 End If
             End If
-            cDraw.SetProjectedCoor(ipw, X1, Y1, Z1, xa, ya, za, i, ws)
-            cDraw.SetProjectedCoor(ipw, X2, Y2, Z2, xb, yb, zb, i, ws)
+            If seg = 0 Or cableflag <= 0 Then
+                cDraw.SetProjectedCoor(ipw, X1, Y1, Z1, xa, ya, za, i, ws)
+                cDraw.SetProjectedCoor(ipw, X2, Y2, Z2, xb, yb, zb, i, ws)
+            End If
         End If
         '=================================================================
         SetOneGraphicsModel(ipw, "Line" & designID, False)
@@ -1470,7 +1472,7 @@ GeneralExit:
     End Sub
 
     Public Function DrawCircleX3D(ByVal ipw As Integer, ByVal cenx As Double, ByVal ceny As Double, ByVal radius As Single, ByVal startAngle As Single, ByVal sweepAngle As Single, ByVal Color As Integer, ByVal Tfactor As Integer, ByVal style As Integer, ByVal Width As Single, ByVal ShowEndCap As Integer, ByVal ShowingSelection As Boolean, ByVal ZEvevation As Double) As Boolean Implements IDrawObjectModel.DrawCircleX3D
-        Dim x As Integer
+        Dim x As Double
         Dim y As Double
         Dim r As Integer
         Dim g As Integer
@@ -1500,8 +1502,8 @@ GeneralExit:
         Dim xtemp1(lNodes - 1) As Integer
         Dim ytemp1(lNodes - 1) As Integer
         ii = 0
-        ' Each angle comes from ii, not from the Integer loop variable, and the Exit For at lNodes
-        ' bounds the count. Rounding x to Integer therefore does not move the points.
+        ' Each angle comes from ii, not from the loop variable, and the Exit For at lNodes
+        ' bounds the count. x is a Double, so the step is not rounded.
         For x = startAngle - xinc To startAngle + sweepAngle + 3 * xinc Step xinc
             ii = ii + 1
             y = startAngle - xinc + xinc * (ii - 1)
