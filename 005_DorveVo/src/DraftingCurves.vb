@@ -21,6 +21,7 @@ Public Class DraftingCurves
     End Property
     Public Function AddCurve(ByVal InCurve As xCurveData) As Integer
         m_curves.Add(InCurve)
+        Return m_curves.Count - 1
     End Function
     Public Sub Dispose()
         Finalize()
