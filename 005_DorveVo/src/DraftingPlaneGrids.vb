@@ -166,7 +166,7 @@ Partial Public Class DraftingPlaneGrids
             ' k sets where major lines (alpha 100) fall among minor ones (alpha 50). With 5 boxes,
             ' spacing 2 and xi = -8, k is 1. Lines at -8 to -2 get k 2 to 5, the line at 0 reaches
             ' 6 and is major, and every fifth line after it is major too.
-            k = number_small_boxes - number_small_boxes * (Math.Abs(xi) / WorldSpacing / number_small_boxes - Int(Math.Abs(xi) / WorldSpacing / number_small_boxes))
+            k = number_small_boxes - number_small_boxes * (-xi / WorldSpacing / number_small_boxes - Int(-xi / WorldSpacing / number_small_boxes))
             '   draw a line of constant global X
             For j = 1 To Xlimit + 1
                 k = k + 1
@@ -189,7 +189,7 @@ Partial Public Class DraftingPlaneGrids
             '   do for global Y lines
             etewp = Int(Ymin / WorldSpacing) * WorldSpacing
             If etewp < Ymin Then etewp = Ymin
-            k = number_small_boxes - number_small_boxes * (Math.Abs(etewp) / WorldSpacing / number_small_boxes - Int(Math.Abs(etewp) / WorldSpacing / number_small_boxes))
+            k = number_small_boxes - number_small_boxes * (-etewp / WorldSpacing / number_small_boxes - Int(-etewp / WorldSpacing / number_small_boxes))
 
             ' Lines of constant Y span the full X extent.
             For j = 1 To Ylimit + 1
@@ -268,7 +268,7 @@ Partial Public Class DraftingPlaneGrids
         If CInt(jlimit / 2) <> jlimit / 2.0# Then jlimit = jlimit + 1
         If CInt(glimit / 2) <> glimit / 2.0# Then glimit = glimit + 1
         xi = Int(Xmin / SpacingSize) * SpacingSize
-        k = numberSmallboxes - numberSmallboxes * (Math.Abs(xi) / SpacingSize / numberSmallboxes - Int(Math.Abs(xi) / SpacingSize / numberSmallboxes))
+        k = numberSmallboxes - numberSmallboxes * (-xi / SpacingSize / numberSmallboxes - Int(-xi / SpacingSize / numberSmallboxes))
         For j = 1 To jlimit + 1
             k = k + 1
             m_DraftingPlane.TransformLocalToGlobalCoordinates(xi, Ymin, 0, xp, yp, zp)
@@ -282,7 +282,7 @@ Partial Public Class DraftingPlaneGrids
             xi = xi + SpacingSize
         Next j
         etewp = Int(Ymin / SpacingSize) * SpacingSize
-        k = numberSmallboxes - numberSmallboxes * (Math.Abs(etewp) / SpacingSize / numberSmallboxes - Int(Math.Abs(etewp) / SpacingSize / numberSmallboxes))
+        k = numberSmallboxes - numberSmallboxes * (-etewp / SpacingSize / numberSmallboxes - Int(-etewp / SpacingSize / numberSmallboxes))
         For j = 1 To glimit + 1
             k = k + 1
             m_DraftingPlane.TransformLocalToGlobalCoordinates(Xmin, etewp, 0, xp3, yp3, zp3)
@@ -320,15 +320,14 @@ Partial Public Class DraftingPlaneGrids
     End Function
     ''' <summary>
     ''' Widens the spacing so that one step along world X spans about as many pixels as the old
-    ''' spacing's whole-number value. For example, spacing 20 spanning 6 pixels gives 20/6, rounded
+    ''' spacing's value. For example, spacing 20 spanning 6 pixels gives 20/6, rounded
     ''' up to 4, so the spacing becomes 80. An exact ratio such as 20/5 is not rounded up.
     ''' </summary>
     Public Function AdjustHorizonSpacingForMinimumSize(ByRef SpacingSize As Double, ByVal mDx As GraphicsDX) As Boolean
         Dim NumberPixelsActual As Integer
         Dim PixelConvH As Double
-        ' This is an Integer, so a fractional spacing is rounded here, and the rounded value is
-        ' what gets restored below.
-        Dim OldSpacingSize As Integer = SpacingSize
+        ' This keeps the original spacing, fractional part included, for restoring below.
+        Dim OldSpacingSize As Double = SpacingSize
         Dim xprev As Double
         Dim xnew As Double
         Dim yprev As Double
@@ -361,7 +360,7 @@ Partial Public Class DraftingPlaneGrids
             SpacingSize = SpacingSize * NumberGapllels
 
         End If
-        ' A result below 20 falls back to the rounded original.
+        ' A result below 20 falls back to the original.
         If SpacingSize < 20 Then SpacingSize = OldSpacingSize
     End Function
     Public Sub SetProjectedCoor(ByVal mDx As GraphicsDX, ByRef X As Double, ByRef Y As Double, ByRef z As Double, ByRef xp As Double, ByRef yp As Double, ByRef ZP As Double, ByRef h As Double)
