@@ -141,12 +141,12 @@ Partial Public Class GraphicsDX
         Dim x2 As Double, y2 As Double, z2 As Double
 
         ' The end points are derived 100 units either side of the given point. For example, Angle
-        ' 0 at (10, 20, 5) gives (-90, -80, 5) and (110, 120, 5).
+        ' 0 at (10, 20, 5) gives (-90, 20, 5) and (110, 20, 5).
         x2 = x1 + 100 * Math.Cos((Angle * Math.PI) / 180)
-        y2 = y1 + 100 * Math.Cos((Angle * Math.PI) / 180)
+        y2 = y1 + 100 * Math.Sin((Angle * Math.PI) / 180)
         z2 = z1
         x1 = x1 - 100 * Math.Cos((Angle * Math.PI) / 180)
-        y1 = y1 - 100 * Math.Cos((Angle * Math.PI) / 180)
+        y1 = y1 - 100 * Math.Sin((Angle * Math.PI) / 180)
 
         ' Row 8 is not written here, so a newly grown slot keeps 0, which means model space.
         DXNumberHandleTexts += 1
@@ -498,10 +498,10 @@ Partial Public Class GraphicsDX
         Dim x2 As Double, y2 As Double, z2 As Double
 
         x2 = x1 + 100 * Math.Cos((Angle * Math.PI) / 180)
-        y2 = y1 + 100 * Math.Cos((Angle * Math.PI) / 180)
+        y2 = y1 + 100 * Math.Sin((Angle * Math.PI) / 180)
         z2 = z1
         x1 = x1 - 100 * Math.Cos((Angle * Math.PI) / 180)
-        y1 = y1 - 100 * Math.Cos((Angle * Math.PI) / 180)
+        y1 = y1 - 100 * Math.Sin((Angle * Math.PI) / 180)
 
         DXNumberTempTexts += 1
 
@@ -562,6 +562,7 @@ Partial Public Class GraphicsDX
         Dim x2 As Double
         alpha = sweepAngle / 12
         stepangle = alpha
+        If stepangle = 0 Then Exit Function
         ' The upper bound stops one step short, so the last chord ends exactly at startAngle +
         ' sweepAngle. A negative sweep gives a negative step and walks backwards.
         For i = startAngle To startAngle + sweepAngle - stepangle Step stepangle
@@ -617,9 +618,9 @@ Partial Public Class GraphicsDX
 
         ' The packed colour is split into three byte values, highest first. For example, c = 66051
         ' (1*65536 + 2*256 + 3) gives BR = 1, WG = 2 and WB = 3.
-        BR = c / 65536
+        BR = c \ 65536
         BG = c - BR * 65536.0
-        WG = BG / 256
+        WG = BG \ 256
         BG = BG - WG * 256
         WB = BG
 
@@ -736,21 +737,26 @@ Partial Public Class GraphicsDX
 
     Public Function CaptureImage(ByVal FileName As String) As Boolean
         Try
-            ' The scratch surface is sized to the picture box. Any failure while capturing or
-            ' saving is discarded.
-            Dim bb As Surface = m_D3DDev.CreateOffscreenPlainSurface(rTarget2.Width, rTarget2.Height, Format.A8B8G8R8, Pool.Scratch)
-            ' This reads the front buffer, meaning the frame last presented, whereas the Save
-            ' methods below read back buffer 0.
-            m_D3DDev.GetFrontBufferData(0, bb)
-            SurfaceLoader.Save(FileName, ImageFileFormat.Bmp, bb)
+            ' The system memory surface is sized to the display. Any failure while capturing or
+            ' saving makes the function return False.
+            Using bb As Surface = m_D3DDev.CreateOffscreenPlainSurface(m_D3DDev.DisplayMode.Width, m_D3DDev.DisplayMode.Height, Format.A8R8G8B8, Pool.SystemMemory)
+                ' This reads the front buffer, meaning the frame last presented, whereas the Save
+                ' methods below read back buffer 0.
+                m_D3DDev.GetFrontBufferData(0, bb)
+                SurfaceLoader.Save(FileName, ImageFileFormat.Bmp, bb)
+            End Using
+            Return True
         Catch ox As Exception
+            Return False
         End Try
     End Function
 
     'save current image to jpg file
     Public Sub SaveJPGImage(ByVal FileName As String)
         'find a file name to save
-        SurfaceLoader.Save(FileName, ImageFileFormat.Jpg, m_D3DDev.GetBackBuffer(0, 0, BackBufferType.Mono))
+        Using bufr As Surface = m_D3DDev.GetBackBuffer(0, 0, BackBufferType.Mono)
+            SurfaceLoader.Save(FileName, ImageFileFormat.Jpg, bufr)
+        End Using
     End Sub
 
     'save current image to jpg file
@@ -760,13 +766,17 @@ Partial Public Class GraphicsDX
         dlg.Filter = ("JPEG (*.jpg)|*.jpg")
         ' This compares (ShowDialog = OK) with True. Cancelling the dialog writes no file.
         If dlg.ShowDialog = DialogResult.OK = True Then
-            SurfaceLoader.Save(dlg.FileName, ImageFileFormat.Jpg, m_D3DDev.GetBackBuffer(0, 0, BackBufferType.Mono))
+            Using bufr As Surface = m_D3DDev.GetBackBuffer(0, 0, BackBufferType.Mono)
+                SurfaceLoader.Save(dlg.FileName, ImageFileFormat.Jpg, bufr)
+            End Using
         End If
     End Sub
 
     Public Sub SaveBMPImage(ByVal FileName As String)
         'find a file name to save
-        SurfaceLoader.Save(FileName, ImageFileFormat.Bmp, m_D3DDev.GetBackBuffer(0, 0, BackBufferType.Mono))
+        Using bufr As Surface = m_D3DDev.GetBackBuffer(0, 0, BackBufferType.Mono)
+            SurfaceLoader.Save(FileName, ImageFileFormat.Bmp, bufr)
+        End Using
     End Sub
 
     'save current image to bmp file
@@ -776,7 +786,9 @@ Partial Public Class GraphicsDX
         dlg.Filter = ("BMP (*.bmp)|*.bmp")
         ' This compares (ShowDialog = OK) with True. Cancelling the dialog writes no file.
         If dlg.ShowDialog = DialogResult.OK = True Then
-            SurfaceLoader.Save(dlg.FileName, ImageFileFormat.Bmp, m_D3DDev.GetBackBuffer(0, 0, BackBufferType.Mono))
+            Using bufr As Surface = m_D3DDev.GetBackBuffer(0, 0, BackBufferType.Mono)
+                SurfaceLoader.Save(dlg.FileName, ImageFileFormat.Bmp, bufr)
+            End Using
         End If
     End Sub
 

@@ -267,6 +267,38 @@ Public Class GraphicsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub HandleTextAtAngleZeroIsLevel()
+        Using pic As New PictureBox With {.Width = 400, .Height = 300}
+            Dim dx As GraphicsDX = NewView(pic, 3)
+            dx.DXAddOneHandleText("5.0", 10, 20, 5, 0, 0)
+            Dim n As Integer = dx.DXNumberHandleTexts
+            Assert.Equal(20, dx.DXHandleTextsCoord(2, n), 6)
+            Assert.Equal(20, dx.DXHandleTextsCoord(5, n), 6)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub StickSymbolTakesAColourWithAHighLowByte()
+        Using pic As New PictureBox With {.Width = 400, .Height = 300}
+            Dim dx As GraphicsDX = NewView(pic, 3)
+            Dim fontDC(3, 3) As Double
+            ' Red (255): its low byte is 128 or more.
+            dx.DXDrawPersStickSymbol(32, 0, 0, 0, fontDC, 12, 0, 255, False, False)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CaptureImageSavesTheScreen()
+        Using pic As New PictureBox With {.Width = 400, .Height = 300}
+            Dim dx As GraphicsDX = NewView(pic, 3)
+            Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "DorveVo-capture.bmp")
+            IO.File.Delete(file)
+            Assert.True(dx.CaptureImage(file))
+            Assert.True(IO.File.Exists(file))
+        End Using
+    End Sub
+
 End Class
 
 ' The host's callback object for the window test: each Get*/get_* returns what the matching Set*/set_*

@@ -389,17 +389,23 @@ Namespace Microsoft.DirectX.Direct3D
             Return m_BackBuffer
         End Function
 
+        ''' <summary>The adapter's current display mode.</summary>
+        Public ReadOnly Property DisplayMode() As DisplayMode
+            Get
+                Return Manager.Adapters(0).CurrentDisplayMode
+            End Get
+        End Property
+
         Public Function CreateOffscreenPlainSurface(ByVal width As Integer, ByVal height As Integer, ByVal format As Format, ByVal pool As Pool) As Surface
             Return New Surface(Me, width, height, format, pool)
         End Function
 
-        ''' <summary>Copies the window as the screen shows it into the surface.</summary>
+        ''' <summary>Copies the screen as the display shows it into the surface, which is sized to the display.</summary>
         Public Sub GetFrontBufferData(ByVal swapChain As Integer, ByVal destSurface As Surface)
-            If _Target Is Nothing OrElse destSurface Is Nothing Then Return
-            Dim r As Rectangle = _Target.RectangleToScreen(_Target.ClientRectangle)
+            If destSurface Is Nothing Then Return
             Using g As Graphics = Graphics.FromImage(destSurface.Bitmap)
                 Try
-                    g.CopyFromScreen(r.Location, Point.Empty, r.Size)
+                    g.CopyFromScreen(Point.Empty, Point.Empty, destSurface.Bitmap.Size)
                 Catch ex As Exception
                 End Try
             End Using
