@@ -519,7 +519,7 @@ Partial Public Class GraphicsDX
         ReDim X(totangle - 1)
         ReDim Y(totangle - 1)
         Count1 = 0
-        For i = CType(startAngle - dangle, Integer) To CType(startAngle + sweepAngle + 3 * dangle, Integer) Step CType(dangle, Integer)
+        For i = 1 To totangle
             Count1 = Count1 + 1
             tempangle = startAngle - dangle + dangle * (Count1 - 1)
             If Count1 > totangle Then Exit For
@@ -535,7 +535,7 @@ Partial Public Class GraphicsDX
         If DXDrawingIn3D Then
         Else
             If ShowingSelection Then
-                For i = 1 To totangle - 3
+                For i = 2 To totangle - 2
                     Call DXAddOneSelectionLine(XX(i), YY(i), ZEvevation, XX(i + 1), YY(i + 1), ZEvevation, Color, Color, False)
                 Next
             Else
