@@ -621,7 +621,7 @@ Partial Public Class GraphicsDX : Implements IDisposable
             ' Reorders an unfinished multi-point curve the same way as a completed edge. The last
             ' point is dropped only when this call added it. If the caller passed Done in as True,
             ' no point was appended, so nothing is removed.
-            If ClosureY = True AndAlso m_CurveType <> CurveType.CIRCULAR AndAlso m_CurveType <> CurveType.MULTILINEAR Then
+            If ClosureY = True AndAlso Not ANewEdge AndAlso m_CurveType <> CurveType.CIRCULAR AndAlso m_CurveType <> CurveType.MULTILINEAR Then
                 If m_CurveType = CurveType.BEZIER Then
                     If Not DoneLocal Then .Numpnts = .Numpnts - 1
                     .X(0) = .X(2)
