@@ -456,6 +456,8 @@ NextItemi:
         Dim myworld As Matrix = Matrix.Identity
 
         ' Check and save the old and new values
+        If oldBackBuffer IsNot Nothing Then oldBackBuffer.Dispose()
+        If oldDepthBuffer IsNot Nothing Then oldDepthBuffer.Dispose()
         oldBackBuffer = m_D3DDev.GetBackBuffer(0, 0, BackBufferType.Mono)
         oldDepthBuffer = m_D3DDev.DepthStencilSurface
         oldViewport = m_D3DDev.Viewport
@@ -468,8 +470,8 @@ NextItemi:
 
         oldViewport = m_D3DDev.Viewport
 
-        m_D3DDev.SetRenderTarget(0, target1.GetSurfaceLevel(0))
-        m_D3DDev.SetRenderTarget(1, target2.GetSurfaceLevel(0))
+        SetTextureTarget(0, target1)
+        SetTextureTarget(1, target2)
         ' Only the targets set above are bound; slots 2 and 3 are unbound so no earlier binding is
         ' also written.
         m_D3DDev.SetRenderTarget(2, Nothing)
@@ -528,7 +530,7 @@ NextItemi:
         'draw black version
         oldViewport = m_D3DDev.Viewport
 
-        m_D3DDev.SetRenderTarget(0, target3.GetSurfaceLevel(0))
+        SetTextureTarget(0, target3)
         m_D3DDev.SetRenderTarget(1, Nothing)
         m_D3DDev.SetRenderTarget(2, Nothing)
         m_D3DDev.SetRenderTarget(3, Nothing)
@@ -554,7 +556,7 @@ NextItemi:
 
         ' target1 is reused here, so this pass must stay after the one that reads target1 into
         ' target3.
-        m_D3DDev.SetRenderTarget(0, target1.GetSurfaceLevel(0))
+        SetTextureTarget(0, target1)
         m_D3DDev.SetRenderTarget(1, Nothing)
         m_D3DDev.SetRenderTarget(2, Nothing)
         m_D3DDev.SetRenderTarget(3, Nothing)
@@ -601,6 +603,12 @@ NextItemi:
         PresentDevice()
 
 
+    End Sub
+
+    Private Sub SetTextureTarget(ByVal index As Integer, ByVal tex As Texture)
+        Using s As Surface = tex.GetSurfaceLevel(0)
+            m_D3DDev.SetRenderTarget(index, s)
+        End Using
     End Sub
 
     Public Sub ChangeView(ByVal inMatrix As Matrix)
@@ -724,12 +732,21 @@ NextItemi:
     Public Function InitializeFonts(ByVal FontHeight As Single, ByVal FontName As String) As Boolean
         m_FontHeight = FontHeight
         m_FontName = FontName
-        fntOut = New Direct3D.Font(m_D3DDev, New Drawing.Font(FontName, m_FontHeight, Drawing.FontStyle.Bold))
+        If fntOut IsNot Nothing Then fntOut.Dispose()
+        If PointFont IsNot Nothing Then PointFont.Dispose()
+        If sfntOut IsNot Nothing Then sfntOut.Dispose()
+        Using sysFont As New Drawing.Font(FontName, m_FontHeight, Drawing.FontStyle.Bold)
+            fntOut = New Direct3D.Font(m_D3DDev, sysFont)
+        End Using
         ' The point-marker font is always Arial 20 bold, whatever the arguments are.
-        PointFont = New Direct3D.Font(m_D3DDev, New Drawing.Font("Arial", 20, Drawing.FontStyle.Bold))
+        Using sysFont As New Drawing.Font("Arial", 20, Drawing.FontStyle.Bold)
+            PointFont = New Direct3D.Font(m_D3DDev, sysFont)
+        End Using
 
         ' m_SnapFontName and FontSizeForSnapAndDrafting must be set before this is called.
-        sfntOut = New Direct3D.Font(m_D3DDev, New Drawing.Font(m_SnapFontName, FontSizeForSnapAndDrafting, Drawing.FontStyle.Bold))
+        Using sysFont As New Drawing.Font(m_SnapFontName, FontSizeForSnapAndDrafting, Drawing.FontStyle.Bold)
+            sfntOut = New Direct3D.Font(m_D3DDev, sysFont)
+        End Using
 
 
     End Function

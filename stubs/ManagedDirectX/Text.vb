@@ -20,7 +20,7 @@ Namespace Microsoft.DirectX.Direct3D
 
         Public Sub New(ByVal device As Device, ByVal font As System.Drawing.Font)
             m_Device = device
-            _Description = font
+            _Description = CType(font.Clone(), System.Drawing.Font)
         End Sub
 
         ''' <summary>The text's extent in pixels, at (0, 0).</summary>
