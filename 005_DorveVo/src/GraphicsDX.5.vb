@@ -20,7 +20,7 @@ Partial Public Class GraphicsDX
     ''' </summary>
     Public Sub createDevice(ByVal width As Integer, ByVal heigth As Integer, ByVal bpp As Integer, ByVal fhWnd As IntPtr, ByVal windowed As Boolean)
         deviceSetting.BackBufferCount = 1
-        deviceSetting.Windowed = True
+        deviceSetting.Windowed = windowed
         deviceSetting.BackBufferFormat = Format.X8R8G8B8
         deviceSetting.EnableAutoDepthStencil = True
         deviceSetting.AutoDepthStencilFormat = DepthFormat.D24S8
@@ -190,7 +190,9 @@ Partial Public Class GraphicsDX
             ' InitializeFonts has already used the previous m_FontHeight. From here on the field
             ' holds the snap and drafting size used by sfntOut.
             m_FontHeight = FontSizeForSnapAndDrafting
-            sfntOut = New Microsoft.DirectX.Direct3D.Font(m_D3DDev, New System.Drawing.Font(m_SnapFontName, m_FontHeight, FontStyle.Bold))
+            Using snapGdiFont As New System.Drawing.Font(m_SnapFontName, m_FontHeight, FontStyle.Bold)
+                sfntOut = New Microsoft.DirectX.Direct3D.Font(m_D3DDev, snapGdiFont)
+            End Using
             Dim stringPoint As New System.Drawing.StringFormat
             stringPoint.Alignment = StringAlignment.Center
             stringPoint.LineAlignment = StringAlignment.Center
@@ -420,7 +422,7 @@ Partial Public Class GraphicsDX
                 Focus.Y = m_Focus.Y
                 Focus.Z = m_Focus.Z
                 Focus.Project(m_D3DDev.Viewport, m_D3DDev.Transform.Projection, m_D3DDev.Transform.View, m_D3DDev.Transform.World)
-                dxFxFactor = Target.Width / 2 - Focus.X + shiftX
+                dxFxFactor = Focus.X - Target.Width / 2 + shiftX
                 dxFyFactor = -(Target.Height / 2 - Focus.Y) + shiftY
 
                 PerformPan(Target, 0, 0, dxFxFactor, dxFyFactor, panX, panY)
