@@ -805,6 +805,7 @@ Partial Public Class GraphicsDX
         ' by starting at vertex 1. Both passes project with TransformRealToScreen, so the estimate
         ' and the vertices DottedLine writes follow the same screen lengths. The buffer must cover
         ' every vertex DottedLine writes.
+        If vbCubeSelection IsNot Nothing Then vbCubeSelection.Dispose()
         vbCubeSelection = New VertexBuffer(GetType(Microsoft.DirectX.Direct3D.CustomVertex.TransformedColored), nvt * 2 + 1, m_D3DDev, 0, _
             CustomVertex.TransformedColored.Format, Pool.Managed)
 
@@ -986,7 +987,7 @@ Partial Public Class GraphicsDX
         End Select
 
 
-        TRect = sfntOut.MeasureString(TSprite, InText, TextHorzJustify Or TextVertJustify, NewColor)
+        TRect = fntOut.MeasureString(TSprite, InText, TextHorzJustify Or TextVertJustify, NewColor)
         Try
             ' Places the rectangle so that (x, y) is its edge or centre as chosen: width 60,
             ' height 20, "R" and "B" at (200, 100) give top-left (140, 80).
