@@ -71,6 +71,9 @@ Partial Public Class GraphicsDX
             XUserPlaneDistance = -FocusPosition.X + vEye.X
             YUserPlaneDistance = -FocusPosition.Y + vEye.Y
             ZUserPlaneDistance = -FocusPosition.Z + vEye.Z
+            XDistanceFromFocustoEyeProjected = XUserPlaneDistance
+            YDistanceFromFocustoEyeProjected = YUserPlaneDistance
+            ZDistanceFromFocustoEye = ZUserPlaneDistance
 
         Else
 
@@ -116,9 +119,9 @@ Partial Public Class GraphicsDX
             XDistanceFromFocustoEyeProjected = R_EF * Abs(Sin(Theta_Angle)) * Cos(Phi_new_angle)
             YDistanceFromFocustoEyeProjected = R_EF * Abs(Sin(Theta_Angle)) * Sin(Phi_new_angle)
             ZDistanceFromFocustoEye = R_EF * Cos(Theta_Angle)
-            vEye.X = FocusPosition.X + XUserPlaneDistance
-            vEye.Y = FocusPosition.Y + YUserPlaneDistance
-            vEye.Z = FocusPosition.Z + ZUserPlaneDistance
+            vEye.X = FocusPosition.X + XDistanceFromFocustoEyeProjected
+            vEye.Y = FocusPosition.Y + YDistanceFromFocustoEyeProjected
+            vEye.Z = FocusPosition.Z + ZDistanceFromFocustoEye
         Else
 
 
@@ -301,6 +304,7 @@ Partial Public Class GraphicsDX
         Dim IsVisibile As Boolean
         For nVertex = 0 To m.Texts.Size - 1
             IsVisibile = False
+            IsValid = False
 
             ' DXText is a structure filled field by field, so this is a separate copy. The layout
             ' computed below is kept only because the copy is written back at index nVertex.
@@ -501,8 +505,8 @@ Partial Public Class GraphicsDX
             DXPreviousHeight = DXZoomHeight()
             DXPreviousWidth = DXZoomWidth()
             DxPreviousZoomFactor = ZoomFactorX()
-            DXPreviousCurrentDX = DX
-            DXPreviousCurrentDY = DY
+            DXPreviousCurrentDX = DXProjection
+            DXPreviousCurrentDY = DyProjection
             ' View modes 3 and 4 are orthographic; all others use a perspective projection.
             If m_OrthoView = 3 Or m_OrthoView = 4 Then
                 ' The arguments map to (x1, y1) as top-left, (x2, y2) as bottom-right and (w, h)
@@ -585,9 +589,9 @@ Partial Public Class GraphicsDX
             m_DXPreviousWidth = DXZoomWidth()
 
             m_DXPreviousZoomFactor = ZoomFactorX()
-            m_DXPreviousCurrentDX = DX
+            m_DXPreviousCurrentDX = DXProjection
 
-            m_DXPreviousCurrentDY = DY
+            m_DXPreviousCurrentDY = DyProjection
             If m_OrthoView = 3 Or m_OrthoView = 4 Then
 
                 PerformZoomWindowOrtho(picDx, X2, y2, MyWidth, MyHeight, x1, y1, True)

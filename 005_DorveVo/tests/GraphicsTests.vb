@@ -268,6 +268,21 @@ Public Class GraphicsTests
     End Sub
 
     <Fact>
+    Public Sub ZoomPreviousGoesBackToThePannedView()
+        Using pic As New PictureBox With {.Width = 400, .Height = 300}
+            Dim dx As GraphicsDX = NewView(pic, 3)
+            dx.PerformPan(pic, 140, 70, 100, 100)
+            Dim before As Double() = Screen(dx, 0, 0, 0)
+            dx.WindowX1 = 100 : dx.WindowY1 = 75
+            dx.PerformZoomWindow(pic, 300, 225)
+            dx.PerformZoomPreviousOrtho()
+            Dim after As Double() = Screen(dx, 0, 0, 0)
+            Assert.Equal(before(0), after(0), 1)
+            Assert.Equal(before(1), after(1), 1)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub HandleTextAtAngleZeroIsLevel()
         Using pic As New PictureBox With {.Width = 400, .Height = 300}
             Dim dx As GraphicsDX = NewView(pic, 3)
