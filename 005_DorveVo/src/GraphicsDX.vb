@@ -62,7 +62,7 @@ Partial Public Class GraphicsDX
         ' to True, never reset.
         DraftingEntitiesOrthogonalLines(clr1, daxyxa, daxyya, daxyza, daxyxb, daxyyb, daxyzb, daxyxbp, daxyybp, Width, Length, IsDisplayingOrthoDimesnion, OrthoCheck)
         clr2 = RGB(0, 255, 0)
-        DraftingEntitiesHorizontalLine(clr1, daxyxa, daxyya, daxyza, daxyxb, daxyyb, daxyzb, daxyxbp, daxyybp, Width, Length, OrthoCheck)
+        DraftingEntitiesHorizontalLine(clr2, daxyxa, daxyya, daxyza, daxyxb, daxyyb, daxyzb, daxyxbp, daxyybp, Width, Length, OrthoCheck)
         clr3 = RGB(128, 128, 128)
         clr4 = RGB(0, 0, 255)
         DraftingEntitiesToShowAngle(clr3, clr4, currentMode, daxyxa, daxyya, daxyza, daxyxb, daxyyb, daxyzb, daxyxbp, daxyybp, Width, Length, OrthoCheck, fontSize)
@@ -482,7 +482,7 @@ Partial Public Class GraphicsDX
         Else
             Select Case currentMode
                 Case 0
-                    ShowOneDraftingLine3D(daxyxa, daxyya, daxyza, daxyxb, daxyyb, daxyzb, Length, clr3, clr4, fontSize)
+                    ShowOneDraftingLine(daxyxa, daxyya, daxyxb, daxyyb, Length, clr3, clr4, fontSize)
                 Case 1, 2
 
                     If Abs(dy) > 0.0 Then
