@@ -5,6 +5,10 @@ Public Class GraphicsModelCollection
     Public SortedList() As Integer
     Public Sub Dispose()
         finalize()
+        If m_vbTriangles IsNot Nothing Then m_vbTriangles.Dispose()
+        m_vbTriangles = Nothing
+        If m_vbLines IsNot Nothing Then m_vbLines.Dispose()
+        m_vbLines = Nothing
         Me.m_Models.Clear()
     End Sub
 
@@ -113,6 +117,7 @@ Public Class GraphicsModelCollection
         ' before writing, so slot 0 is never filled and model vertices sit in slots 1 through the
         ' total. Drawing must start at vertex 1. With no line vertices the buffer still holds one
         ' vertex.
+        If m_vbLines IsNot Nothing Then m_vbLines.Dispose()
         m_vbLines = New VertexBuffer(GetType(CustomVertex.PositionColored), totalLinesVertices + 1, m_D3DDev, 0, CustomVertex.PositionColored.Format, Pool.Managed)
         VertexArray = m_vbLines.Lock(0, 0)
         index = 0
@@ -132,6 +137,7 @@ Public Class GraphicsModelCollection
 
         ' Same layout as the line buffer: slot 0 is never filled, triangle vertices occupy slots 1
         ' through the total, and drawing starts at vertex 1.
+        If m_vbTriangles IsNot Nothing Then m_vbTriangles.Dispose()
         m_vbTriangles = New VertexBuffer(GetType(CustomVertex.PositionNormalColored), totalTrianglesVertices + 1, m_D3DDev, 0, CustomVertex.PositionNormalColored.Format, Pool.Managed)
         VertexArray = m_vbTriangles.Lock(0, 0)
         index = 0
