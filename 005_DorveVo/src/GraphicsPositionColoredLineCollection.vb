@@ -205,13 +205,19 @@ Public Class GraphicsPositionColoredLineCollection
 
         'Remove this index
         m_StartingPointIndex.Remove(Index)
-        ' List.RemoveAt shifts every later entry down by one position, while m_StartingPointIndex
-        ' keeps its keys.
-        m_Selected.RemoveAt(Index)
+        ' m_Selected holds one entry per line, in the order of m_StartingPointIndex's keys.
+        m_Selected.RemoveAt(SelectedPosition(Index))
 
         'return true
         Return True
 
+    End Function
+    Private Function SelectedPosition(ByVal Index As Integer) As Integer
+        Dim position As Integer = 0
+        For Each key As Integer In m_StartingPointIndex.Keys
+            If key < Index Then position = position + 1
+        Next
+        Return position
     End Function
     Public Function RemoveLines(ByVal TotalLines As Integer, ByVal Index() As Integer) As Boolean
         'Get the Starting Index
@@ -229,9 +235,7 @@ Public Class GraphicsPositionColoredLineCollection
 
             'Remove this index
             m_StartingPointIndex.Remove(Index(i))
-            ' Each RemoveAt shifts later entries, so positions in m_Selected move after every
-            ' pass.
-            m_Selected.RemoveAt(Index(i))
+            m_Selected.RemoveAt(SelectedPosition(Index(i)))
         Next i
 
         'return true

@@ -238,8 +238,15 @@ Public Class GraphicsPositionNormalColoredTriangleCollection
         m_GraphicsPositionNormalColoredVertices.RemoveVertex(startingIndex + 1)
         m_GraphicsPositionNormalColoredVertices.RemoveVertex(startingIndex + 2)
         m_StartingPointIndex.Remove(Index)
-        m_Selected.RemoveAt(Index)
+        m_Selected.RemoveAt(SelectedPosition(Index))
         Return True
+    End Function
+    Private Function SelectedPosition(ByVal Index As Integer) As Integer
+        Dim position As Integer = 0
+        For Each key As Integer In m_StartingPointIndex.Keys
+            If key < Index Then position = position + 1
+        Next
+        Return position
     End Function
     Public Function RemoveTriangles(ByVal TotalLines As Integer, ByVal Index() As Integer) As Boolean
         Dim i As Integer
@@ -251,7 +258,7 @@ Public Class GraphicsPositionNormalColoredTriangleCollection
             m_GraphicsPositionNormalColoredVertices.RemoveVertex(startingIndex + 1)
             m_GraphicsPositionNormalColoredVertices.RemoveVertex(startingIndex + 2)
             m_StartingPointIndex.Remove(Index(i))
-            m_Selected.RemoveAt(Index(i))
+            m_Selected.RemoveAt(SelectedPosition(Index(i)))
         Next
         Return True
     End Function
@@ -267,12 +274,16 @@ Public Class GraphicsPositionNormalColoredTriangleCollection
     End Property
     Public Function LoadTexture(ByVal Image As System.Drawing.Bitmap, ByVal LengthFactor As Double) As Boolean
         Try
-            ' If the texture cannot be created the exception is swallowed, and both the old
+            ' If the texture cannot be created the function returns False, and both the old
             ' texture and the old length factor are kept, since m_LengthFactor is assigned
             ' afterwards.
-            m_texture = New Texture(m_D3DDev, Image, Usage.AutoGenerateMipMap, Pool.Managed)
+            Dim newTexture As Texture = New Texture(m_D3DDev, Image, Usage.AutoGenerateMipMap, Pool.Managed)
+            If m_texture IsNot Nothing Then m_texture.Dispose()
+            m_texture = newTexture
             m_LengthFactor = LengthFactor
+            Return True
         Catch
+            Return False
         End Try
     End Function
     Public Function PrepareSortedList(ByVal Inx As Double, ByVal inY As Double, ByVal InZ As Double) As Boolean
@@ -472,6 +483,7 @@ Public Class GraphicsPositionNormalColoredTriangleCollection
                 If Rectangle1.Contains(CInt(xt3), CInt(yt3)) = False Then
                     Return False
                 End If
+                hit = True
             Else
                 ' Rectangle.Contains includes the left and top edges but not the right and bottom
                 ' ones. CInt rounds the projected coordinates to the nearest pixel.
@@ -494,7 +506,7 @@ Public Class GraphicsPositionNormalColoredTriangleCollection
             End If
 
         Next
-        Return False
+        Return hit
     End Function
     Private Function FindLineSnapClick(ByRef xp As Double, ByRef yp As Double, ByRef XI As Double, ByRef YI As Double, ByRef xj As Double, ByRef yj As Double, ByRef Distance As Double, ByRef RD As Double, ByRef db As Double, Optional ByVal LimitForInSegment As Boolean = True) As Boolean
         'Finds the minimum distance to lines
@@ -614,6 +626,7 @@ Public Class GraphicsPositionNormalColoredTriangleCollection
     Public Sub Dispose()
         Me.Finalize()
         m_GraphicsPositionNormalColoredVertices.Dispose()
+        If m_texture IsNot Nothing Then m_texture.Dispose()
     End Sub
 
 

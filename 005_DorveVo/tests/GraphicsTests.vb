@@ -314,6 +314,30 @@ Public Class GraphicsTests
         End Using
     End Sub
 
+    ' A window dragged from bottom right to top left selects what lies wholly inside it.
+    <Fact>
+    Public Sub WindowDraggedLeftwardsAroundATriangleSelectsIt()
+        Using pic As New PictureBox With {.Width = 400, .Height = 300}
+            Dim dx As GraphicsDX = NewView(pic, 3)
+            Dim gm As GraphicsModel = AddModel(dx, 0)
+            Dim a As Double() = Screen(dx, -1, -1, 0), b As Double() = Screen(dx, 11, 11, 0)
+            Assert.True(gm.Triangles.PerformHitTest(CInt(Math.Max(a(0), b(0))), CInt(Math.Max(a(1), b(1))), CInt(Math.Min(a(0), b(0))), CInt(Math.Min(a(1), b(1)))))
+        End Using
+    End Sub
+
+    ' Triangles 0, 1 and 2, with 1 selected: after 0 and then 2 are removed, 1 keeps its flag.
+    <Fact>
+    Public Sub RemovedTrianglesTakeTheirOwnSelectionFlags()
+        Dim t As New GraphicsPositionNormalColoredTriangleCollection(Nothing)
+        For i As Integer = 0 To 2
+            t.AddOneTriangle(i, 0, 0, i + 1, 0, 0, i, 1, 0, 0, 0, 1, 0, 0, 1, 0, 0, 1, 0, 0, 0)
+        Next
+        t.TriangleSelected(1) = True
+        t.RemoveTriangle(0)
+        t.RemoveTriangle(2)
+        Assert.True(t.TriangleSelected(0))
+    End Sub
+
 End Class
 
 ' The host's callback object for the window test: each Get*/get_* returns what the matching Set*/set_*
