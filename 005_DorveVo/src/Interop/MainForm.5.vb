@@ -33,7 +33,7 @@ Partial Public Class MainForm
 				Return CType(FormInstance, DorveVo.MainForm).Left
 			Catch ex As Exception
 				If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
-				Return CType("", Integer)
+				Return 0
 			End Try
 		End Get
 		Set(ByVal Value As Integer)
@@ -50,7 +50,7 @@ Partial Public Class MainForm
 				Return CType(FormInstance, DorveVo.MainForm).ShowInTaskbar
 			Catch ex As Exception
 				If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
-				Return CType("", Boolean)
+				Return False
 			End Try
 		End Get
 		Set(ByVal Value As Boolean)
