@@ -127,7 +127,9 @@ Partial Public Class MainForm
             ' When drawing stops, the draw area is reset to the window's own back colour and its
             ' images rebuilt before the forced paint. Painting first would show the old images.
             If ToolIsDrawing = False Then
-                cGdiPlus.SetCurrentDA(ipw, ThisChildForm.pic.BackColor.ToArgb, False, False, False)
+                If ThisChildForm Is Nothing = False Then
+                    cGdiPlus.SetCurrentDA(ipw, ThisChildForm.pic.BackColor.ToArgb, False, False, False)
+                End If
                 cGdiPlus.UpdateModelDrawAreaImages(ipw)
                 If ThisChildForm Is Nothing = False Then
                     ThisChildForm.ModelDrawAreaPaintByForce(False)
