@@ -507,6 +507,7 @@ Namespace Interop
 
 				Return True
 			Catch ex As Exception
+				Microsoft.DirectX.Direct3D.Device.IsUsingEventHandlers = True
 				If xApplication.ProgramForRelease = False Then xGlobal.PgmMsgBox(ex)
 				Return False
 			End Try
