@@ -380,9 +380,9 @@ Partial Public Class MainForm
         Try
             Dim ww As ChildForm
             ww = xMdi.GetChildForm(ipw)
-            ' With no DirectX object, the four matrices come back as zero-filled 4x4 arrays
+            ' With no child window or no DirectX object, the four matrices come back as zero-filled 4x4 arrays
             ' (indexes 0 to 3) and the viewport outputs are left as passed in.
-            If ww.dx Is Nothing Then
+            If ww Is Nothing OrElse ww.dx Is Nothing Then
                 ReDim projection(3, 3)
                 ReDim view(3, 3)
                 ReDim world(3, 3)
@@ -455,9 +455,10 @@ Partial Public Class MainForm
             Dim ww As ChildForm
             ww = xMdi.GetChildForm(ipw)
             ww.CurrentGraphics = 1
-            ' Results come back only through the ByRef arguments. The function value is never
-            ' assigned, so it is always False.
+            ' Results come back through the ByRef arguments. The function value is True when the
+            ' call succeeds and False after a swallowed exception.
             ww.dx.DXGetDisplayLimits(MarginFact, ll, rr, tt, bb, PlanAngle, ElevAngle)
+            Return True
         Catch ex As Exception
             If xApplication.ProgramForRelease = False Then Call xGlobal.PgmMsgBox(ex)
         Finally
