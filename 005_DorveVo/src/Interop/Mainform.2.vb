@@ -633,9 +633,9 @@ Namespace Interop
                         db.dx.WindowY1 = 0
                         db.dx.WindowX2 = 0
                         db.dx.WindowY2 = 0
+                        db.dx.DXStoreDisplayLimits()
+                        db.dx.PrepareSortedList(False, True)
                     End If
-                    db.dx.DXStoreDisplayLimits()
-                    db.dx.PrepareSortedList(False, True)
                 End If
             Catch ex As Exception
                 If (Not xApplication.ProgramForRelease) Then
