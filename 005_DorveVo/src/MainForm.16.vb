@@ -84,7 +84,7 @@ Partial Public Class xMDIBridge
             miPrintGraphics.Name = "OrbQuickPrintGraphics"
             miPrintGraphics.AltKey = QuickAccessAltKey(iAltKey)
             miPrintGraphics.SmallImage = My.Resources.miPrintGraphics16
-            miPrintGraphics.ToolTipTitle = xForm.GetTranslation("", "Ribbon")
+            miPrintGraphics.ToolTipTitle = xForm.GetTranslation("Print Graphics", "Ribbon")
             miPrintGraphics.ToolTip = xForm.GetTranslation("Print a graphics image of the current display window.", "Ribbon")
             mdiMe.Ribbon1.QuickAccessToolbar.Items.Add(miPrintGraphics)
         Else
@@ -537,6 +537,7 @@ Partial Public Class xMDIBridge
         G.DrawImage(b2, 19, 0)
         G.DrawImage(b3, 0, 19)
         G.DrawImage(b4, 19, 19)
+        G.Dispose()
         Return b
     End Function
 
@@ -551,6 +552,7 @@ Partial Public Class xMDIBridge
         G.DrawImage(b1, 0, 0)
         G.DrawImage(b2, 19, 0)
         G.DrawImage(b3, 10, 19)
+        G.Dispose()
         Return b
     End Function
 
@@ -563,6 +565,7 @@ Partial Public Class xMDIBridge
         Dim G As Graphics = Graphics.FromImage(b)
         G.DrawImage(b1, 10, 0)
         G.DrawImage(b2, 10, 19)
+        G.Dispose()
         Return b
     End Function
 End Class
