@@ -540,14 +540,14 @@ Partial Public Class MainForm
                     tsmiUnLock = parentDropDownButton.DropDownItems.Item("miUnLockModel")
 
                     ' The flag returned for GetModelIsUnlocked decides which item of the pair
-                    ' copies the other's check.
+                    ' takes the opposite of the other's check.
                     Call CallBackObjectRibbon.RibbonCallBackBoolean("GetModelIsUnlocked", IsLocked)
 
 
                     If IsLocked Then
-                        tsmiLock.Checked = tsmiUnLock.Checked
+                        tsmiLock.Checked = Not tsmiUnLock.Checked
                     Else
-                        tsmiUnLock.Checked = tsmiLock.Checked
+                        tsmiUnLock.Checked = Not tsmiLock.Checked
                     End If
 
                     ' The pair stays exclusive: whichever item is clicked, exactly one of the two
