@@ -294,10 +294,10 @@ Partial Public Class MainForm
             Exit Sub
         End If
         ' ResizeBegin sets FormResizing for a drag, so a drag's DX work waits for ResizeEnd. Only
-        ' maximize, restore and minimize are handled here. A maximized state matches neither
-        ' branch and only refreshes the animation controls.
+        ' maximize, restore and minimize are handled here. A maximized state is resized and
+        ' re-enabled like a normal one.
         If FormResizing = False Then
-            If WindowState = FormWindowState.Normal Then
+            If WindowState = FormWindowState.Normal OrElse WindowState = FormWindowState.Maximized Then
                 For I = 0 To xApplication.MDIMe.dockPanel.Contents.Count - 1
                     ChildForm = TryCast(xApplication.MDIMe.dockPanel.Contents(I), ChildForm)
                     If ChildForm IsNot Nothing Then
