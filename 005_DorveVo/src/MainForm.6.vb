@@ -221,7 +221,7 @@ Partial Public Class MainForm
             ' A tolerance is used because the scale is a floating value. For example, at a scale
             ' of 1.5 the height becomes 90 pixels.
             If Math.Abs(xForm.dpi_ScaleY - 1) < 0.000001 Then
-                Me.Height = 0
+                Me.Height = MinHeight
             Else
                 Me.Height = CInt(60 * xForm.dpi_ScaleY)
             End If
