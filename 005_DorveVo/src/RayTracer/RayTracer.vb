@@ -172,6 +172,7 @@ Public Class RayTracer
         Dim bHasToExplore As Boolean
         Dim oCellComp As Cell = Nothing
         Dim fMinHitScalar As Double
+        Dim oNearest As ElementBase = Nothing
         bHasToExplore = False
 
         vDir = Algebra.Vector(shot.origin.x, shot.origin.y, shot.origin.z, shot.target.x, shot.target.y, shot.target.z)
@@ -203,10 +204,11 @@ Public Class RayTracer
         fDistRT = Algebra.Distance(shot.origin.x, shot.origin.y, shot.origin.z, Me.oGrid.ProjectionGridRT.x, Me.oGrid.ProjectionGridRT.y, Me.oGrid.ProjectionGridRT.z)
 
         ' The march begins along the ray at the distance to the nearest projection-grid corner,
-        ' skipping space in front of the grid.
+        ' skipping space in front of the grid. A ray starting inside the grid begins at its origin.
         Dim dMagicAdv As Double = Math.Min(fDist, fDistLT)
         dMagicAdv = Math.Min(dMagicAdv, fDistRB)
         dMagicAdv = Math.Min(dMagicAdv, fDistRT)
+        If Not (Me.oGrid.GetCell(shot.origin.x, shot.origin.z) Is Nothing) Then dMagicAdv = 0
         vDest = New rtPoint(vDir.x * dMagicAdv, vDir.y * dMagicAdv, vDir.z * dMagicAdv)
         actPoint.x += vDest.x
         actPoint.y += vDest.y
@@ -252,13 +254,12 @@ Public Class RayTracer
                     ' it again.
                     If Math.Abs(hitscalar1) <= fEpsilon Then Continue For
                     If hitscalar1 > 0 Then
-                        ' fMinHitScalar starts at 1e10 and the function returns at once, so the
-                        ' first hit in march order is the result.
+                        ' fMinHitScalar starts at 1e10 and keeps the smallest positive t over the
+                        ' whole march, so the nearest hit is the result.
                         If hitscalar1 < fMinHitScalar Then
                             fMinHitScalar = hitscalar1
                             hit = o
-                            oElementArray.Clear()
-                            Return hit
+                            oNearest = o
                         End If
                     End If
                 Next
@@ -268,7 +269,7 @@ Public Class RayTracer
             actPoint.y += vadv.y
             actPoint.z += vadv.z
         End While
-        Return Nothing
+        Return oNearest
     End Function
 
     ''' <summary>
