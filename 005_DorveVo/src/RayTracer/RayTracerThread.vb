@@ -223,7 +223,9 @@ Public Class RayTracerThread
             Next
         Next
         ' The file name is fixed, so each render overwrites the previous one.
-        bmp.Save(Application.StartupPath & "\oneshot.bmp")
+        bmp.Save(Application.StartupPath & "\oneshot.bmp", ImageFormat.Bmp)
+        gBmp.Dispose()
+        bmp.Dispose()
         Monitor.Enter(oC)
         oC.CallBack(2, 0)
         Monitor.Exit(oC)
