@@ -21,6 +21,7 @@ Public Class Sphere
         If Not (txmap Is Nothing) Then
             Dim img As Image = New Bitmap(txmap)
             Me.imgBitmap = New Bitmap(img)
+            img.Dispose()
         End If
     End Sub
     ''' <summary>
