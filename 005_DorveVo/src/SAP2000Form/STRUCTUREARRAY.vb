@@ -356,6 +356,8 @@ Namespace SAP2000Form
             ' that assignment would.
             ptr.AxVect = AxVect.Clone
             ptr.PlVect = PlVect.Clone
+            If T IsNot Nothing Then ptr.T = T.Clone
+            If tg IsNot Nothing Then ptr.tg = tg.Clone
 
             ptr.csysdef = csysdef
             ptr.CX = CX
