@@ -239,6 +239,7 @@ Public Class c2D
 
         'ELSE GET THE BOUNDING EXTENSION
 
+        If ws.NumberDevelopedLines < 2 Then Exit Function
         c2D.GetDevelElevExtension(i, rdStart, rdn)
 
         'The point is now outside all the chord lines.
