@@ -490,7 +490,7 @@ L0:
                 Dim lyv As Double = AreaObjects(r).Centroid(2)
                 Dim lzv As Double = AreaObjects(r).Centroid(3)
                 CoordinatesGet2(lxv, lyv, lzv, PresentCoordSystem, 0, 0, x, y, z)
-                temp = PointObjects(r).T
+                temp = AreaObjects(r).T
                 Tx = temp
                 For i = 1 To 3
                     FontDC(1, 1) = Tx(1, i)
@@ -570,7 +570,7 @@ L0:
                 ' This is the cube root of the summed volume, e.g. a volume of 1000 gives 10 and
                 ' arrows of 2.
                 Size = v ^ (1 / 3)
-                tobj = PointObjects(r).T
+                tobj = SolidObjects(r).T
                 Tx = tobj
                 For i = 1 To 3
                     FontDC(1, 1) = Tx(1, i)
@@ -843,8 +843,8 @@ L0:
         ShrinkObject(i, ShrinkFact, 2, lx, ly, lx1, ly1, lx, ly, lx1, ly1, lz, lz1, lz, lz1)
         ' The circle radius scales with the window's font size, not with the member.
         rad = 0.3 * pw.PerFontDim
-        pw.DrawObjectModel.DrawCircleX3D(i, lx, ly, rad, 0, 360, Color, 255, 0, 0, 0, False, lz)
-        pw.DrawObjectModel.DrawCircleX3D(i, lx1, ly1, rad, 0, 360, Color, 255, 0, 0, 0, False, lz1)
+        If k = 1 Then pw.DrawObjectModel.DrawCircleX3D(i, lx, ly, rad, 0, 360, Color, 255, 0, 0, 0, False, lz)
+        If n = 1 Then pw.DrawObjectModel.DrawCircleX3D(i, lx1, ly1, rad, 0, 360, Color, 255, 0, 0, 0, False, lz1)
 
     End Sub
 
