@@ -382,6 +382,7 @@ Public Class cDraw
 
 ErrorHandler:
 		S = S
+		PercentEnd()
 	End Sub
 
 	Public Shared Function ObjectColor(ByVal i As Integer, ByVal ObjectType As Integer, ByVal r As Integer) As Integer
@@ -757,7 +758,7 @@ ErrorHandler:
 	End Sub
 
 	Public Shared Sub ExtrudeLineObject(ByVal ws As DorveVo.SAP2000Form.WINDOWSTATEARRAY, ByVal i As Integer, ByVal r As Integer, ByVal seg As Integer, ByVal color As Integer, ByVal Tfactor As Integer, Optional ByVal bFill3DDataOnly As Boolean = False)
-		cTinySect.ExtrudeLineObject(ws, i, r, seg, color, Tfactor, True)
+		cTinySect.ExtrudeLineObject(ws, i, r, seg, color, Tfactor, bFill3DDataOnly)
 	End Sub
 
 	Public Shared Sub LineContours(ByVal i As Integer, ByVal r As Integer)
