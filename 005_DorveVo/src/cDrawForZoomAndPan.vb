@@ -65,7 +65,9 @@ Friend Class cDrawForZoomAndPan
 		grap.Clear(b.pic.BackColor)
 		
 		'Draw a rectangle clearing the back ground
-        grap.FillRectangle(New System.Drawing.SolidBrush(b.pic.BackColor), 0, 0, b.pic.ClientSize.Width, b.pic.ClientSize.Height)
+        Using br As New System.Drawing.SolidBrush(b.pic.BackColor)
+            grap.FillRectangle(br, 0, 0, b.pic.ClientSize.Width, b.pic.ClientSize.Height)
+        End Using
 		
 	End Sub
 
