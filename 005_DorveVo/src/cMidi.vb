@@ -294,6 +294,7 @@ Public Class cMidi
         If Not DeviceOpen Then Return Flag
 
         If midiOutClose(CurrentMidiOutHandle) <> 0 Then Flag = False
+        DeviceOpen = False
 
         Return Flag
 
