@@ -138,7 +138,7 @@ Public Interface IComCallBack
     Property HingeNumClicked() As Double
     Function GettmpPointLabelOrder() As Integer()
     Sub SettmpPointLabelOrder(ByVal Value As Integer())
-    ReadOnly Property tmpNumberPointLabels() As Integer
+    Property tmpNumberPointLabels() As Integer
     Property NumberSprings() As Integer
     Function GetSpringAsmbld(ByVal i As Integer) As S_SpringAsmbld
     Sub SetSpringAsmbld(ByVal i As Integer, ByVal Value As S_SpringAsmbld)
@@ -171,7 +171,7 @@ Public Interface IComCallBack
     Property NumberFSprings() As Integer
     Function GetFSpring(ByVal i As Integer) As TYFSpring
     Sub SetFSpring(ByVal i As Integer, ByVal Value As TYFSpring)
-    Sub FMassIndex(ByVal obj As Integer, ByVal a As Boolean)
+    Function FMassIndex(ByVal obj As Integer, ByVal a As Boolean) As Integer
     Function GetFMass(ByVal i As Integer) As TYFMass
     Sub SetFMass(ByVal i As Integer, ByVal Value As TYFMass)
     Property NumberMatTemps() As Integer
@@ -222,7 +222,7 @@ Public Interface IComCallBack
     Function GetNLLinkProp(ByVal i As Integer) As NLLINKPROPARRAY
     Sub SetNLLinkProp(ByVal i As Integer, ByVal Value As NLLINKPROPARRAY)
     Property NumberCableProps() As Integer
-    ReadOnly Property NumberTendonProps() As Integer
+    Property NumberTendonProps() As Integer
     Property AnalysisModelReady() As Integer
     Property DisplayMode() As Integer
     Property DisplayType() As Integer
@@ -282,7 +282,7 @@ Public Interface IComCallBack
     Property ModelOpen() As Boolean
     ReadOnly Property BringAnalysisFormToFrontIfNeeded() As Boolean
     Property AnalysisFormVisible() As Boolean
-    Sub GetPointObjectOnPlane(ByVal i As Integer, ByVal j As Integer)
+    Function GetPointObjectOnPlane(ByVal i As Integer, ByVal j As Integer) As String
     Sub SetPointObjectOnPlane(ByVal i As Integer, ByVal j As Integer, ByVal Value As String)
     Sub HiliteObjectAtClick(ByVal i As Integer)
     Sub HideObjectNodes(ByVal i As Integer)

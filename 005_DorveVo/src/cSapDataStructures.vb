@@ -1402,7 +1402,7 @@ Public Class cSapDataStructures
             Return xApplication.CallBackObject.tmpNumberPointLabels
         End Get
         Set(ByVal Value As Integer)
-            xApplication.CallBackObject.NumberPointLabels = Value
+            xApplication.CallBackObject.tmpNumberPointLabels = Value
         End Set
     End Property
 
@@ -1579,7 +1579,7 @@ Public Class cSapDataStructures
         End Set
     End Property
     Public Shared Function FMassIndex(ByVal obj As Integer, ByVal a As Boolean) As Integer
-        xApplication.CallBackObject.FMassIndex(obj, a)
+        Return xApplication.CallBackObject.FMassIndex(obj, a)
     End Function
     Public Shared Property FMass(ByVal i As Integer) As TYFMass
         Get
@@ -1871,7 +1871,7 @@ Public Class cSapDataStructures
             Return xApplication.CallBackObject.NumberTendonProps
         End Get
         Set(ByVal Value As Integer)
-            xApplication.CallBackObject.NumberCableProps = Value
+            xApplication.CallBackObject.NumberTendonProps = Value
         End Set
     End Property
     Public Shared Property AnalysisModelReady() As Integer
@@ -2269,7 +2269,7 @@ Public Class cSapDataStructures
 	Public Shared Property PointObjectOnPlane(ByVal i As Integer, ByVal j As Integer) As String
 
 		Get
-			xApplication.CallBackObject.GetPointObjectOnPlane(i, j)
+			Return xApplication.CallBackObject.GetPointObjectOnPlane(i, j)
 		End Get
 		Set(ByVal Value As String)
 			xApplication.CallBackObject.SetPointObjectOnPlane(i, j, Value)

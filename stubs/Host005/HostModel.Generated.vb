@@ -703,10 +703,13 @@ Partial Public Class HostModel
     Public Sub SettmpPointLabelOrder(ByVal Value As Integer()) Implements IComCallBack.SettmpPointLabelOrder
         SetV(K("tmppointlabelorder"), Value)
     End Sub
-    Public ReadOnly Property tmpNumberPointLabels() As Integer Implements IComCallBack.tmpNumberPointLabels
+    Public Property tmpNumberPointLabels() As Integer Implements IComCallBack.tmpNumberPointLabels
         Get
             Return GetV(Of Integer)("tmpNumberPointLabels")
         End Get
+        Set(ByVal value As Integer)
+            SetV("tmpNumberPointLabels", value)
+        End Set
     End Property
     Public Property NumberSprings() As Integer Implements IComCallBack.NumberSprings
         Get
@@ -1074,10 +1077,13 @@ Partial Public Class HostModel
             SetV("NumberCableProps", value)
         End Set
     End Property
-    Public ReadOnly Property NumberTendonProps() As Integer Implements IComCallBack.NumberTendonProps
+    Public Property NumberTendonProps() As Integer Implements IComCallBack.NumberTendonProps
         Get
             Return GetV(Of Integer)("NumberTendonProps")
         End Get
+        Set(ByVal value As Integer)
+            SetV("NumberTendonProps", value)
+        End Set
     End Property
     Public Property AnalysisModelReady() As Integer Implements IComCallBack.AnalysisModelReady
         Get

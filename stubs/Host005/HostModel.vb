@@ -326,8 +326,14 @@ Partial Public Class HostModel
         Dim p As S_POINTOBJECTS = GetPointObject(i)
         X = p.gx : Y = p.gy : Z = p.gz
     End Sub
-    Public Sub FMassIndex(ByVal obj As Integer, ByVal a As Boolean) Implements IComCallBack.FMassIndex
-    End Sub
+    Public Function FMassIndex(ByVal obj As Integer, ByVal a As Boolean) As Integer Implements IComCallBack.FMassIndex
+        Dim i As Integer = 1
+        While m_Store.ContainsKey(K("fmass", i))
+            If GetFMass(i).alive And GetFMass(i).n = obj Then Return i
+            i += 1
+        End While
+        Return 0
+    End Function
     Public Function RestraintIndex(ByVal jn As Integer, ByVal LocateOnly As Integer) As Integer Implements IComCallBack.RestraintIndex
         Return 0
     End Function
@@ -396,8 +402,9 @@ Partial Public Class HostModel
     Public Sub DrawLegend(ByVal ipw As Integer) Implements IComCallBack.DrawLegend
         Log("DrawLegend " & ipw)
     End Sub
-    Public Sub GetPointObjectOnPlane(ByVal i As Integer, ByVal j As Integer) Implements IComCallBack.GetPointObjectOnPlane
-    End Sub
+    Public Function GetPointObjectOnPlane(ByVal i As Integer, ByVal j As Integer) As String Implements IComCallBack.GetPointObjectOnPlane
+        Return GetV(Of String)(K("pointobjectonplane", i, j))
+    End Function
     Public Sub HiliteObjectAtClick(ByVal i As Integer) Implements IComCallBack.HiliteObjectAtClick
         Log("HiliteObjectAtClick " & i & " " & HighlitedObjectType & " point " & HighlitedPointObject & " line " & HighlitedLineObject & " area " & HighlitedAreaObject)
     End Sub
