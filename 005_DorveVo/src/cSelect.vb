@@ -267,10 +267,10 @@ Public Class cSelect
                         ' Area hits always carry a distance of 0. Among areas, and against any
                         ' other zero-distance hit, the ranking is decided only by average depth.
                         Distance = 0.0#
-                        ' The polygon is built for the present window, not for window i.
+                        ' The polygon is built for window i.
                         ' FindPolyClick also sets HighlitedAreaObjectEdge, which
                         ' SetMultipleSelection copies into the entry right after.
-                        If FindPolyClick(x, y, xApplication.PresentWindow, j, DrawingClickPixels, OneAreaObject, ws, ModelPixelsPerUnitPW) = True Then _
+                        If FindPolyClick(x, y, i, j, DrawingClickPixels, OneAreaObject, ws, 1.0# / ModelPixelsPerUnitPW) = True Then _
                             SetMultipleSelection(3, j, Distance, AvgZ)
                     End If
                 Next j
@@ -372,6 +372,8 @@ Public Class cSelect
                                             End If
                                         End If
                                 End Select
+                                cSapDataStructures.CurrentGenRefLineItemType = SaveCurrentGenRefLineItemType
+                                cSapDataStructures.CurrentGenRefLineItem = SaveCurrentGenRefLineItem
 
                             End If
                         End If
@@ -615,7 +617,7 @@ Public Class cSelect
         ' The array is shrunk back, and the flag is reset so that the next drag saves the prior
         ' selection again.
         ReDim IsInBox(1)
-        FirstSelectionMade = False
+        cSapDataStructures.FirstSelectionMade = False
     End Sub
     Public Sub SelectObjectsIntersectLine(ByRef i As Integer, ByRef x1 As Double, ByRef y1 As Double, ByRef x2 As Double, ByRef y2 As Double)
     End Sub
@@ -898,7 +900,7 @@ Public Class cSelect
     ''' The radius is a circle in model units, built from the pixel click size and the present
     ''' window's scale.
     ''' </summary>
-    Public Shared Function FindPointClick(ByVal x As Double, ByVal y As Double, ByVal xx As Double, ByVal yy As Double, ByVal Distance As Double, ByVal ModelPixelsPerUnitPW As Double) As Boolean
+    Public Shared Function FindPointClick(ByVal x As Double, ByVal y As Double, ByVal xx As Double, ByVal yy As Double, ByRef Distance As Double, ByVal ModelPixelsPerUnitPW As Double) As Boolean
         Dim a As Double
         '   This function checks whether x,y is within a distance of
         '   the click size of xx,yy
@@ -1230,7 +1232,7 @@ Public Class cSelect
     End Function
 
     ''' <summary>
-    ''' The arrays are 1-based, and index 0 is left unused. With itag 1 and nelm &lt;= 1, num is 0
+    ''' The arrays are 1-based, and index 0 is left unused. With itag 1 and nelm &lt; 1, num is 0
     ''' and the arrays are not resized.
     ''' </summary>
     Public Shared Sub GetMultiSegmentScreenCoords(ByRef ipw As Integer, ByRef OneLineObject As SAP2000Form.S_LINEOBJECTS, ByRef num As Integer, ByRef xx() As Double, ByRef yy() As Double, ByRef gxx() As Double, ByRef gyy() As Double, ByRef gzz() As Double, ByRef itag As Integer, ByVal ws As DorveVo.SAP2000Form.WINDOWSTATEARRAY)
@@ -1257,7 +1259,7 @@ Public Class cSelect
 
             ' line is evaluated by elements
 
-            If OneLineObject.nelm > 1 Then
+            If OneLineObject.nelm > 0 Then
 
                 ' user the element points as the line points
                 num = OneLineObject.nelm + 1
@@ -1458,7 +1460,7 @@ Public Class cSelect
     ''' Every element is scanned, and a hit returns -1. The tolerance is the pixel click size at the
     ''' present window's scale.
     ''' </summary>
-    Public Shared Function FindTinyElemClick(ByVal x As Double, ByVal y As Double, ByVal Ne As Long, ByVal Distance As Double, ByVal ModelPixelsPerUnitPw As Double) As Long
+    Public Shared Function FindTinyElemClick(ByVal x As Double, ByVal y As Double, ByVal Ne As Long, ByRef Distance As Double, ByVal ModelPixelsPerUnitPw As Double) As Long
         '   This function find if (x,y) is in the quadrilateral of any tiny element
         Dim Distance1 As Double
         Dim DB As Double
