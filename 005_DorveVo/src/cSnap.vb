@@ -649,10 +649,10 @@ done:
             yOffset = ws.FineOriginY - u * Int(.5 + ws.FineOriginY / u)
         End If
         'grids always through 0 lines
-        dxg = u * Int(.5 + x / u) + xOffset
-        ' Int floors negative values too: x -1.3 and u 0.5 give Int(-2.1) = -3, so -1.5 before the
-        ' offset.
-        dyg = u * Int(.5 + y / u) + yOffset
+        dxg = u * Int(.5 + (x - xOffset) / u) + xOffset
+        ' Int floors negative values too: x - xOffset of -1.3 and u 0.5 give Int(-2.1) = -3, so -1.5
+        ' before the offset.
+        dyg = u * Int(.5 + (y - yOffset) / u) + yOffset
         'if closest multiple then snap to it
         If Abs(dxg - x) < dM And Abs(dyg - y) < dM Then
             x = dxg
@@ -794,9 +794,11 @@ done:
                             ZL = YI + v * (YR - YI)
 
                             ' GetXYFromDevOrd turns the developed ordinate into plan X and Y. Cz
-                            ' is set only when it succeeds.
+                            ' is set when it succeeds; otherwise no snap is reported.
                             If c2D.GetXYFromDevOrd(ipw, XL, CX, CY, ws) Then
                                 Cz = ZL
+                            Else
+                                SnapFound = False
                             End If
                         End If
                         Exit Sub
@@ -818,6 +820,8 @@ done:
 
                             If c2D.GetXYFromDevOrd(ipw, XL, CX, CY, ws) Then
                                 Cz = ZL
+                            Else
+                                SnapFound = False
                             End If
                         End If
 
@@ -2014,6 +2018,7 @@ snap4exit:
         Dim i As Integer
         Dim pn As Integer
         Dim pnx As Integer
+        Dim tx, ty As Double
         pnx = 0
         D = 0
         For i = 1 To cSapDataStructures.NumberPointObjects
@@ -2022,8 +2027,10 @@ snap4exit:
             If (point.inwindow(ipw)) Then
 
                 pn = i
+                tx = x
+                ty = y
 
-                If (FindPointSnapr(ipw, pn, x, y, xx, yy, zz, dM, d1)) Then
+                If (FindPointSnapr(ipw, pn, tx, ty, xx, yy, zz, dM, d1)) Then
 
 
                     If (D > d1) Or (pnx = 0) Then
@@ -2041,6 +2048,8 @@ snap4exit:
             xx = pointFirstObj.x
             yy = pointFirstObj.y
             zz = pointFirstObj.z
+            x = cSapDataStructures.x3d(ipw, pnx)
+            y = cSapDataStructures.y3d(ipw, pnx)
             SnapFound = True
 
         End If
@@ -2388,6 +2397,7 @@ snap4exit:
                             End If
 
                             If (Not c2D.GetXYFromDevOrd(ipw, CX, XR, YR, ws)) Then
+                                SnapFound = False
                                 GoTo snap5exit
                             End If
 
