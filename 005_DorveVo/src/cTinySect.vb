@@ -49,7 +49,7 @@ Public Class cTinySect
         aOffset = aObj
         Dim BOffset(,) As Double
         Dim BObj As Object = B.p
-        BOffset = BObj
+        BOffset = CType(aOffset.Clone(), Double(,))
         Dim CsysList As Object
         Dim NodeCsys As Object
         Dim TEM As Double
@@ -2999,8 +2999,7 @@ L0:
         If DoTheFill Then
             If ws.ItemShow.shrink Then DoTheFill = False
             If Not (ws.ItemShow.AreaFill Or ws.DisplaySolidContours) Then DoTheFill = False
-            If ws.DisplayMode <> 404 Then DoTheFill = False
-            If ws.DisplayMode <> 405 Then DoTheFill = False
+            If ws.DisplayMode <> 404 And ws.DisplayMode <> 405 Then DoTheFill = False
         End If
         ' A face starts hidden. It becomes visible when it is not marked exterior for this window
         ' or no fill is being done, and then only in perspective view or when all four of its
