@@ -170,6 +170,7 @@ Public Class clsDXSnapModel
             ' searched.
             m_NumberPoints = m_NumberPoints + NumberPoints
         Catch ex As Exception
+            Return False
 
         End Try
         Return True
@@ -193,12 +194,14 @@ Public Class clsDXSnapModel
             Next
             m_NumberEdges = m_NumberEdges + NumberEdges
         Catch ex As Exception
+            Return False
 
         End Try
         Return True
     End Function
     Public Function AddOneSnapStyle(ByVal NumberPoints As Integer, ByVal NumberLines As Integer, ByVal X As Integer(), ByVal Y As Integer(), ByVal NodeI As Integer(), ByVal NodeJ As Integer(), ByVal clr As Integer) As Boolean
         Dim i As Integer
+        Dim oldCount As Integer = m_NumberStyles
         Try
             ' The count is raised first and used as the new id, so added styles are numbered 1, 2,
             ' 3 in order.
@@ -224,6 +227,8 @@ Public Class clsDXSnapModel
             Next
             m_SnapStyles(id).clr = clr
         Catch ex As Exception
+            m_NumberStyles = oldCount
+            Return False
 
         End Try
         Return True
@@ -258,7 +263,7 @@ Public Class clsDXSnapModel
                         pDist = ptDist
                         ptID = i
                     Else ' better candidate
-                        If pDist < ptDist Then
+                        If pDist > ptDist Then
                             pDist = ptDist
                             ptID = i
                         End If
@@ -276,7 +281,7 @@ Public Class clsDXSnapModel
                         edID = i
                         edgeRd = lnRd
                     Else ' better candidate
-                        If edDist < lnDist Then
+                        If edDist > lnDist Then
                             edDist = lnDist
                             edID = i
                             edgeRd = lnRd
