@@ -14,7 +14,7 @@ Partial Public Class clsSilhouetteEdges
     Public Structure MeshVertex
         Public position As Vector3
         Public normal As Vector3
-        Public FVF As VertexFormats
+        Public Shared FVF As VertexFormats
         Public Sub initialize()
 
             FVF = VertexFormats.Position Or VertexFormats.Normal   'declare the flexible vertex format
@@ -240,8 +240,8 @@ Partial Public Class clsSilhouetteEdges
 
         decl(0) = New VertexElement(0, 0, DeclarationType.Float3, DeclarationMethod.Default, DeclarationUsage.Position, 0)
         decl(1) = New VertexElement(0, 12, DeclarationType.Float3, DeclarationMethod.Default, DeclarationUsage.Normal, 0)
-        decl(2) = New VertexElement(0, 24, DeclarationType.Float3, DeclarationMethod.Default, DeclarationUsage.Normal, 0)
-        decl(3) = New VertexElement(0, 36, DeclarationType.Float3, DeclarationMethod.Default, DeclarationUsage.Normal, 0)
+        decl(2) = New VertexElement(0, 24, DeclarationType.Float3, DeclarationMethod.Default, DeclarationUsage.Normal, 1)
+        decl(3) = New VertexElement(0, 36, DeclarationType.Float3, DeclarationMethod.Default, DeclarationUsage.Normal, 2)
 
         decl(4) = VertexElement.VertexDeclarationEnd
 
