@@ -347,7 +347,7 @@ Partial Module modStrRebar
             Dim dnzz As Vector3
             ' Each fixed axis is picked only when the segment lies in a plane square to that axis,
             ' so the cross product below cannot vanish.
-            If x1 = x2 And y1 <> y2 And z1 < z2 Then
+            If x1 = x2 And y1 <> y2 And z1 <> z2 Then
                 dnzz = New Vector3(1.0F, 0, 0)
             ElseIf y1 = y2 And x1 <> x2 And z1 <> z2 Then
                 dnzz = New Vector3(0, 1.0F, 0)
