@@ -197,8 +197,8 @@ Public Class xCurveData
     End Function
 
     ''' <summary>
-    ''' MaxMeshSize and ModelDatum are not copied, so a reversed type 4 curve meshes with both at
-    ''' zero.
+    ''' MaxMeshSize and ModelDatum are copied, so a reversed type 4 curve meshes with the same
+    ''' values.
     ''' </summary>
     Public Function Reverse() As xCurveData
 
@@ -212,6 +212,8 @@ Public Class xCurveData
             .X = CType(X.Clone, Double())
             .Y = CType(Y.Clone, Double())
             .Z = CType(Z.Clone, Double())
+            .m_MaxMeshSize = m_MaxMeshSize
+            .m_ModelDatum = m_ModelDatum
         End With
 
         Select Case Curvetype
@@ -224,15 +226,18 @@ Public Class xCurveData
                 OutValue.Y(1) = Y(2)
                 OutValue.X(2) = X(1)
                 OutValue.Y(2) = Y(1)
+                OutValue.Z(1) = Z(2)
+                OutValue.Z(2) = Z(1)
 
             Case Else
 
-                ' Only X and Y are reordered; Z keeps the source order.
+                ' X, Y and Z are reordered together.
                 Dim n As Integer = 0
                 For i As Integer = Numpnts To 1 Step -1
                     n = n + 1
                     OutValue.X(n) = X(i)
                     OutValue.Y(n) = Y(i)
+                    OutValue.Z(n) = Z(i)
                 Next i
 
         End Select
@@ -1026,7 +1031,7 @@ Public Class xCurveData
 
 
     ''' <summary>
-    ''' Returns a shortened copy. MaxMeshSize and ModelDatum are not copied. A zero chord length
+    ''' Returns a shortened copy. MaxMeshSize and ModelDatum are copied. A zero chord length
     ''' leaves a line or arc as an exact copy.
     ''' </summary>
     Public Function GetOffSet(ByVal OffsetFactor As Double) As xCurveData
@@ -1047,6 +1052,8 @@ Public Class xCurveData
             .X = CType(X.Clone, Double())
             .Y = CType(Y.Clone, Double())
             .Z = CType(Z.Clone, Double())
+            .m_MaxMeshSize = m_MaxMeshSize
+            .m_ModelDatum = m_ModelDatum
         End With
 
         Select Case Curvetype

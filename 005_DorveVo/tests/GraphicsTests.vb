@@ -338,6 +338,17 @@ Public Class GraphicsTests
         Assert.True(t.TriangleSelected(0))
     End Sub
 
+    ' Reversing a curve keeps each point's elevation with it.
+    <Fact>
+    Public Sub ReversedCurveKeepsTheElevationsWithTheirPoints()
+        Dim c As New xCurveData
+        c.Curvetype = 0 : c.Numpnts = 2
+        c.X = New Double() {0, 0, 4} : c.Y = New Double() {0, 0, 0} : c.Z = New Double() {0, 1, 3}
+        Dim r As xCurveData = c.Reverse()
+        Assert.Equal(New Double() {0, 4, 0}, r.X)
+        Assert.Equal(New Double() {0, 3, 1}, r.Z)
+    End Sub
+
 End Class
 
 ' The host's callback object for the window test: each Get*/get_* returns what the matching Set*/set_*
