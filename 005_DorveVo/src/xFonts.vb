@@ -612,9 +612,10 @@ Public Class xFonts
         YT = yy + FontDC(2, 1) * xa + FontDC(2, 2) * Ya
         ZT = zz + FontDC(3, 1) * xa + FontDC(3, 2) * Ya
         For i = 1 To Len(msg)
-            ' Only characters with codes 32..127 map to entries 1..96. Any other character indexes
-            ' outside the filled table.
+            ' Only characters with codes 32..127 map to entries 1..96. Any other character is
+            ' drawn as entry 1, a blank space.
             charNumber = Asc(Mid(msg, i, 1)) - 31
+            If charNumber < 1 Or charNumber > 96 Then charNumber = 1
             For j = 1 To 20
                 nposition = 4 * j - 3
                 LastChar = Asc(Mid(StickFont(charNumber), nposition + 2, 1)) - 48
@@ -1002,6 +1003,7 @@ Public Class xFonts
             LF = nchar - Ls
             Blank = ""
             For i = 1 To LF
+                Blank = Blank & " "
             Next i
         End If
         FF = Blank & Temp
