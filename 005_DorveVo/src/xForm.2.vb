@@ -705,7 +705,7 @@ Public Class xForm
             .ReleaseHdc(hdc1)
             TempGraphics.ReleaseHdc(hdc2)
             TempGraphics.Dispose()
-            TempGraphics.Dispose()
+            TempImage.Dispose()
             System.GC.Collect()
             System.GC.WaitForPendingFinalizers()
             Return FinalImage
@@ -730,7 +730,7 @@ Public Class xForm
 
             If oPropertyDescriptor IsNot Nothing AndAlso StrComp(oPropertyDescriptor.Name, PropertyName, vbTextCompare) = 0 Then
                 oBrowsableAttribute = oPropertyDescriptor.Attributes(GetType(System.ComponentModel.BrowsableAttribute))
-                If oBrowsableAttribute IsNot Nothing Then
+                If oBrowsableAttribute IsNot Nothing AndAlso Not Object.ReferenceEquals(oBrowsableAttribute, System.ComponentModel.BrowsableAttribute.Default) Then
                     ' Access the private field - need to fetch it at runtime to 
                     ' comply with rules that BrowsableAttribute is immutable:
                     Dim oFieldInfo As Reflection.FieldInfo = oBrowsableAttribute.[GetType]().GetField("Browsable", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.IgnoreCase)
@@ -760,7 +760,7 @@ Public Class xForm
 
             If oPropertyDescriptor IsNot Nothing AndAlso StrComp(oPropertyDescriptor.Name, PropertyName, vbTextCompare) = 0 Then
                 oDescriptorAttribute = oPropertyDescriptor.Attributes(GetType(System.ComponentModel.ReadOnlyAttribute))
-                If oDescriptorAttribute IsNot Nothing Then
+                If oDescriptorAttribute IsNot Nothing AndAlso Not Object.ReferenceEquals(oDescriptorAttribute, System.ComponentModel.ReadOnlyAttribute.Default) Then
                     ' Access the private field - need to fetch it at runtime to 
                     ' comply with rules that Attribute is immutable:
                     Dim oFieldInfo As Reflection.FieldInfo = oDescriptorAttribute.[GetType]().GetField("IsReadOnly", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.IgnoreCase)
@@ -794,6 +794,7 @@ Public Class xForm
         t = Graphics.FromImage(b)
         t.DrawImage(b1, 0, 0)
         t.DrawImage(b2, B2InsertionX, B2InsertionY)
+        t.Dispose()
 
         Return b
 
@@ -834,6 +835,7 @@ Public Class xForm
             Next
         Next
 
+        SourceImage.Dispose()
         Return InImage
 
     End Function
