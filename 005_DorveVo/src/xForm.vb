@@ -365,7 +365,7 @@ Public Class xIniFIle
     ''' Display names are kept to about 30 characters by keeping the first three characters (the
     ''' drive prefix) and the file name and dropping folders from the right. For example,
     ''' "C:\Projects\Bridge\Design\beam.txt" becomes "C:\Projects\Bridge\...\beam.txt". Names of 30
-    ''' characters or fewer, and names with a single backslash, come back unchanged.
+    ''' characters or fewer, and names with at most one backslash, come back unchanged.
     ''' </summary>
     Public Shared Function ShortenFileName(ByRef FullName As String) As String
 
@@ -403,7 +403,7 @@ Public Class xIniFIle
             End If
         Next i
         '
-        If NumberSlashes = 1 Then
+        If NumberSlashes <= 1 Then
             ' there only is information about the drive name
             ShortenFileName = FullName
             Exit Function
@@ -423,13 +423,13 @@ Public Class xIniFIle
         ' If the file name alone leaves no room (over 23 characters on a drive path), all folders
         ' are replaced by "...\".
         If Len(FileName) > 30 - (8 - BeginString) Then
-            ShortenFileName = Mid$(FullName, 1, 3) & "...\" & FileName
+            ShortenFileName = Mid$(FullName, 1, 4 - BeginString) & "...\" & FileName
             Exit Function
         End If
         '
         ' loop through all directories and get what is available of their names
         '
-        PartialFullName = Mid$(FullName, 1, 3)
+        PartialFullName = Mid$(FullName, 1, 4 - BeginString)
         ' This is the room left for folders after the prefix and file name, 15 in the example
         ' above. Each added folder recomputes it, and the first folder that does not fit is
         ' replaced, together with all later ones, by "...\".
