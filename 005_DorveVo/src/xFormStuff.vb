@@ -33,7 +33,7 @@ Public Class xFormStuff
         tmpstr = ""
         ' The selection is captured before the lists are cleared. It is restored by text, compared
         ' against the trimmed labels.
-        If cboBox.SelectedIndex <> -1 Then tmpstr = GetItemString((cboBox), cboBox.SelectedIndex)
+        If cboBox.SelectedIndex <> -1 Then tmpstr = Trim(GetItemString((cboBox), cboBox.SelectedIndex))
         MaxLen = 0
         For i = 0 To cboBox.Items.Count - 1
             st = GetItemString((cboBox), i)
@@ -88,7 +88,7 @@ Public Class xFormStuff
             head(i) = Space(Max)
         Next i
         j = 1
-        head(1) = GetSubString(s, j, l, "I")
+        If l > 0 Then head(1) = GetSubString(s, j, l, "I")
         For i = 2 To l
             ' Trim gives back the unpadded run length because a numeric run never contains spaces.
             j = j + Len(Trim(head(i - 1)))

@@ -117,6 +117,17 @@ Public Class DockTests
     End Sub
 
     <Fact>
+    Public Sub ComboSelectionWithSpacesAndAnEmptyLabelSurviveSorting()
+        Dim box As New ComboBox
+        Dim sorted As New ComboBox With {.Sorted = True}
+        box.Items.AddRange(New Object() {" Steel ", "", "Aluminum"})
+        box.SelectedIndex = 0
+        xFormStuff.SortComboBoxLabels(box, sorted)
+        Assert.Equal("Steel", CStr(box.SelectedItem))
+        Assert.Equal(3, box.Items.Count)
+    End Sub
+
+    <Fact>
     Public Sub NumbersAreFormattedInTheWidthAsked()
         Dim zero As Double = 0
         Dim width As Integer = 10, noDecimals As Integer = 0, threeDecimals As Integer = 3
