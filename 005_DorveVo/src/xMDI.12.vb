@@ -216,12 +216,13 @@ Partial Public Class xMdi
                 ' SearchTags(k) stores the Tag of the toolbar item matching drop-down entry k.
                 ' Slot 0 is never filled, so the lookup below runs from 1 to k.
                 ReDim Preserve SearchTags(k)
+                SepCount = 0
                 For Each ti In ts.Items
                     If ti.Name <> "ddb" Then
                         If TypeOf ti Is ToolStripSeparator Then
-                            ' A separator is shown only when at least one checked item was matched
+                            ' A separator is shown only when at least one shown item was passed
                             ' since the previous separator. Each menu entry rescans the toolbar
-                            ' from the start, so this counter carries over between scans and is
+                            ' from the start, so this counter restarts with every scan and is
                             ' reset at every separator.
                             If SepCount > 0 Then
                                 ti.Visible = True
@@ -229,6 +230,8 @@ Partial Public Class xMdi
                                 ti.Visible = False
                             End If
                             SepCount = 0
+                        ElseIf ti.Name <> ddbi.Name AndAlso ti.Available Then
+                            SepCount = SepCount + 1
                         End If
                         ' Drop-down entries are paired with toolbar items by Name. Names must
                         ' therefore be unique on a toolbar, because the scan stops at the first
