@@ -1370,7 +1370,7 @@ Partial Public Class xMDIBridge
         button = New RibbonButton()
         button.MaxSizeMode = RibbonElementSizeMode.Compact
         button.Name = "ShowLinkForceDiagrams"
-        button.AltKey = "DL"
+        button.AltKey = "DK"
         button.ShortCutKey = "Shift+F8"
         button.SmallImage = My.Resources.miShowLinkForceDiagrams16
         button.ToolTipTitle = xForm.GetTranslation("Show Link Force Diagrams", "Ribbon")
