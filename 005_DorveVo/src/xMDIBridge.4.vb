@@ -1696,6 +1696,7 @@ Partial Public Class xMDIBridge
 
         tab.Panels.Add(panel)
 
+        LoadTabHome = True
     End Function
 
 End Class

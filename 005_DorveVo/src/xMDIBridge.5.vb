@@ -83,6 +83,7 @@ Partial Public Class xMDIBridge
         AddEditingDataToPanel(panel, editingToolTip, editingAltKey1, editingAltKey2, My.Resources.miItemBridgeLanes)
         tab.Panels.Add(panel)
 
+        LoadTabLayout = True
     End Function
 
     ''' <summary>
@@ -346,6 +347,7 @@ Partial Public Class xMDIBridge
         AddEditingDataToPanel(panel, editingToolTip, editingAltKey1, editingAltKey2, My.Resources.miItemMaterial)
         tab.Panels.Add(panel)
 
+        LoadTabComponents = True
     End Function
 
     ''' <summary>
@@ -570,6 +572,7 @@ Partial Public Class xMDIBridge
         AddEditingDataToPanel(panel, editingToolTip, editingAltKey1, editingAltKey2, My.Resources.miItemDefineTemperatureGradient)
         tab.Panels.Add(panel)
 
+        LoadTabLoads = True
     End Function
 
 #End Region

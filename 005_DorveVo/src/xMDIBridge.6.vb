@@ -249,6 +249,7 @@ Partial Public Class xMDIBridge
         ' add this panel to the tab
         tab.Panels.Add(panel)
 
+        ok = True
         Return ok
     End Function
 

@@ -399,6 +399,7 @@ Partial Public Class xMDIBridge
 
 #End Region 'Shape Finding Panel
 
+        LoadTabAnalysis = True
     End Function
 
 

@@ -222,6 +222,7 @@ Partial Public Class xMDIBridge
         pnl.Items.Add(btn)
 
         tab.Panels.Add(pnl)
+        LoadTabDesignRating = True
     End Function
 
 End Class

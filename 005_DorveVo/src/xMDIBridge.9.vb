@@ -3369,6 +3369,7 @@ Partial Public Class xMDIBridge
         '*** End Tools Ribbon Panel ***
         '****************************
 
+        LoadTabAdvanced = True
     End Function
 
 End Class
