@@ -152,7 +152,7 @@ Partial Public Class xMDIBridge
         ddEnabled(12) = False
         ddN(12) = GetTranslation("Hyperstatic", "Ribbon")
         ddS(12) = "Hyperstatic"
-        ddAL(12) = "H"
+        ddAL(12) = "Y"
         ddTT(12) = GetTranslation("Show hyperstatic load cases in the panel.", "Ribbon")
         ddImg(12) = My.Resources.miFrameSection
 
