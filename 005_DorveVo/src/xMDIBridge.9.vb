@@ -2630,7 +2630,7 @@ Partial Public Class xMDIBridge
         Flag(5) = False
         ItemText(5) = xForm.GetTranslation("Temperature", "Ribbon")
         ItemName(5) = "CableTemperatureLoad"
-        ItemShortcut(5) = ""
+        ItemShortcut(5) = "T"
         ItemTooltip(5) = xForm.GetTranslation("Assign temperature load to selected cable objects.", "Ribbon")
         ItemImage(5) = b
 
