@@ -92,7 +92,7 @@ Partial Public Class xMdi
             '
             tsItem = .DropDown.Items.Add("Set Disp&lacement Targets...")
             tsItem.Name = "miSetSteelLateralDisplacementTargets"
-            tsItem.Text = xForm.GetTranslation("Set Displacement Targets...", "SAPMenus")
+            tsItem.Text = xForm.GetTranslation("Set Disp&lacement Targets...", "SAPMenus")
             FindEventsByName(tsItem, xApplication.MDIMe, True, "MenuItemOn", "_General")
             '
             tsItem = .DropDown.Items.Add("Set &Time Period Targets...")
@@ -115,7 +115,7 @@ Partial Public Class xMdi
             '
             tsItem = .DropDown.Items.Add("I&nteractive Steel Frame Design")
             tsItem.Name = "miInteractiveSteelFrameDesign"
-            tsItem.Text = xForm.GetTranslation("Interactive Steel Frame Design", "SAPMenus")
+            tsItem.Text = xForm.GetTranslation("I&nteractive Steel Frame Design", "SAPMenus")
             FindEventsByName(tsItem, xApplication.MDIMe, True, "MenuItemOn", "_General")
             '
             nSeparator = New ToolStripSeparator
@@ -314,7 +314,7 @@ Partial Public Class xMdi
             '
             tsItem = .DropDown.Items.Add("Reset All Concrete Over&writes...")
             tsItem.Name = "miResetAllConcreteOverwrites"
-            tsItem.Text = xForm.GetTranslation("Reset All Concrete Overwrites...", "SAPMenus")
+            tsItem.Text = xForm.GetTranslation("Reset All Concrete Over&writes...", "SAPMenus")
             FindEventsByName(tsItem, xApplication.MDIMe, True, "MenuItemOn", "_General")
             '
             tsItem = .DropDown.Items.Add("Delete Concrete Design Res&ults...")
@@ -406,7 +406,7 @@ Partial Public Class xMdi
             '
             tsItem = .DropDown.Items.Add("Display Design &Info...")
             tsItem.Name = "miDisplayAluminumDesignInfo"
-            tsItem.Text = xForm.GetTranslation("Display Design Info...", "SAPMenus")
+            tsItem.Text = xForm.GetTranslation("Display Design &Info...", "SAPMenus")
             FindEventsByName(tsItem, xApplication.MDIMe, True, "MenuItemOn", "_General")
             '
             nSeparator = New ToolStripSeparator
@@ -434,7 +434,7 @@ Partial Public Class xMdi
             '
             tsItem = .DropDown.Items.Add("&Verify Analysis vs Design Sections...")
             tsItem.Name = "miVerifyAnalysisvsAluminumDesignSection"
-            tsItem.Text = xForm.GetTranslation("Verify Analysis vs Design Sections...", "SAPMenus")
+            tsItem.Text = xForm.GetTranslation("&Verify Analysis vs Design Sections...", "SAPMenus")
             FindEventsByName(tsItem, xApplication.MDIMe, True, "MenuItemOn", "_General")
             '
             tsItem = .DropDown.Items.Add("&Verify All Members &Passed...")
@@ -586,12 +586,12 @@ Partial Public Class xMdi
             '
             tsItem = .DropDown.Items.Add("Reset All Cold Formed Steel Over&writes...")
             tsItem.Name = "miResetAllColdOverwrites"
-            tsItem.Text = xForm.GetTranslation("Reset All Cold Formed Steel Overwrites...", "SAPMenus")
+            tsItem.Text = xForm.GetTranslation("Reset All Cold Formed Steel Over&writes...", "SAPMenus")
             FindEventsByName(tsItem, xApplication.MDIMe, True, "MenuItemOn", "_General")
             '
             tsItem = .DropDown.Items.Add("Delete Cold Formed Steel Design Res&ults...")
             tsItem.Name = "miDeleteColdDesignResults"
-            tsItem.Text = xForm.GetTranslation("Delete Cold Formed Steel Design Re&sults...", "SAPMenus")
+            tsItem.Text = xForm.GetTranslation("Delete Cold Formed Steel Design Res&ults...", "SAPMenus")
             FindEventsByName(tsItem, xApplication.MDIMe, True, "MenuItemOn", "_General")
 
         End With
