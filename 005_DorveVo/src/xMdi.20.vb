@@ -194,7 +194,7 @@ Partial Public Class xMdi
                     .DropDown.Items("miResetAluminumDesignSectiontoLastAnalysis").Enabled = AnySteelFrameObjectsSelected > 0
                     .DropDown.Items("miVerifyAnalysisvsAluminumDesignSection").Enabled = AluminumMembersPresent
                     .DropDown.Items("miVerifyallAluminumMembersPassed").Enabled = AluminumResultsAvailable
-                    .DropDown.Items("miResetAllAluminumOverwrites").Enabled = AluminumResultsAvailable
+                    .DropDown.Items("miResetAllAluminumOverwrites").Enabled = AluminumMembersPresent
                     .DropDown.Items("miDeleteAluminumDesignResults").Enabled = AluminumResultsAvailable
                 End With
             End If
