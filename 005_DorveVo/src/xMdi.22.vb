@@ -482,8 +482,8 @@ Partial Public Class xMdi
         ' result matching Current_Toolbar_Version.
         SplitResult = inText.Split(Seps, StringSplitOptions.RemoveEmptyEntries)
         ' A line with no separator comes back unchanged as SplitResult(0), so the result is "". A
-        ' line that is only "Version = " splits into an empty array, and indexing it throws.
-        If SplitResult(0) <> inText Then
+        ' line that is empty or only "Version = " splits into an empty array, so the result is "".
+        If SplitResult.Length > 0 AndAlso SplitResult(0) <> inText Then
             If UBound(SplitResult) = 0 Then
                 ExtractVersionFromText = SplitResult(0)
             End If
