@@ -134,6 +134,7 @@ Partial Public Class xMdi
             Catch ex As Exception
             End Try
         Next
+        LoadToolStripDraw = True
     End Function
 
 
@@ -296,6 +297,7 @@ Partial Public Class xMdi
             End If
 SkipTsi:
         Next
+        LoadToolStripAddDropDownButton = True
     End Function
     ''' <summary>
     ''' Builds the joint toolbar: support properties first, then joint loads after the separator.
@@ -349,6 +351,7 @@ SkipTsi:
             Catch ex As Exception
             End Try
         Next
+        LoadToolStripAssignPoint = True
     End Function
     ''' <summary>
     ''' Copies each item's tooltip into its Tag. The drop-down button uses the Tag both to detect
@@ -444,6 +447,7 @@ SkipTsi:
             Catch ex As Exception
             End Try
         Next
+        LoadToolStripAssignLine = True
     End Function
     ''' <summary>
     ''' Builds the area toolbar in three groups: sections, modifiers and axes, then springs and
@@ -507,6 +511,7 @@ SkipTsi:
             Catch ex As Exception
             End Try
         Next
+        LoadToolStripAssignArea = True
     End Function
 
 End Class

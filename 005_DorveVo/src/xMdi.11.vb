@@ -611,6 +611,7 @@ Partial Public Class xMdi
         Next
         '
 
+        LoadToolStripDesign = True
     End Function
 
 End Class

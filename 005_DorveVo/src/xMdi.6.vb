@@ -1559,6 +1559,8 @@ Partial Public Class xMdi
 
         End With 'miAssign.DropDownItems
 
+        LoadMenuItemAssign = True
+
     End Function
 
 End Class
