@@ -176,7 +176,7 @@ Public Class xTransform
             VectorCoords(2) = 0
             VectorCoords(3) = 1
 
-            Success = xMath.CrossProduct(XX, VectorCoords, YY, 0.000001)
+            Success = xMath.CrossProduct(VectorCoords, XX, YY, 0.000001)
             Success = xMath.CrossProduct(XX, YY, ZZ, 0.000001)
         End If
 

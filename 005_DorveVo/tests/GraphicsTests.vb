@@ -338,6 +338,15 @@ Public Class GraphicsTests
         Assert.True(t.TriangleSelected(0))
     End Sub
 
+    ' A member a little off the global x axis gets the local axes of one along it: y along global y, z up.
+    <Fact>
+    Public Sub MemberNearlyAlongXKeepsTheAxesOfOneAlongX()
+        Dim T(3, 3) As Double
+        Assert.True(xTransform.FindTMatrix2(0, 0, 0, 10, 0.01, 0, 0, T, 0.001))
+        Assert.Equal(1, T(2, 2), 3)
+        Assert.Equal(1, T(3, 3), 3)
+    End Sub
+
     ' Reversing a curve keeps each point's elevation with it.
     <Fact>
     Public Sub ReversedCurveKeepsTheElevationsWithTheirPoints()
