@@ -38,6 +38,7 @@ Public Class ZENLELIXVertexShader2
         ShadeTex = TextureLoader.FromFile(dev, "toonshade.bmp")
 
 
+        code.Dispose()
         code = ShaderLoader.CompileShaderFromFile("outline.txt", "Main", Nothing, _
                                 Nothing, "vs_1_1", ShaderFlags.Debug, errMsg, OutlineConstTable)
         'get handles
@@ -147,6 +148,7 @@ Public Class ZENLELIXVertexShader1
         h_lightDirection = vertexTable.GetConstant(Nothing, "lightDirection")
         h_World = vertexTable.GetConstant(Nothing, "world")
 
+        code.Dispose()
         code = ShaderLoader.CompileShaderFromFile("pixelShader.txt", "PSMain", Nothing, _
                                 Nothing, "ps_1_1", 0, errMsg, pixelTable)
 
