@@ -312,7 +312,7 @@ Partial Public Class DraftingPlaneGrids
             GetSpacingSizeForHorizon = m_WorldSpacing / TFactor
         Else
             TFactor = Int(InSize / m_WorldSpacing)
-            If TFactor <> InSize / CDbl(m_WorldSpacing) Then
+            If TFactor <> InSize / m_WorldSpacing Then
                 TFactor = TFactor + 1
             End If
             GetSpacingSizeForHorizon = TFactor * m_WorldSpacing

@@ -646,7 +646,7 @@ Partial Public Class GraphicsDX
         Matm.M24 = 0
         Matm.M31 = 0
         Matm.M32 = 0
-        Matm.M33 = CSng(vp.MaxZ - vp.MinZ)
+        Matm.M33 = vp.MaxZ - vp.MinZ
         Matm.M34 = 0
         Matm.M41 = CSng(vp.X + vp.Width / 2.0)
         Matm.M42 = CSng(vp.Y + vp.Height / 2.0)
@@ -930,7 +930,7 @@ Partial Public Class GraphicsDX
 
 
         ' The direction of the ray from the near point towards the far point
-        Dim ptFar As New Vector3(CSng(SecondPtOfIntersection.X - ptNear.X), CSng(SecondPtOfIntersection.Y - ptNear.Y), CSng(SecondPtOfIntersection.Z - ptNear.Z))
+        Dim ptFar As New Vector3(SecondPtOfIntersection.X - ptNear.X, SecondPtOfIntersection.Y - ptNear.Y, SecondPtOfIntersection.Z - ptNear.Z)
 
         ' Normalizing makes info.Dist a distance in world units. Example: hits 3 and 7 units from
         ' the near point give a midpoint 5 units along the line.

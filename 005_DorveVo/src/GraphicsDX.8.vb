@@ -188,7 +188,7 @@ Partial Public Class GraphicsDX
         End Try
         Dim old_phi_angle As Double = Theta_Angle
         Dim Phi_new_angle As Double = CalCulateAngle2(CDbl(vEye.X - vFocus.X), CDbl(vEye.Y - vFocus.Y))
-        Theta_Angle = CalCulateAngle2(CDbl(dz), CDbl(RHypotenuse))
+        Theta_Angle = CalCulateAngle2(dz, RHypotenuse)
         old_phi_angle = Theta_Angle
 
         Phi_new_angle = Phi_new_angle + (MouseDownX - EX) / picDX.Width * PI / 2
@@ -490,11 +490,11 @@ Partial Public Class GraphicsDX
                 'picDX width is bigger than the length of the window 
                 'find the middle of the dragged box
                 y1 = (picDx.Height / picDx.Width) * (x1)
-                y2 = CDbl((CDbl(y2) + CDbl(MyHeight)) / 2) - CDbl((CDbl(y1) / 2))
+                y2 = (CDbl(y2) + CDbl(MyHeight)) / 2 - CDbl(y1) / 2
                 MyHeight = y2 + y1
             Else
                 x1 = (picDx.Width / picDx.Height) * (y1)
-                X2 = CDbl((CDbl(X2) + CDbl(MyWidth)) / 2) - CDbl((CDbl(x1) / 2))
+                X2 = (CDbl(X2) + CDbl(MyWidth)) / 2 - CDbl(x1) / 2
                 MyWidth = X2 + x1
             End If
             Dim DXZoomHeight2 As Double
@@ -571,11 +571,11 @@ Partial Public Class GraphicsDX
                 'picDX width is bigger than the length of the window 
                 'find the middle of the dragged box
                 y1 = (picDx.Height / picDx.Width) * (x1)
-                y2 = CDbl((CDbl(y2) + CDbl(MyHeight)) / 2) - CDbl((CDbl(y1) / 2))
+                y2 = (CDbl(y2) + CDbl(MyHeight)) / 2 - CDbl(y1) / 2
                 MyHeight = y2 + y1
             Else
                 x1 = (picDx.Width / picDx.Height) * (y1)
-                X2 = CDbl((CDbl(X2) + CDbl(MyWidth)) / 2) - CDbl((CDbl(x1) / 2))
+                X2 = (CDbl(X2) + CDbl(MyWidth)) / 2 - CDbl(x1) / 2
                 MyWidth = X2 + x1
             End If
             Dim DXZoomHeight2 As Double

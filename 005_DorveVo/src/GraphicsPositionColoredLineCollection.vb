@@ -320,14 +320,14 @@ Public Class GraphicsPositionColoredLineCollection
             Dim isIntersected As Boolean = False
             Dim w1 As New Vector3(v1.X, v1.Y, v1.Z)
             w1.Project(m_D3DDev.Viewport, m_D3DDev.Transform.Projection, m_D3DDev.Transform.View, m_D3DDev.Transform.World)
-            Dim sx As Single = CSng(w1.X)
-            Dim sy As Single = CSng(w1.Y)
-            Dim sz As Single = CSng(w1.Z)
+            Dim sx As Single = w1.X
+            Dim sy As Single = w1.Y
+            Dim sz As Single = w1.Z
             Dim w2 As New Vector3(v2.X, v2.Y, v2.Z)
             w2.Project(m_D3DDev.Viewport, m_D3DDev.Transform.Projection, m_D3DDev.Transform.View, m_D3DDev.Transform.World)
-            Dim ex As Single = CSng(w2.X)
-            Dim ey As Single = CSng(w2.Y)
-            Dim ez As Single = CSng(w2.Z)
+            Dim ex As Single = w2.X
+            Dim ey As Single = w2.Y
+            Dim ez As Single = w2.Z
             Dim RD As Double, MinDis As Double
             ' The click may be up to 5 units (screen pixels after projection) off the segment and
             ' still count as a hit. The Integer and Single arguments go into ByRef Double
@@ -367,14 +367,14 @@ Public Class GraphicsPositionColoredLineCollection
             Dim isIntersected As Boolean = False
             Dim w1 As New Vector3(v1.X, v1.Y, v1.Z)
             w1.Project(m_D3DDev.Viewport, m_D3DDev.Transform.Projection, m_D3DDev.Transform.View, m_D3DDev.Transform.World)
-            Dim sx As Single = CSng(w1.X)
-            Dim sy As Single = CSng(w1.Y)
-            Dim sz As Single = CSng(w1.Z)
+            Dim sx As Single = w1.X
+            Dim sy As Single = w1.Y
+            Dim sz As Single = w1.Z
             Dim w2 As New Vector3(v2.X, v2.Y, v2.Z)
             w2.Project(m_D3DDev.Viewport, m_D3DDev.Transform.Projection, m_D3DDev.Transform.View, m_D3DDev.Transform.World)
-            Dim ex As Single = CSng(w2.X)
-            Dim ey As Single = CSng(w2.Y)
-            Dim ez As Single = CSng(w2.Z)
+            Dim ex As Single = w2.X
+            Dim ey As Single = w2.Y
+            Dim ez As Single = w2.Z
             If bCheckEndPointOnly Then
                 ' In endpoint-only mode the first line with an endpoint outside the rectangle ends
                 ' the test with False.

@@ -571,7 +571,7 @@ Public Class GraphicsPositionNormalColoredTriangleCollection
         If L = 0 Then 'point A=B so this is the distance from P to A
             Distance = P
         Else
-            Distance = CDbl(System.Math.Abs((CDbl(X1 * Y2) - (X2 * Y1)) / L))
+            Distance = System.Math.Abs(((X1 * Y2) - (X2 * Y1)) / L)
         End If
         If Distance > db Then Exit Function
         FindLineSnapClick = True

@@ -95,7 +95,7 @@ Public Class cDraw
 					If DrawingWithThickLinePossible Then
 						' Selected edges pass the thickness as the last argument with a width of
 						' 1. Ordinary edges pass it as the width argument instead.
-						childFrm.DrawObjectModel.DrawLine(ipw, xa, ya, Za, xb, yb, Zb, Ecolor, 1, 1, CSng(Thickness))
+						childFrm.DrawObjectModel.DrawLine(ipw, xa, ya, Za, xb, yb, Zb, Ecolor, 1, 1, Thickness)
 					Else
 						childFrm.DrawObjectModel.DrawLine(ipw, xa, ya, Za, xb, yb, Zb, Ecolor, 1, 1, 0)
 					End If

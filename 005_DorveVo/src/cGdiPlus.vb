@@ -988,7 +988,7 @@ Partial Public Class cGdiPlus
         frac = frac - G * 256
         R = frac
 
-        Call PlusDrawArcX(ipw, Tfactor, R, G, B, X, Y, CInt(d1), CInt(d1), style, startAngle, sweepAngle, Width, ShowArrowCap)
+        Call PlusDrawArcX(ipw, Tfactor, R, G, B, X, Y, d1, d1, style, startAngle, sweepAngle, Width, ShowArrowCap)
 
     End Function
     ''' <summary>

@@ -820,7 +820,7 @@ L1:
 
             ' k starts at j + 2 to skip the neighbouring edge. j = 1 with k = np is skipped
             ' because the closing edge also shares vertex 1.
-            For k = j + 2 To CInt(jFinish)
+            For k = j + 2 To jFinish
                 If (j = 1) And (k = np) Then GoTo L1
                 x2 = PX(k)
                 y2 = py(k)

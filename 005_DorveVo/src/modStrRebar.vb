@@ -376,7 +376,7 @@ Partial Module modStrRebar
             Dim da2 As Vector3
 
             da2 = New Vector3(CSng(ba.X / dist), CSng(ba.Y / dist), CSng(ba.Z / dist))
-            da = New Vector3(CSng(dc.X), CSng(dc.Y), CSng(dc.Z))
+            da = New Vector3(dc.X, dc.Y, dc.Z)
 
             Dim db As Vector3
             db = Vector3.Cross(da2, da)
@@ -465,8 +465,8 @@ Partial Module modStrRebar
                 Return T
             End If
 
-            Dim da2 As Vector3 = New Vector3(CSng(dc.X), CSng(dc.Y), CSng(dc.Z))
-            Dim da As Vector3 = New Vector3(CSng(pxx.X), CSng(pxx.Y), CSng(pxx.Z))
+            Dim da2 As Vector3 = New Vector3(dc.X, dc.Y, dc.Z)
+            Dim da As Vector3 = New Vector3(pxx.X, pxx.Y, pxx.Z)
 
             Dim db As Vector3
             db = Vector3.Cross(da2, da)

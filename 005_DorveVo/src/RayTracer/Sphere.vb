@@ -44,12 +44,12 @@ Public Class Sphere
         If px > 0 Then
             fAsin = Math.Asin(py / fSqrt)
         Else
-            fAsin = CDbl(Math.PI) - Math.Asin(py / fSqrt)
+            fAsin = Math.PI - Math.Asin(py / fSqrt)
         End If
 
         ' Both branches give an azimuth in [-pi/2, 3pi/2); negative values are shifted by 2pi into
         ' [0, 2pi).
-        If fAsin < 0 Then fAsin = (2 * CDbl(Math.PI)) + fAsin
+        If fAsin < 0 Then fAsin = (2 * Math.PI) + fAsin
 
         ' For example, azimuth pi on a 512-pixel-wide map gives 255.5, which CInt rounds to 256.
         Dim fix As Double = Algebra.GetCoord(0, (2 * Math.PI), 0, Me.imgBitmap.Width - 1, fAsin)
