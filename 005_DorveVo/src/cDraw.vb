@@ -32,8 +32,7 @@ Public Class cDraw
 		If TransFactor < 0 Then
 			TransFactor = 0
 		End If
-		Dim c As System.Drawing.Color = System.Drawing.Color.FromArgb(TransFactor, rc, gc, bc)
-		Return c
+		Return System.Drawing.Color.FromArgb(TransFactor, rc, gc, bc)
 	End Function
 
 	Public Shared Sub DrawPoly(ByVal ipw As Integer, ByVal r As Integer, ByVal Edge As Boolean, ByVal Fill As Boolean, ByVal Ecolor As Integer, ByVal Fcolor As Integer, ByVal itag As Integer, ByVal Tfactor As Integer, ByVal Thickness As Single, ByVal ws As DorveVo.SAP2000Form.WINDOWSTATEARRAY)

@@ -100,9 +100,7 @@ Public Class xForm
 
 
     Public Shared Function GetTranslation(ByVal InText As String, ByVal MainNode As String) As String
-        Dim x As String
-        x = GetTranslationFromXMLFile(InText, MainNode)
-        Return x
+        Return GetTranslationFromXMLFile(InText, MainNode)
     End Function
 
     ''' <summary>

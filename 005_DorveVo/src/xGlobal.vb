@@ -210,9 +210,7 @@ Public Class xGlobal
     ''' </summary>
     Public Shared Function ModifyCoordinate(ByVal LeastCount As Double, _
                        ByVal inValue As Double) As Double
-        Dim tgc As Double
-        tgc = GetMultipleOfbaseDouble(inValue, LeastCount)
-        Return tgc
+        Return GetMultipleOfbaseDouble(inValue, LeastCount)
     End Function
     Private Shared m_DoNotDisturbMousePointer As Boolean
     Public Shared Property DoNotDisturbMousePointer() As Boolean
