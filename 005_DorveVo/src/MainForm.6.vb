@@ -223,7 +223,7 @@ Partial Public Class MainForm
             If Math.Abs(xForm.dpi_ScaleY - 1) < 0.000001 Then
                 Me.Height = MinHeight
             Else
-                Me.Height = CInt(60 * xForm.dpi_ScaleY)
+                Me.Height = CInt(MinHeight * xForm.dpi_ScaleY)
             End If
             Me.Width = New_Width
             ' This keeps the compact bar near the old bottom edge. For example, top 100 and height
