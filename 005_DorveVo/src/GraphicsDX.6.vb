@@ -563,10 +563,10 @@ Partial Public Class GraphicsDX
                 vertex(0).Y = DXBlinkerLines(2, i)
                 vertex(1).X = DXBlinkerLines(4, i)
                 vertex(1).Y = DXBlinkerLines(5, i)
-                ' Column DASH_LINE_LENGTH, that is 10, supplies the second argument of
+                ' Column 10 supplies the second argument of
                 ' ConvertIntegerToColor. Column 7 holds the colour, and columns 1-2 and 4-5 are
                 ' the screen end points.
-                IRed = CInt(DXBlinkerLines(DASH_LINE_LENGTH, i))
+                IRed = CInt(DXBlinkerLines(10, i))
                 NewColor = ConvertIntegerToColor(CInt(DXBlinkerLines(7, i)), IRed)
 
                 IRed = NewColor.ToArgb

@@ -483,7 +483,7 @@ Partial Public Class GraphicsDX
     Public Function DXInitializeBlinkerLines() As Boolean
         DXNumberBlinkerLines = 0
         DXNumberBlinkerPoints = 0
-        ReDim DXBlinkerLines(DASH_LINE_LENGTH, 0)
+        ReDim DXBlinkerLines(10, 0)
         ReDim DXBlinkerPoints(6, 0)
         Return True
     End Function
@@ -491,7 +491,7 @@ Partial Public Class GraphicsDX
     ''' <summary>A blinker line in screen pixels: colour, width, style (1 dashed) and transparency.</summary>
     Public Function DXAddOneBlinkerLine(ByVal x1 As Double, ByVal y1 As Double, ByVal z1 As Double, ByVal x2 As Double, ByVal y2 As Double, ByVal z2 As Double, ByVal clr As Integer, ByVal Width As Single, ByVal style As Integer, ByVal Tfactor As Integer) As Boolean
         DXNumberBlinkerLines += 1
-        ReDim Preserve DXBlinkerLines(DASH_LINE_LENGTH, DXNumberBlinkerLines)
+        ReDim Preserve DXBlinkerLines(10, DXNumberBlinkerLines)
         DXBlinkerLines(1, DXNumberBlinkerLines) = x1
         DXBlinkerLines(2, DXNumberBlinkerLines) = y1
         DXBlinkerLines(3, DXNumberBlinkerLines) = z1
@@ -501,7 +501,7 @@ Partial Public Class GraphicsDX
         DXBlinkerLines(7, DXNumberBlinkerLines) = clr
         DXBlinkerLines(8, DXNumberBlinkerLines) = Width
         DXBlinkerLines(9, DXNumberBlinkerLines) = style
-        DXBlinkerLines(DASH_LINE_LENGTH, DXNumberBlinkerLines) = Tfactor
+        DXBlinkerLines(10, DXNumberBlinkerLines) = Tfactor
         Return True
     End Function
 
@@ -516,13 +516,13 @@ Partial Public Class GraphicsDX
     Public Function DXAddOneSelectionLine(ByVal x1 As Double, ByVal y1 As Double, ByVal z1 As Double, ByVal x2 As Double, ByVal y2 As Double, ByVal z2 As Double, ByVal inColor As Integer, ByVal inColor2 As Integer, Optional ByVal Line As Boolean = False) As Boolean
         Dim sz As Double
         DXNumberBlinkerLines += 1
-        ReDim Preserve DXBlinkerLines(DASH_LINE_LENGTH, DXNumberBlinkerLines)
+        ReDim Preserve DXBlinkerLines(10, DXNumberBlinkerLines)
         TransformRealToScreen(x1, y1, z1, DXBlinkerLines(1, DXNumberBlinkerLines), DXBlinkerLines(2, DXNumberBlinkerLines), sz)
         TransformRealToScreen(x2, y2, z2, DXBlinkerLines(4, DXNumberBlinkerLines), DXBlinkerLines(5, DXNumberBlinkerLines), sz)
         DXBlinkerLines(7, DXNumberBlinkerLines) = inColor
         DXBlinkerLines(8, DXNumberBlinkerLines) = 2
         DXBlinkerLines(9, DXNumberBlinkerLines) = If(Line, 0, 1)
-        DXBlinkerLines(DASH_LINE_LENGTH, DXNumberBlinkerLines) = 255
+        DXBlinkerLines(10, DXNumberBlinkerLines) = 255
         Return True
     End Function
 

@@ -480,7 +480,7 @@ Partial Class MainForm
         'mnuAnalyze
         '
         Me.mnuAnalyze.Name = "mnuAnalyze"
-        Me.mnuAnalyze.Size = New System.Drawing.Size(MinHeight, 20)
+        Me.mnuAnalyze.Size = New System.Drawing.Size(60, 20)
         Me.mnuAnalyze.Text = "A&nalyze"
         '
         'mnuDisplay
@@ -719,7 +719,7 @@ Partial Class MainForm
         Me.lblXY.Location = New System.Drawing.Point(600, 0)
         Me.lblXY.Name = "lblXY"
         Me.lblXY.Padding = New System.Windows.Forms.Padding(0, 0, 10, 0)
-        Me.lblXY.Size = New System.Drawing.Size(MinWidth, 24)
+        Me.lblXY.Size = New System.Drawing.Size(800, 24)
         Me.lblXY.TabIndex = 58
         Me.lblXY.Text = "lblXY"
         Me.lblXY.TextAlign = System.Drawing.ContentAlignment.MiddleRight
