@@ -25,7 +25,7 @@ Partial Public Class GraphicsDX
         m_BackFaceCulling As Boolean
 
     '// fps
-    Private Const m_FPSProfileSpeed As Integer = 200
+    Private Const TEXT_ALPHA As Integer = 200
     Private m_DrawFPS As Boolean
 
     '// what we're looking at
@@ -945,8 +945,8 @@ Partial Public Class GraphicsDX
 
         Dim NewColor As System.Drawing.Color
         Dim TRect As System.Drawing.Rectangle
-        ' m_FPSProfileSpeed (200) is passed here as the second argument of ConvertIntegerToColor.
-        NewColor = ConvertIntegerToColor(clr, m_FPSProfileSpeed)
+        ' TEXT_ALPHA (200) is passed here as the second argument of ConvertIntegerToColor.
+        NewColor = ConvertIntegerToColor(clr, TEXT_ALPHA)
 
         If Math.Abs(Math.Cos(Angle) + 1) < 0.0001 Then
             Angle = 0

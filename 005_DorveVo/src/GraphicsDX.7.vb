@@ -128,7 +128,7 @@ Partial Public Class GraphicsDX
 
         Dim particleColor As Color
 
-        IntensityOfColor = m_FPSProfileSpeed
+        IntensityOfColor = TEXT_ALPHA
 
         particleColor = ConvertIntegerToColor(clr, IntensityOfColor)
 
