@@ -887,7 +887,7 @@ Partial Public Class GraphicsDX
 
         Dim NewColor As System.Drawing.Color
         Dim TRect As System.Drawing.Rectangle
-        NewColor = ConvertIntegerToColor(clr, 200)
+        NewColor = ConvertIntegerToColor(clr, TEXT_ALPHA)
 
         ' An angle whose cosine is -1 (π or -π) is drawn level, so a label along a right-to-left
         ' segment is not upside down.
