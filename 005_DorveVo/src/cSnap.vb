@@ -1532,9 +1532,9 @@ Theend:
         Dim zi As Double
 
         Dim vv As Double
-        Dim AAA As Double
-        Dim aaaa As Double
-        Dim CCC As Double
+        Dim xGridJ As Double
+        Dim yGridJ As Double
+        Dim zGridJ As Double
 
         Dim xii1 As Double
         Dim yii1 As Double
@@ -1590,8 +1590,8 @@ Theend:
                         XI = lineObj.cpoint(j + 1).x
                         YI = lineObj.cpoint(j + 1).y
                         zi = lineObj.cpoint(j + 1).z
-                        cSelect.GridCoordinates(pc, XI, YI, zi, AAA, aaaa, CCC)
-                        c2D.SetProjectedCoor(ipw, AAA, aaaa, CCC, XJJ, YJJ, ZJJ, W2, ws)
+                        cSelect.GridCoordinates(pc, XI, YI, zi, xGridJ, yGridJ, zGridJ)
+                        c2D.SetProjectedCoor(ipw, xGridJ, yGridJ, zGridJ, XJJ, YJJ, ZJJ, W2, ws)
                     Else
                         XII = cSapDataStructures.x3d(ipw, lineObj.point(1))
                         YII = cSapDataStructures.y3d(ipw, lineObj.point(1))
@@ -1631,9 +1631,9 @@ Theend:
                                         XI = lineObj2.cpoint(u + 1).x
                                         YI = lineObj2.cpoint(u + 1).y
                                         zi = lineObj2.cpoint(u + 1).z
-                                        cSelect.GridCoordinates(pc, XI, YI, zi, AAA, aaaa, CCC)
+                                        cSelect.GridCoordinates(pc, XI, YI, zi, xGridJ, yGridJ, zGridJ)
 
-                                        Call c2D.SetProjectedCoor(ipw, AAA, aaaa, CCC, XJJ1, YJJ1, zjj1, w, ws)
+                                        Call c2D.SetProjectedCoor(ipw, xGridJ, yGridJ, zGridJ, XJJ1, YJJ1, zjj1, w, ws)
                                     Else
                                         xii1 = cSapDataStructures.x3d(ipw, lineObj2.point(1))
                                         yii1 = cSapDataStructures.y3d(ipw, lineObj2.point(1))
