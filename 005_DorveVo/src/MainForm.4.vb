@@ -510,9 +510,9 @@ Partial Public Class MainForm
         Dim child As ChildForm = TryCast(e.Content, ChildForm)
         ' A child with a blank caption becomes the present window and takes its Tag number as
         ' caption.
-        If child IsNot Nothing AndAlso Trim(DirectCast(child, System.Windows.Forms.Form).Text) = "" Then
+        If child IsNot Nothing AndAlso Trim(child.Text) = "" Then
             xApplication.PresentWindow = CInt(child.Tag)
-            DirectCast(child, System.Windows.Forms.Form).Text = CStr(xApplication.PresentWindow)
+            child.Text = CStr(xApplication.PresentWindow)
         End If
     End Sub
 

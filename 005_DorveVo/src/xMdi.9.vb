@@ -38,7 +38,7 @@ Partial Public Class xMdi
         mnuOptions = CType(msMain.Items("mnuOptions"), ToolStripMenuItem)
         mnuOptions.Text = xForm.GetTranslation("&Options", "SAPMenus")
 
-        With DirectCast(mnuOptions, ToolStripMenuItem)
+        With mnuOptions
             'miDimensionsTolerances
             tmp = .DropDown.Items.Add("&Dimensions/Tolerances...")
             ' The English literal is used twice: as the first caption and as the lookup key into
@@ -148,7 +148,7 @@ Partial Public Class xMdi
             tmpmnu = CType(tmp, ToolStripMenuItem)
             ' Each graphics mode is a separate entry linked by its own name. The handler can tell
             ' them apart only through Name, so these names must stay unique.
-            With CType(tmpmnu, ToolStripMenuItem)
+            With tmpmnu
                 tmp = .DropDown.Items.Add("&Classical")
                 tmp.Text = xForm.GetTranslation("&Classical", "SAPMenus")
                 tmp.Name = "miGDI"
@@ -355,7 +355,7 @@ Partial Public Class xMdi
         ' As with Options, "mnuTools" must already exist on the strip, or the next line throws.
         mnuTools = CType(msMain.Items("mnuTools"), ToolStripMenuItem)
         mnuTools.Text = xForm.GetTranslation("&Tools", "SAPMenus")
-        With DirectCast(mnuTools, ToolStripMenuItem)
+        With mnuTools
             'miMacro
             tmp = .DropDown.Items.Add("&Macro...")
             tmp.Text = xForm.GetTranslation("&Macro...", "SAPMenus")
@@ -397,7 +397,7 @@ Partial Public Class xMdi
         mnuHelp.Text = xForm.GetTranslation("&Help", "SAPMenus")
 
         'miHelp's subitems
-        With DirectCast(mnuHelp, ToolStripMenuItem)
+        With mnuHelp
             'Search for help on...
             tmp = .DropDown.Items.Add("&Contents and Index...")
             tmp.Text = xForm.GetTranslation("&Contents and Index...", "SAPMenus")
