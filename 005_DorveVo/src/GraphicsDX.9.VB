@@ -714,29 +714,21 @@ Partial Public Class GraphicsDX : Implements IDisposable
     Private Function LookAt(ByVal V1 As Vector3, ByVal V2 As Vector3) As Matrix
         Dim camera As Vector3
         camera = GetCameraVector()
-        Dim view As New Matrix
         'lookat for ortho
-        view = Matrix.LookAtRH(V1, V2, camera)
-
-        Return view
+        Return Matrix.LookAtRH(V1, V2, camera)
 
     End Function
     Private Function LookAt(ByVal Eyex As Single, ByVal EyeY As Single, ByVal EyeZ As Single, ByVal FocusX As Single, ByVal FocusY As Single, ByVal FocusZ As Single) As Matrix
 
         Dim camera As Vector3
         camera = GetCameraVector()
-        Dim view As New Matrix
         Dim EYE As Vector3 = New Vector3(Eyex, EyeY, EyeZ)
-        Dim ATTime As Vector3 = EYE
         Dim at As Vector3 = New Vector3(FocusX, FocusY, FocusZ)
-        view = Matrix.LookAtRH(ATTime, at, camera)
-        Return view
+        Return Matrix.LookAtRH(EYE, at, camera)
     End Function
     Private Function LookAt(ByVal V1 As Vector3, ByVal V2 As Vector3, ByVal V3 As Vector3) As Matrix
 
-        Dim view As New Matrix
-        view = Matrix.LookAtRH(V1, V2, V3)
-        Return view
+        Return Matrix.LookAtRH(V1, V2, V3)
 
     End Function
 

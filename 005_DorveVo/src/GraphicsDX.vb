@@ -32,7 +32,6 @@ Partial Public Class GraphicsDX
     Public Function DXGetRealLengthFromScreenLength(ByVal x1 As Double, ByVal y1 As Double, ByVal z1 As Double, ByVal x2 As Double, ByVal y2 As Double, ByVal z2 As Double, ByVal invalue As Double) As Double
         Dim d1 As Double
         Dim d2 As Double
-        Dim d3 As Double
         Dim x1n As Double, y1n As Double, z1n As Double, x2n As Double, y2n As Double, z2n As Double
         Dim x3n As Double, y3n As Double, z3n As Double
         TransformRealToScreen(x1, y1, z1, x1n, y1n, z1n)
@@ -48,9 +47,7 @@ Partial Public Class GraphicsDX
         TransferFromScreenToReal(x2n + invalue, y2n, z2n, x2, y2, z3n)
         d2 = Math.Sqrt((x1 - x2) ^ 2 + (y1 - y2) ^ 2)
 
-        d3 = Math.Max(d1, d2)
-
-        Return d3
+        Return Math.Max(d1, d2)
 
     End Function
 
