@@ -42,22 +42,22 @@ Partial Public Class MainForm
     ''' </summary>
     Private Function SetModelLockImage(ByVal IsLargeButton As Boolean) As System.Drawing.Image
 
-        Dim ModelLocked As Boolean
+        Dim ModelOpen As Boolean
         Dim ModelUnlocked As Boolean
 
-        ModelLocked = False
+        ModelOpen = False
 
         Try
-            xApplication.CallBackObjectRibbon.RibbonCallBackBoolean("GetModelOpen", ModelLocked)
+            xApplication.CallBackObjectRibbon.RibbonCallBackBoolean("GetModelOpen", ModelOpen)
         Catch ex As Exception
             ' The exception is shown only when ProgramForRelease is False. Otherwise it is
             ' swallowed and the default value stands.
             If xApplication.ProgramForRelease = False Then PgmMsgBox(ex)
         End Try
 
-        ' ModelLocked holds the "GetModelOpen" result, not a lock state. A failed call leaves it
-        ' False, so the model counts as closed and the unlocked image is chosen.
-        If ModelLocked = True Then  'if the model is open, then use 'GetModelIsUnlocked'
+        ' A failed call leaves ModelOpen False, so the model counts as closed and the unlocked
+        ' image is chosen.
+        If ModelOpen = True Then  'if the model is open, then use 'GetModelIsUnlocked'
 
             ModelUnlocked = False
 

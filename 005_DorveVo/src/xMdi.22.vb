@@ -298,7 +298,7 @@ Partial Public Class xMdi
     Public Shared Function SetBasicToolBar() As Boolean
 
         Dim tmpToolStripItem As ToolStripItem
-        Dim ModelLocked As Boolean
+        Dim ModelOpen As Boolean
         ' Static, so it keeps its value between calls. Once set below, later calls skip the reset.
         Static DidOneBefore As Boolean
 
@@ -338,7 +338,7 @@ Partial Public Class xMdi
         Try
             ' A failure here is shown only when ProgramForRelease is False. The item disabling
             ' below still runs either way.
-            CallBackObjectRibbon.RibbonCallBackBoolean("GetModelOpen", ModelLocked)
+            CallBackObjectRibbon.RibbonCallBackBoolean("GetModelOpen", ModelOpen)
         Catch ex As Exception
             If Not xApplication.ProgramForRelease Then PgmMsgBox(ex)
         End Try
