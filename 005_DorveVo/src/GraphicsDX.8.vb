@@ -52,7 +52,7 @@ Partial Public Class GraphicsDX
 
         Dim Phi_new_angle As Double
 
-        Dim old_phi_angle As Double
+        Dim old_theta_angle As Double
 
         Dim XDistanceFromFocustoEyeProjected As Double
         Dim YDistanceFromFocustoEyeProjected As Double
@@ -92,10 +92,10 @@ Partial Public Class GraphicsDX
         Catch e As Exception
             Phi_new_angle = Phi_new_angle
         End Try
-        old_phi_angle = Theta_Angle
+        old_theta_angle = Theta_Angle
         Phi_new_angle = CalCulateAngle2(XDistanceFromFocustoEyeProjected, YDistanceFromFocustoEyeProjected)
         Theta_Angle = CalCulateAngle2(ZDistanceFromFocustoEye, Re)
-        old_phi_angle = Theta_Angle
+        old_theta_angle = Theta_Angle
 
 
         ' A drag across the full picture width turns the view by PI/2 about the vertical through
@@ -107,7 +107,7 @@ Partial Public Class GraphicsDX
         Theta_Angle = Theta_Angle - (EY - MouseDownY) / picDX.Height * PI / 2
 
         If Theta_Angle <= -(PI) Then
-            Theta_Angle = -old_phi_angle
+            Theta_Angle = -old_theta_angle
         End If
 
         If Theta_Angle >= (PI) Then
@@ -186,16 +186,16 @@ Partial Public Class GraphicsDX
             Theta_Angle = Math.Acos(dz / R_EF)
         Catch e As Exception
         End Try
-        Dim old_phi_angle As Double = Theta_Angle
+        Dim old_theta_angle As Double = Theta_Angle
         Dim Phi_new_angle As Double = CalCulateAngle2(CDbl(vEye.X - vFocus.X), CDbl(vEye.Y - vFocus.Y))
         Theta_Angle = CalCulateAngle2(dz, RHypotenuse)
-        old_phi_angle = Theta_Angle
+        old_theta_angle = Theta_Angle
 
         Phi_new_angle = Phi_new_angle + (MouseDownX - EX) / picDX.Width * PI / 2
         Theta_Angle = Theta_Angle - (EY - MouseDownY) / picDX.Height * PI / 2
 
         If Theta_Angle <= -(PI) Then
-            Theta_Angle = -old_phi_angle
+            Theta_Angle = -old_theta_angle
         End If
 
         If Theta_Angle >= (PI) Then
