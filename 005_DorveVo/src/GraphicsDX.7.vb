@@ -567,9 +567,9 @@ Partial Public Class GraphicsDX
 
             ' Both points keep the focus depth, so the pixel offset is measured in the plane of
             ' the focus.
-            Dim vPointNear As New Vector3(CSng(x1Scr), CSng(y1Scr), vImageLoc.Z)
+            Dim vPointNear As New Vector3(x1Scr, y1Scr, vImageLoc.Z)
 
-            Dim vPointFar As New Vector3(CSng(x1Scr + pt), CSng(y1Scr), vImageLoc.Z)
+            Dim vPointFar As New Vector3(x1Scr + pt, y1Scr, vImageLoc.Z)
 
 
             ' Orthographic views scale by model width instead. Example: a 500-pixel-wide control

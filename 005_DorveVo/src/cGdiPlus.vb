@@ -1470,7 +1470,7 @@ Partial Public Class cGdiPlus
 
             Dim grap As Graphics = GetCurrentGraphics(ipw)
             If grap Is Nothing Then Exit Function
-            Dim font As System.Drawing.Font = New System.Drawing.Font(b1.FontFamily, CSng(Asize), b1.Style)
+            Dim font As System.Drawing.Font = New System.Drawing.Font(b1.FontFamily, Asize, b1.Style)
             Dim pntText As System.Drawing.PointF = New PointF(0, 0)
             Dim brush As System.Drawing.SolidBrush = New System.Drawing.SolidBrush(System.Drawing.Color.FromArgb(a, r, g, b))
             Dim format As System.Drawing.StringFormat = New System.Drawing.StringFormat()
@@ -1505,7 +1505,7 @@ Partial Public Class cGdiPlus
 
             Dim grap As Graphics = GetCurrentGraphics(ipw)
             If grap Is Nothing Then Exit Function
-            Dim font As System.Drawing.Font = New System.Drawing.Font(b1.FontFamily, CSng(Asize), b1.Style)
+            Dim font As System.Drawing.Font = New System.Drawing.Font(b1.FontFamily, Asize, b1.Style)
             Dim pntText As System.Drawing.PointF = New PointF(0, 0)
             Dim format As System.Drawing.StringFormat = New System.Drawing.StringFormat()
 
@@ -2046,7 +2046,7 @@ Partial Public Class cGdiPlus
         Try
 
             Dim grap As Graphics = GetCurrentGraphics(ipw)
-            Dim font As System.Drawing.Font = New System.Drawing.Font(b1.FontFamily, CSng(Asize), b1.Style)
+            Dim font As System.Drawing.Font = New System.Drawing.Font(b1.FontFamily, Asize, b1.Style)
             Dim pntText As System.Drawing.PointF = New PointF(0, 0)
             Dim brush As System.Drawing.SolidBrush = New System.Drawing.SolidBrush(System.Drawing.Color.FromArgb(a, r, g, b))
             Dim format As System.Drawing.StringFormat = New System.Drawing.StringFormat()
@@ -2079,7 +2079,7 @@ Partial Public Class cGdiPlus
 
             Dim grap As Graphics = GetCurrentGraphics(ipw)
             If grap Is Nothing Then Exit Function
-            Dim font As System.Drawing.Font = New System.Drawing.Font(b1.FontFamily, CSng(Asize), b1.Style)
+            Dim font As System.Drawing.Font = New System.Drawing.Font(b1.FontFamily, Asize, b1.Style)
             Dim pntText As System.Drawing.PointF = New PointF(0, 0)
             Dim brush As System.Drawing.SolidBrush = New System.Drawing.SolidBrush(System.Drawing.Color.FromArgb(a, r, g, b))
             Dim format As System.Drawing.StringFormat = New System.Drawing.StringFormat()
@@ -2112,7 +2112,7 @@ Partial Public Class cGdiPlus
         Try
 
             Dim grap As Graphics = GetCurrentGraphics(ipw)
-            Dim font As System.Drawing.Font = New System.Drawing.Font(b1.FontFamily, CSng(Asize), b1.Style)
+            Dim font As System.Drawing.Font = New System.Drawing.Font(b1.FontFamily, Asize, b1.Style)
             Dim pntText As System.Drawing.PointF = New PointF(0, 0)
             Dim brush As System.Drawing.SolidBrush = New System.Drawing.SolidBrush(System.Drawing.Color.FromArgb(a, r, g, b))
             Dim format As System.Drawing.StringFormat = New System.Drawing.StringFormat()
