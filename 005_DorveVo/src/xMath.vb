@@ -129,15 +129,15 @@ Public Class xMath
             tr(3, 1) = gz - RT(3)
 
             If ObjType = eItemType.POINT Then
-                tmObj = DirectCast(DirectCast(cSapDataStructures.PointObjects(obj).tg, Double(,)).Clone, Double(,))
+                tmObj = DirectCast(cSapDataStructures.PointObjects(obj).tg.Clone, Double(,))
             ElseIf ObjType = eItemType.LINE Or ObjType = 14 Then
-                tmObj = DirectCast(DirectCast(cSapDataStructures.LineObjects(obj).tg, Double(,)).Clone, Double(,))
+                tmObj = DirectCast(cSapDataStructures.LineObjects(obj).tg.Clone, Double(,))
             ElseIf ObjType = eItemType.AREA Then
-                tmObj = DirectCast(DirectCast(cSapDataStructures.AreaObjects(obj).tg, Double(,)).Clone, Double(,))
+                tmObj = DirectCast(cSapDataStructures.AreaObjects(obj).tg.Clone, Double(,))
             ElseIf ObjType = eItemType.SOLID Then
-                tmObj = DirectCast(DirectCast(cSapDataStructures.SolidObjects(obj).tg, Double(,)).Clone, Double(,))
+                tmObj = DirectCast(cSapDataStructures.SolidObjects(obj).tg.Clone, Double(,))
             ElseIf ObjType = eItemType.LINK Then
-                tmObj = DirectCast(DirectCast(cSapDataStructures.NLLinkObjects(obj).tg, Double(,)).Clone, Double(,))
+                tmObj = DirectCast(cSapDataStructures.NLLinkObjects(obj).tg.Clone, Double(,))
             End If
 
             If ObjType = eItemType.POINT Then
@@ -176,7 +176,7 @@ Public Class xMath
             tr(2, 1) = y
             tr(3, 1) = z
             ' The clone keeps the stored T out of reach of any later write to tm.
-            tm = DirectCast(DirectCast(cSapDataStructures.CoordSystem(CSys).T, Double(,)).Clone, Double(,))
+            tm = DirectCast(cSapDataStructures.CoordSystem(CSys).T.Clone, Double(,))
             MatMul(tm, tr, tm1, 3, 1, 3)
         Else
             If ObjType = 1 Then
@@ -206,15 +206,15 @@ Public Class xMath
             tr(3, 1) = z
 
             If ObjType = eItemType.POINT Then
-                tm = DirectCast(DirectCast(cSapDataStructures.PointObjects(obj).tg, Double(,)).Clone, Double(,))
+                tm = DirectCast(cSapDataStructures.PointObjects(obj).tg.Clone, Double(,))
             ElseIf ObjType = eItemType.LINE Or ObjType = 14 Then
-                tm = DirectCast(DirectCast(cSapDataStructures.LineObjects(obj).tg, Double(,)).Clone, Double(,))
+                tm = DirectCast(cSapDataStructures.LineObjects(obj).tg.Clone, Double(,))
             ElseIf ObjType = eItemType.AREA Then
-                tm = DirectCast(DirectCast(cSapDataStructures.AreaObjects(obj).tg, Double(,)).Clone, Double(,))
+                tm = DirectCast(cSapDataStructures.AreaObjects(obj).tg.Clone, Double(,))
             ElseIf ObjType = eItemType.SOLID Then
-                tm = DirectCast(DirectCast(cSapDataStructures.SolidObjects(obj).tg, Double(,)).Clone, Double(,))
+                tm = DirectCast(cSapDataStructures.SolidObjects(obj).tg.Clone, Double(,))
             ElseIf ObjType = eItemType.LINK Then
-                tm = DirectCast(DirectCast(cSapDataStructures.NLLinkObjects(obj).tg, Double(,)).Clone, Double(,))
+                tm = DirectCast(cSapDataStructures.NLLinkObjects(obj).tg.Clone, Double(,))
             End If
 
             MatMul(tm, tr, tm1, 3, 1, 3)
