@@ -186,8 +186,8 @@ Module Module1
             For i = 0 To numberNames - 1
                 fnaU.Add(MyName(i), New U)
                 fnaF.Add(MyName(i), New F)
-                ' Passing 0 as the item type makes MyName(i) be read as a link object name.
-                ret = SapModel.Results.LinkDeformation(MyName(i), 0, numResults, Obj, Elm, ACase, stepType, stepNum, U1, U2, U3, R1, R2, R3)
+                ' Passing ObjectElm as the item type makes MyName(i) be read as a link object name.
+                ret = SapModel.Results.LinkDeformation(MyName(i), eItemTypeElm.ObjectElm, numResults, Obj, Elm, ACase, stepType, stepNum, U1, U2, U3, R1, R2, R3)
                 If ret <> 0 Then
                     Console.WriteLine("ERROR: Cannot get U-links. Exiting...")
                     GoTo theEnd
@@ -204,7 +204,7 @@ Module Module1
                     times = stepNum.ToList()
                     err = False
                 End If
-                ret = SapModel.Results.LinkForce(MyName(i), 0, numResults, Obj, Elm, PointElm, ACase, stepType, stepNum, F, V2, V3, T, M2, M3)
+                ret = SapModel.Results.LinkForce(MyName(i), eItemTypeElm.ObjectElm, numResults, Obj, Elm, PointElm, ACase, stepType, stepNum, F, V2, V3, T, M2, M3)
                 If ret <> 0 Then
                     Console.WriteLine("ERROR: Cannot get Fi-links. Exiting...")
                     GoTo theEnd
