@@ -17,7 +17,7 @@ Module Module1
         Dim pathToSap As String = ""
         Dim caseName As String = ""
         Dim modalCaseName As String = ""
-        Dim additionalLines As New Dictionary(Of String, Boolean)
+        Dim caseAlreadyRun As New Dictionary(Of String, Boolean)
         Dim th As String = ""
         Dim removeLines As Boolean = False
 
@@ -106,16 +106,16 @@ Module Module1
             ' Only cases with flag 3 or 4 count as already run. Any other flag maps to False,
             ' which triggers RunAnalysis below.
             If RunFlagModelCase(i) = 4 Or RunFlagModelCase(i) = 3 Then
-                additionalLines.Add(ModelCaseName(i), True)
+                caseAlreadyRun.Add(ModelCaseName(i), True)
             Else
-                additionalLines.Add(ModelCaseName(i), False)
+                caseAlreadyRun.Add(ModelCaseName(i), False)
             End If
         Next
 
         ' Without -l, th is empty and never matches a case name, so the Else branch runs the full
         ' analysis.
-        If additionalLines.ContainsKey(th) Then
-            If additionalLines(th) = False Then
+        If caseAlreadyRun.ContainsKey(th) Then
+            If caseAlreadyRun(th) = False Then
                 ret = SapModel.Analyze.RunAnalysis
                 If ret <> 0 Then
                     Console.WriteLine("ERROR: Cannot run analysis. Exiting...")
@@ -175,7 +175,7 @@ Module Module1
             Dim R1() As Double
             Dim R2() As Double
             Dim R3() As Double
-            Dim err As Boolean = True
+            Dim firstLink As Boolean = True
             Dim V2() As Double
             Dim V3() As Double
             Dim T() As Double
@@ -200,9 +200,9 @@ Module Module1
                 fnaU(MyName(i)).R3 = R3.ToList()
                 ' The step list is taken from the first link only. Every link is written against
                 ' these same times, so each link's lists must hold at least times.Count entries.
-                If err Then
+                If firstLink Then
                     times = stepNum.ToList()
-                    err = False
+                    firstLink = False
                 End If
                 ret = SapModel.Results.LinkForce(MyName(i), eItemTypeElm.ObjectElm, numResults, Obj, Elm, PointElm, ACase, stepType, stepNum, F, V2, V3, T, M2, M3)
                 If ret <> 0 Then
