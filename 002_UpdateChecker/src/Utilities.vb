@@ -11,7 +11,6 @@ Public Module Utilities
 
     'Copy files from one location to another making sure the copy completes successfully.
     Public Function copyFile(ByVal fromPath As String, ByVal toPath As String) As String
-        Dim str As String = ""
         Dim target As String = toPath
         If File.Exists(target) Then
             target = toPath & "-old-" & Guid.NewGuid.ToString
@@ -35,13 +34,12 @@ Public Module Utilities
         Catch ex As Exception
             Return "The copy failed for some reason." & Environment.NewLine & ex.ToString
         End Try
-        Return str
+        Return ""
     End Function
 
     Public Function createFile(ByVal filename As String, ByVal fileContent As String) As String
         Dim replaceStr As String = ""
-        Dim target As String = filename
-        If File.Exists(target) Then
+        If File.Exists(filename) Then
             Try
                 File.Delete(filename)
             Catch ex As Exception
