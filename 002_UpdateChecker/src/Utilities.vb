@@ -492,7 +492,7 @@ Public Module Utilities
         downloadConfigFile()
 
         Dim tempDir As String = Path.GetTempPath
-        Dim filename As String = tempDir & "\installation-wizard-config.xml"
+        Dim filename As String = tempDir & "\" & configFilename
         configFile = New System.Xml.XmlDocument()
         configFile.XmlResolver = Nothing
         configFile.Load(filename)
@@ -653,13 +653,13 @@ Public Module Utilities
         End If
 
         'If the configuration file already exists then delete it.
-        If File.Exists(tempDir & "\installation-wizard-config.xml") Then
-            File.Delete(tempDir & "\installation-wizard-config.xml")
+        If File.Exists(tempDir & "\" & configFilename) Then
+            File.Delete(tempDir & "\" & configFilename)
         End If
 
         'Download it.
         Try
-            My.Computer.Network.DownloadFile(installConfFileURL, tempDir & "\installation-wizard-config.xml")
+            My.Computer.Network.DownloadFile(installConfFileURL, tempDir & "\" & configFilename)
         Catch ex As Exception
             If MessageBox.Show("An error has been encountered while trying to download the configuration file needed to run. Please contact ZENLELIX Support or try again later. ", _
                                     "Configuration File Not Available", MessageBoxButtons.OK) = Windows.Forms.DialogResult.OK Then
