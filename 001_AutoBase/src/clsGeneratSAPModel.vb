@@ -65,8 +65,8 @@ Public Class clsGeneratSAPModel
         '***************
         FrmMesh.lblMeshing.Text = "در حال محاسبه Fp"
         '**********GetBaseReactions**************
-        GetBaseReactions111()
-        FillDataGridFp1_111()
+        GetBaseReactions()
+        FillDataGridFpBySupport()
         FillComboList()
         FrmMesh.Close()
         ret = SapObject.Unhide()
@@ -1376,7 +1376,7 @@ Public Class clsGeneratSAPModel
             Next
         Next
     End Sub
-    Private Sub GetBaseReactions111()
+    Private Sub GetBaseReactions()
         Dim i, j, k As Integer
         Dim NumberResults As Long
         Dim NumberPoints As Long
@@ -1549,7 +1549,7 @@ Public Class clsGeneratSAPModel
         frmMain.DataGridFp.Rows.AddRange(row)
     End Sub
 
-    Private Sub FillDataGridFp1_111()
+    Private Sub FillDataGridFpBySupport()
         Dim I, J As Integer
         Dim M As Integer
         frmMain.DataGridFp.Rows.Clear()
