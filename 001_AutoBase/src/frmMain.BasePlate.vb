@@ -89,7 +89,7 @@ Partial Public Class frmMain
             MsgBox("مشکلی در مقدار دهی مدل به وجود آمد")
         End Try
     End Sub
-    Private Sub ZedGraphControl1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyZed.Load
+    Private Sub MyZed_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyZed.Load
     End Sub
 
     ''' <summary>

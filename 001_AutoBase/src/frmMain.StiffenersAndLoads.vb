@@ -275,7 +275,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub txtM3_TextChanged(sender As Object, e As EventArgs) Handles txtM1.TextChanged
+    Private Sub txtM1_TextChanged(sender As Object, e As EventArgs) Handles txtM1.TextChanged
         If IsNumeric(txtM1.Text) = False Then
             txtM1.Text = "0"
             txtM1.Focus()
@@ -299,7 +299,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub txtV3_TextChanged(sender As Object, e As EventArgs) Handles txtV1.TextChanged
+    Private Sub txtV1_TextChanged(sender As Object, e As EventArgs) Handles txtV1.TextChanged
         If IsNumeric(txtV1.Text) = False Then
             txtV1.Text = "0"
             txtV1.Focus()
