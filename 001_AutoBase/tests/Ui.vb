@@ -19,7 +19,7 @@ Module Ui
     Public Sub Run(ByVal body As Action)
         SyncLock Started
             If Host Is Nothing Then
-                Dim t As New Thread(AddressOf Loop1)
+                Dim t As New Thread(AddressOf WindowThread)
                 t.IsBackground = True
                 t.SetApartmentState(ApartmentState.STA)
                 t.Start()
@@ -38,7 +38,7 @@ Module Ui
         End SyncLock
     End Sub
 
-    Private Sub Loop1()
+    Private Sub WindowThread()
         Host = New Control
         Host.CreateControl()
         Watch = New Threading.Timer(Sub() Host.BeginInvoke(New EventHandler(AddressOf CloseModal), Nothing, EventArgs.Empty), Nothing, 200, 200)
