@@ -479,9 +479,9 @@ Public Class clsGeneratSAPModel
         ret = SapModel.AreaObj.SetSpring("1", 1, Ks22, 2, "", -1, 1, 3, True, DirArray)
     End Sub
     Private Sub GenerateMesh()
-        Dim allPoints() As String
+        Dim NewAreaNames() As String
         Dim I As Integer
-        Dim DateType As Long
+        Dim NumberAreas As Long
         Dim NumberNames As Integer
         Dim AreaNames() As String
         ret = SapModel.SelectObj.All(False)
@@ -498,7 +498,7 @@ Public Class clsGeneratSAPModel
         ' Areas "1" to I + 1 are the base plate and the three or four column plates. They are
         ' created before the stiffeners and are divided first, counting down.
         For K = I + 1 To 1 Step -1
-            ret = SapModel.EditArea.Divide(K.ToString, 2, DateType, allPoints, 2, 2, 5, 5, False, False, False, False, 0, 0, False, False, False, False)
+            ret = SapModel.EditArea.Divide(K.ToString, 2, NumberAreas, NewAreaNames, 2, 2, 5, 5, False, False, False, False, 0, 0, False, False, False, False)
         Next
 
         ret = SapModel.SelectObj.All(False)
@@ -508,7 +508,7 @@ Public Class clsGeneratSAPModel
         FrmMesh.ProgressBar1.Maximum = NumberNames
         For Step1 = NumberNames - 1 To 0 Step -1
             ret = SapModel.SelectObj.All(False)
-            ret = SapModel.EditArea.Divide(AreaNames(Step1), 5, DateType, allPoints, 2, 2, 0, 0, False, False, False, False, 0, 0, False, False, False, False)
+            ret = SapModel.EditArea.Divide(AreaNames(Step1), 5, NumberAreas, NewAreaNames, 2, 2, 0, 0, False, False, False, False, 0, 0, False, False, False, False)
             ' The bar runs from 0 to NumberNames - 1 as Step1 counts down.
             FrmMesh.ProgressBar1.Value = NumberNames - 1 - Step1
             FrmMesh.Refresh()
