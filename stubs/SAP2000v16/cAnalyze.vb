@@ -33,16 +33,16 @@ Public Class cAnalyze
                     If c.Periods.Count = 0 Then c.Status = 3
                 Case "HISTORY"
                     For i = 0 To c.Steps
-                        Step1(b, c, i * c.Dt, Func(c.Func, i * c.Dt))
+                        SolveStep(b, c, i * c.Dt, Func(c.Func, i * c.Dt))
                     Next
                 Case Else
-                    Step1(b, c, 0, 1)
+                    SolveStep(b, c, 0, 1)
             End Select
         Next
         Return 0
     End Function
 
-    Private Sub Step1(b As Body, c As ModelCase, t As Double, factor As Double)
+    Private Sub SolveStep(b As Body, c As ModelCase, t As Double, factor As Double)
         Dim d = b.Solve(c, factor)
         If d Is Nothing Then c.Status = 3 : d = New Double(2) {}
         c.Times.Add(t) : c.Factors.Add(factor) : c.D.Add(d)
