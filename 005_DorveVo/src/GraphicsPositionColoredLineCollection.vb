@@ -206,18 +206,11 @@ Public Class GraphicsPositionColoredLineCollection
         'Remove this index
         m_StartingPointIndex.Remove(Index)
         ' m_Selected holds one entry per line, in the order of m_StartingPointIndex's keys.
-        m_Selected.RemoveAt(SelectedPosition(Index))
+        m_Selected.RemoveAt(m_StartingPointIndex.Keys.Where(Function(k) k < Index).Count())
 
         'return true
         Return True
 
-    End Function
-    Private Function SelectedPosition(ByVal Index As Integer) As Integer
-        Dim position As Integer = 0
-        For Each key As Integer In m_StartingPointIndex.Keys
-            If key < Index Then position = position + 1
-        Next
-        Return position
     End Function
     Public Function RemoveLines(ByVal TotalLines As Integer, ByVal Index() As Integer) As Boolean
         'Get the Starting Index
@@ -235,7 +228,7 @@ Public Class GraphicsPositionColoredLineCollection
 
             'Remove this index
             m_StartingPointIndex.Remove(Index(i))
-            m_Selected.RemoveAt(SelectedPosition(Index(i)))
+            m_Selected.RemoveAt(m_StartingPointIndex.Keys.Where(Function(k) k < Index(i)).Count())
         Next i
 
         'return true

@@ -238,15 +238,8 @@ Public Class GraphicsPositionNormalColoredTriangleCollection
         m_GraphicsPositionNormalColoredVertices.RemoveVertex(startingIndex + 1)
         m_GraphicsPositionNormalColoredVertices.RemoveVertex(startingIndex + 2)
         m_StartingPointIndex.Remove(Index)
-        m_Selected.RemoveAt(SelectedPosition(Index))
+        m_Selected.RemoveAt(m_StartingPointIndex.Keys.Where(Function(k) k < Index).Count())
         Return True
-    End Function
-    Private Function SelectedPosition(ByVal Index As Integer) As Integer
-        Dim position As Integer = 0
-        For Each key As Integer In m_StartingPointIndex.Keys
-            If key < Index Then position = position + 1
-        Next
-        Return position
     End Function
     Public Function RemoveTriangles(ByVal TotalLines As Integer, ByVal Index() As Integer) As Boolean
         Dim i As Integer
@@ -258,7 +251,7 @@ Public Class GraphicsPositionNormalColoredTriangleCollection
             m_GraphicsPositionNormalColoredVertices.RemoveVertex(startingIndex + 1)
             m_GraphicsPositionNormalColoredVertices.RemoveVertex(startingIndex + 2)
             m_StartingPointIndex.Remove(Index(i))
-            m_Selected.RemoveAt(SelectedPosition(Index(i)))
+            m_Selected.RemoveAt(m_StartingPointIndex.Keys.Where(Function(k) k < Index(i)).Count())
         Next
         Return True
     End Function
