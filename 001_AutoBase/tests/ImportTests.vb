@@ -15,6 +15,8 @@ Public Class ImportTests
                         CType(GetType(FileDialog).GetField("openSaveButton", Hidden).GetValue(f.OpenFileDialog1), Button).PerformClick()
                         Return True
                     End Function
+        ' The open dialog starts in the desktop folder, which the test run's own home folder lacks.
+        IO.Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory))
         f.TabControl2.SelectedIndex = 0
         GetType(Button).GetMethod("OnClick", Hidden).Invoke(button, {EventArgs.Empty})
     End Sub
