@@ -25,6 +25,9 @@ Module Module1
         Dim fnaF As New Dictionary(Of String, F)
         Dim times As New List(Of Double)
 
+        ' The result files take '.' for decimals on any system, as the viewer reads them.
+        System.Threading.Thread.CurrentThread.CurrentCulture = System.Globalization.CultureInfo.InvariantCulture
+
         Console.WriteLine("-----------------------------------------------------")
         Console.WriteLine("SapRunner v." & softwareVersion & " - Batch operations with SAP2000")
         Console.WriteLine("Paolo Verdi (c) 2014 - paolo.verdi@example.com")
@@ -328,8 +331,8 @@ Module Module1
                     ' columns shift under the wrong headings.
                     If removeLines Then
                         If Not fnaF(MyName(j)).P.Max = 0 Or Not fnaF(MyName(j)).P.Min = 0 Then
-                            ' E10 and the time value are formatted with the current culture. A
-                            ' comma decimal separator does not collide with the ';' delimiter.
+                            ' E10 and the time value are formatted with the invariant culture set at
+                            ' the start, so the decimal separator is always '.'.
                             timeStr += ";" & fnaU(MyName(j)).U1(i).ToString("E10") & ";" & fnaF(MyName(j)).P(i).ToString("E10")
                         End If
                         If Not fnaF(MyName(j)).V2.Max = 0 Or Not fnaF(MyName(j)).V2.Min = 0 Then

@@ -82,4 +82,19 @@ Public Class SapRunnerTests
         Assert.Contains("ERROR: Cannot find modal loadcase.", Run("""" & Model & """ -m NONE"))
         Assert.False(File.Exists(Model & "-PERIODS.csv"))
     End Sub
+
+    <Fact>
+    Public Sub WritesDotDecimalsOnACommaDecimalSystem()
+        Dim lang = Environment.GetEnvironmentVariable("LANG")
+        Environment.SetEnvironmentVariable("LANG", "de_DE.UTF-8")
+        Try
+            Run("""" & Model & """ -l TH1 -r -m MODAL", False)
+        Finally
+            Environment.SetEnvironmentVariable("LANG", lang)
+        End Try
+        For Each row In {File.ReadAllLines(Model & "-LINKS.csv")(2), File.ReadAllLines(Model & "-PERIODS.csv")(1)}
+            Assert.DoesNotContain(",", row)
+            Assert.Contains(".", row)
+        Next
+    End Sub
 End Class
