@@ -286,6 +286,7 @@ Public Class Form1
         MyCultureInfo = System.Globalization.CultureInfo.CreateSpecificCulture("en-us")
         MyCultureInfo.NumberFormat.NumberDecimalSeparator = "."
         MyCultureInfo.NumberFormat.NumberGroupSeparator = ""
+        System.Threading.Thread.CurrentThread.CurrentCulture = MyCultureInfo
 
         If My.Application.CommandLineArgs.Count > 0 Then
             ' Shows the form before the blocking load so the window is visible during it.
@@ -405,8 +406,7 @@ Public Class Form1
             Dim sw As New IO.StreamWriter(IO.Path.GetDirectoryName(fileinpg) & IO.Path.DirectorySeparatorChar & IO.Path.GetFileNameWithoutExtension(fileinpg) & "_spring_" & r & ".csv", False)
             sw.WriteLine("U;F")
             For i As Integer = 0 To list.Count - 1
-                ' Doubles are joined with the current culture, so the decimal mark follows system
-                ' settings.
+                ' Doubles are joined with the culture Form1_Load set, so the decimal mark is ".".
                 sw.WriteLine(list(i).X & ";" & list(i).Y)
             Next
             sw.Close()

@@ -192,4 +192,23 @@ Public Class Form1Tests
         Handler("extrCSV_Click")
         Assert.True(IO.File.Exists(Path.Combine(dir, "shake_SDV_12.csv")))
     End Sub
+
+    <Fact>
+    Public Sub CommandLineCsvReadsDotDecimalsUnderACommaCulture()
+        ' Starts the form on the command line "<file> hide" with the thread in a comma-decimal culture.
+        Dim app As Object = GetType(Form1).Assembly.GetType("SpringFilterGUI.My.MyProject").GetProperty("Application", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Dim commandLine As PropertyInfo = app.GetType().GetProperty("InternalCommandLine", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim oldArgs As Object = app.CommandLineArgs
+        Dim oldCulture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            commandLine.SetValue(app, New ObjectModel.ReadOnlyCollection(Of String)({Write("t-LINKS.csv", Links), "hide"}))
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+            form.Show()
+            Assert.Equal({"0.02", "9", "0.2"}, {Txt("allmaxX"), Txt("allmaxY"), Txt("timeMax")})
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = oldCulture
+            commandLine.SetValue(app, oldArgs)
+            form.Close()
+        End Try
+    End Sub
 End Class
