@@ -183,9 +183,10 @@ Public Class GraphicsMeshCollection
         ' read.
         Dim c(3, 3) As Single
         Dim myDist As Double = Sqrt((x2 - x1) ^ 2 + (y2 - y1) ^ 2 + (z2 - z1) ^ 2)
-        ' When R equals U, c stays all zeros. This includes every shape added with all optional
-        ' arguments left at 0, whose placement matrix then has a zero rotation part.
+        ' When R equals U there is no direction, so the shape keeps its own axes. This includes
+        ' every shape added with all optional arguments left at 0.
         If myDist = 0.0 Then
+            c(1, 1) = 1 : c(2, 2) = 1 : c(3, 3) = 1
             FindDirectionCosines = c
             Exit Function
         End If
@@ -200,7 +201,7 @@ Public Class GraphicsMeshCollection
             c(1, 1) = 1 : c(2, 2) = 1 : c(3, 3) = 1
         ElseIf Abs(pt1.Z + 1) < 0.00001 Then
             ' if pt2 is directly below add a 180 rotation matrix about x axis
-            c(1, 1) = 1 : c(2, 2) = 1 : c(3, 3) = -1
+            c(1, 1) = 1 : c(2, 2) = -1 : c(3, 3) = -1
         ElseIf Abs(pt1.X - 1) < 0.00001 Then  ' X Axis
             ' if pt2 is just an outside point along X axis
             ' Rotate 90 deg about Y axis
@@ -209,38 +210,38 @@ Public Class GraphicsMeshCollection
             c(3, 1) = 1 : c(3, 2) = 0 : c(3, 3) = 0
         ElseIf Abs(pt1.X + 1) < 0.00001 Then  ' -x Axis
             ' if pt2 is just an outside point along -X axis
-            ' Rotate 90 deg about Y axis
-            c(1, 1) = 0 : c(1, 2) = 0 : c(1, 3) = -1
+            ' Rotate -90 deg about Y axis
+            c(1, 1) = 0 : c(1, 2) = 0 : c(1, 3) = 1
             c(2, 1) = 0 : c(2, 2) = 1 : c(2, 3) = 0
             c(3, 1) = -1 : c(3, 2) = 0 : c(3, 3) = 0
         ElseIf Abs(pt1.Y - 1) < 0.00001 Then  ' y Axis
             ' if pt2 is just an outside point along y axis
-            ' add an identity matrix
-            c(1, 1) = 1 : c(2, 2) = 1 : c(3, 3) = 1
+            ' Rotate -90 deg about x axis
+            c(1, 1) = 1 : c(2, 3) = -1 : c(3, 2) = 1
 
         ElseIf Abs(pt1.Y + 1) < 0.00001 Then  ' -y Axis
             ' if pt2 is just an outside point along -y axis
-            ' Rotate 180 deg about x axis
-            c(1, 1) = 1 : c(2, 2) = -1 : c(3, 3) = -1
+            ' Rotate 90 deg about x axis
+            c(1, 1) = 1 : c(2, 3) = 1 : c(3, 2) = -1
         Else
             ' General case: t1 is perpendicular to the direction and the Z axis, and t2 completes
             ' the frame. Example: U=(0,0,0), R=(3,4,0) gives a distance of 5, pt1=(0.6,0.8,0),
-            ' t1=(0.8,-0.6,0) and t2=(0,0,-1).
+            ' t1=(0.8,-0.6,0) and t2=(0,0,-1). Rows are the local x, y and z axes: t1, t2, pt1.
             Dim t1 As Vector3 = Vector3.Cross(pt1, Vec)
             t1 = Vector3.Normalize(t1)
             Dim t2 As Vector3 = Vector3.Cross(pt1, t1)
             t2 = Vector3.Normalize(t2)
-            c(1, 1) = pt1.X
-            c(1, 2) = pt1.Y
-            c(1, 3) = pt1.Z
+            c(3, 1) = pt1.X
+            c(3, 2) = pt1.Y
+            c(3, 3) = pt1.Z
 
-            c(2, 1) = t1.X
-            c(2, 2) = t1.Y
-            c(2, 3) = t1.Z
+            c(1, 1) = t1.X
+            c(1, 2) = t1.Y
+            c(1, 3) = t1.Z
 
-            c(3, 1) = t2.X
-            c(3, 2) = t2.Y
-            c(3, 3) = t2.Z
+            c(2, 1) = t2.X
+            c(2, 2) = t2.Y
+            c(2, 3) = t2.Z
         End If
         FindDirectionCosines = c
     End Function

@@ -358,6 +358,48 @@ Public Class GraphicsTests
         Assert.Equal(New Double() {0, 3, 1}, r.Z)
     End Sub
 
+    ' Shapes and models
+    ' A shape's placement turns its local z axis onto (x, y, z) (determinant +1, no mirror), then moves it.
+    Private Shared Sub AssertTurnsZOnto(ByVal m As Matrix, ByVal x As Single, ByVal y As Single, ByVal z As Single)
+        Dim zAxis As Vector3 = Vector3.TransformCoordinate(New Vector3(0, 0, 1), m) - New Vector3(m.M41, m.M42, m.M43)
+        Assert.Equal(x, zAxis.X, 4) : Assert.Equal(y, zAxis.Y, 4) : Assert.Equal(z, zAxis.Z, 4)
+        Dim rowX As New Vector3(m.M11, m.M12, m.M13), rowY As New Vector3(m.M21, m.M22, m.M23), rowZ As New Vector3(m.M31, m.M32, m.M33)
+        Assert.Equal(1, Vector3.Dot(Vector3.Cross(rowX, rowY), rowZ), 4)
+    End Sub
+
+    <Fact>
+    Public Sub ShapeAddedWithoutAPlacementKeepsItsOwnAxes()
+        Dim meshes As New GraphicsMeshCollection(Nothing)
+        meshes.AddSphere(1, 8, 8, -1)
+        AssertTurnsZOnto(meshes.CurrentMatrix(0), 0, 0, 1)
+    End Sub
+
+    <Fact>
+    Public Sub CylinderPointsAtATargetOffTheAxes()
+        Dim meshes As New GraphicsMeshCollection(Nothing)
+        meshes.AddCylinder(0.1, 0.1, 5, 8, 1, -1, 1, 1, 0, 4, 5, 0)
+        AssertTurnsZOnto(meshes.CurrentMatrix(0), 0.6, 0.8, 0)
+    End Sub
+
+    <Fact>
+    Public Sub ShapesPointAlongPlusAndMinusY()
+        Dim meshes As New GraphicsMeshCollection(Nothing)
+        meshes.AddBox(1, 1, 1, -1, 0, 0, 0, 0, 3, 0)
+        meshes.AddBox(1, 1, 1, -1, 0, 0, 0, 0, -3, 0)
+        AssertTurnsZOnto(meshes.CurrentMatrix(0), 0, 1, 0)
+        AssertTurnsZOnto(meshes.CurrentMatrix(1), 0, -1, 0)
+    End Sub
+
+    ' Pointing straight down or along -x is a turn, not a mirror that turns the faces inside out.
+    <Fact>
+    Public Sub ShapesPointingDownOrAlongMinusXAreTurnedNotMirrored()
+        Dim meshes As New GraphicsMeshCollection(Nothing)
+        meshes.AddTorus(0.2, 1, 8, 8, -1, 0, 0, 5, 0, 0, 0)
+        meshes.AddTorus(0.2, 1, 8, 8, -1, 5, 0, 0, 0, 0, 0)
+        AssertTurnsZOnto(meshes.CurrentMatrix(0), 0, 0, -1)
+        AssertTurnsZOnto(meshes.CurrentMatrix(1), -1, 0, 0)
+    End Sub
+
 End Class
 
 ' The host's callback object for the window test: each Get*/get_* returns what the matching Set*/set_*
