@@ -12,7 +12,7 @@ Public Class GraphicsMeshCollection
     Private m_MeshIndex As New SortedDictionary(Of Integer, Mesh)
     ''' <summary>
     ''' m_Matrix and m_Materials receive one entry for every mesh added, in the same order as the
-    ''' keys are assigned.
+    ''' keys are assigned, and lose it when the mesh is removed.
     ''' </summary>
     Private m_Matrix As New List(Of Matrix)
     Private m_Materials As New List(Of Material)
@@ -416,14 +416,17 @@ Public Class GraphicsMeshCollection
 
     Public Function RemoveMesh(ByVal Index As Integer) As Boolean
         'Remove Mesh from collection
-        m_MeshIndex.Remove(Index)
+        If m_MeshIndex.Remove(Index) Then
+            m_Matrix.RemoveAt(m_MeshIndex.Keys.Where(Function(k) k < Index).Count())
+            m_Materials.RemoveAt(m_MeshIndex.Keys.Where(Function(k) k < Index).Count())
+        End If
         RemoveMesh = True
     End Function
 
     Public Function RemoveMeshes(ByVal TotalMeshes As Integer, ByVal Index() As Integer) As Boolean
         'Remove Multiple Meshes from collection
         For I As Integer = 1 To TotalMeshes
-            m_MeshIndex.Remove(Index(I))
+            RemoveMesh(Index(I))
         Next
         RemoveMeshes = True
     End Function

@@ -400,6 +400,17 @@ Public Class GraphicsTests
         AssertTurnsZOnto(meshes.CurrentMatrix(1), -1, 0, 0)
     End Sub
 
+    ' After the first of two boxes is removed, the second keeps its own placement and colour.
+    <Fact>
+    Public Sub RemovedMeshTakesItsPlacementAndColourWithIt()
+        Dim meshes As New GraphicsMeshCollection(Nothing)
+        meshes.AddBox(1, 1, 1, System.Drawing.Color.Red.ToArgb, 1, 0, 0)
+        meshes.AddBox(1, 1, 1, System.Drawing.Color.Blue.ToArgb, 2, 0, 0)
+        meshes.RemoveMesh(0)
+        Assert.Equal(2.0F, meshes.CurrentMatrix(0).M41)
+        Assert.Equal(System.Drawing.Color.Blue.ToArgb, meshes.CurrentMaterial(0).Diffuse.ToArgb)
+    End Sub
+
 End Class
 
 ' The host's callback object for the window test: each Get*/get_* returns what the matching Set*/set_*
