@@ -288,8 +288,9 @@ Public Class GraphicsModelCollection
         For Each model In m_Models
             modelIndex = modelIndex + 1
             ' The cheap screen-rectangle test runs first, so the per-model hit test runs only on
-            ' models near the cursor.
-            If FindInMaxMinRectangle(x, y, model, m_D3DDev) Then
+            ' models near the cursor. The rectangle covers lines and triangles alone, so a model
+            ' with meshes or child models skips it.
+            If model.Meshes.Size > 0 OrElse model.GraphicsObjects.Models.Count > 0 OrElse FindInMaxMinRectangle(x, y, model, m_D3DDev) Then
                 If model.PerformHitTest(x, y, hitDistance) Then
                     resIndex = resIndex + 1
                     ModelList(resIndex) = modelIndex

@@ -411,6 +411,21 @@ Public Class GraphicsTests
         Assert.Equal(System.Drawing.Color.Blue.ToArgb, meshes.CurrentMaterial(0).Diffuse.ToArgb)
     End Sub
 
+    ' A model made of one 4 x 4 x 4 box about the origin is picked off its centre.
+    <Fact>
+    Public Sub PickFindsAModelMadeOfAMesh()
+        Using pic As New PictureBox With {.Width = 400, .Height = 300}
+            Dim dx As GraphicsDX = NewView(pic, 3)
+            Dim gm As New GraphicsModel("box", dx.m_D3DDev)
+            dx.GraphicsObjects.Models.Add(gm)
+            gm.Meshes.AddBox(4, 4, 4, -1)
+            gm.FindMaxMin()
+            Dim s As Double() = Screen(dx, 1.5, 1.5, 2)
+            Dim models() As Integer = Nothing, dist() As Double = Nothing
+            Assert.True(dx.GraphicsObjects.PerformHitTest(CInt(s(0)), CInt(s(1)), models, dist, dx.m_D3DDev))
+        End Using
+    End Sub
+
 End Class
 
 ' The host's callback object for the window test: each Get*/get_* returns what the matching Set*/set_*
