@@ -103,14 +103,14 @@ Partial Public Class GraphicsDX
         End If
 
         '2. Meshes
-        If m.Meshes.Count > 0 Then
+        If m.Meshes.Size > 0 Then
             Dim EachMesh As Mesh
 
             Dim JJ As Integer
 
             ' Both faces of each mesh are drawn. The cull mode is not restored afterwards.
             m_D3DDev.RenderState.CullMode = Cull.None
-            For JJ = 0 To m.Meshes.Count - 1
+            For JJ = 0 To m.Meshes.Size - 1
 
                 EachMesh = m.Meshes(JJ)
 

@@ -411,6 +411,21 @@ Public Class GraphicsTests
         Assert.Equal(System.Drawing.Color.Blue.ToArgb, meshes.CurrentMaterial(0).Diffuse.ToArgb)
     End Sub
 
+    ' With the first of two boxes removed, a frame draws the second one in its own place.
+    <Fact>
+    Public Sub FrameDrawsTheMeshLeftAfterARemoval()
+        Using pic As New PictureBox With {.Width = 400, .Height = 300}
+            Dim dx As GraphicsDX = NewView(pic, 3)
+            Dim gm As New GraphicsModel("boxes", dx.m_D3DDev)
+            dx.GraphicsObjects.Models.Add(gm)
+            gm.Meshes.AddBox(1, 1, 1, -1, 1, 0, 0)
+            gm.Meshes.AddBox(1, 1, 1, -1, 2, 0, 0)
+            gm.Meshes.RemoveMesh(0)
+            dx.oneFrameRender()
+            Assert.Equal(2.0F, dx.m_D3DDev.DrawCalls.Single().World.M41)
+        End Using
+    End Sub
+
     ' A model made of one 4 x 4 x 4 box about the origin is picked off its centre.
     <Fact>
     Public Sub PickFindsAModelMadeOfAMesh()
