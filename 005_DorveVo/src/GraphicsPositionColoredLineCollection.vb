@@ -264,9 +264,10 @@ Public Class GraphicsPositionColoredLineCollection
         ReDim m_Min(3)
         ReDim m_Centroid(3) 'reinitialize so that it is not possible to perform centroid before min max
         Dim custVertex As CustomVertex.PositionColored, TotalX As Double, TotalY As Double, TotalZ As Double
-        ' Vertices are looked up by keys 0 to Count-1, which assumes those keys are all present.
+        ' Vertices are taken in key order by position, as removed lines leave gaps in the keys.
+        Dim AllVertices() As CustomVertex.PositionColored = m_GraphicsPositionColoredVertices.Vertices.Values.ToArray()
         For i = 0 To m_GraphicsPositionColoredVertices.Vertices.Count - 1
-            custVertex = m_GraphicsPositionColoredVertices.Vertices(i)
+            custVertex = AllVertices(i)
             ' Seeding from the first vertex keeps a model lying wholly away from the origin from
             ' having 0 as a bound.
             If i = 0 Then 'first time initializing
@@ -305,9 +306,9 @@ Public Class GraphicsPositionColoredLineCollection
 
     Public Function PerformHitTest(ByVal x As Integer, ByVal y As Integer, ByRef minDistance As Double) As Boolean   'returns z coordianates where line intersects
         Dim result As Boolean = False
-        ' Vertices are read in pairs by key (i, i+1), so each line is expected to own two
-        ' consecutive keys starting at an even key.
-        For i As Integer = 0 To m_GraphicsPositionColoredVertices.Vertices.Count - 1 Step 2
+        ' Vertices are read in pairs by key (i, i+1) from each line's starting key, so removed
+        ' lines leave no gap in the walk.
+        For Each i As Integer In m_StartingPointIndex.Values
             Dim v1 As CustomVertex.PositionColored = m_GraphicsPositionColoredVertices.Vertices(i)
             Dim v2 As CustomVertex.PositionColored = m_GraphicsPositionColoredVertices.Vertices(i + 1)
             Dim isIntersected As Boolean = False
@@ -354,7 +355,8 @@ Public Class GraphicsPositionColoredLineCollection
         ez1 = Math.Min(y1, y2)
         ez2 = Math.Max(y1, y2)
         Dim rect As Rectangle = New Rectangle(ex1, ez1, ex2 - ex1, ez2 - ez1)
-        For i As Integer = 0 To m_GraphicsPositionColoredVertices.Vertices.Count - 1 Step 2
+        Dim result As Boolean = False
+        For Each i As Integer In m_StartingPointIndex.Values
             Dim v1 As CustomVertex.PositionColored = m_GraphicsPositionColoredVertices.Vertices(i)
             Dim v2 As CustomVertex.PositionColored = m_GraphicsPositionColoredVertices.Vertices(i + 1)
             Dim isIntersected As Boolean = False
@@ -370,9 +372,10 @@ Public Class GraphicsPositionColoredLineCollection
             Dim ez As Single = w2.Z
             If bCheckEndPointOnly Then
                 ' In endpoint-only mode the first line with an endpoint outside the rectangle ends
-                ' the test with False.
+                ' the test with False; when every line lies inside, the result is True.
                 If Not rect.Contains(CInt(sx), CInt(sy)) Then Return False
                 If Not rect.Contains(CInt(ex), CInt(ey)) Then Return False
+                result = True
             Else
                 ' In crossing mode the first line touching the rectangle ends the test with True:
                 ' either an endpoint is inside, or the segment's own bounding box overlaps it.
@@ -382,7 +385,7 @@ Public Class GraphicsPositionColoredLineCollection
                 If rect.IntersectsWith(rectEdge) Then Return True
             End If
         Next i
-        Return False
+        Return result
     End Function
 
     ''' <summary>

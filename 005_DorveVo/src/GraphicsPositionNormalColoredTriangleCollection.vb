@@ -287,19 +287,18 @@ Public Class GraphicsPositionNormalColoredTriangleCollection
         Dim x3 As CustomVertex.PositionNormalColored
         Dim N As Integer
         N = m_GraphicsPositionNormalColoredVertices.Vertices.Count
-        ' Both arrays get N / 3 + 1 slots because slot 0 is left unused. CType rounds, so N is
-        ' expected to be a multiple of 3.
-        Dim difference() As Double = New Double(CType(N / 3, Integer)) {}
-        ReDim SortedList(CType(N / 3, Integer))
+        ' Both arrays get one slot per triangle, from slot 0. CType rounds, so N is expected to be
+        ' a multiple of 3.
+        Dim difference() As Double = New Double(CType(N / 3, Integer) - 1) {}
+        ReDim SortedList(CType(N / 3, Integer) - 1)
 
-        ' Runs after the ReDim, so with no vertices SortedList is left as a single placeholder
-        ' element.
+        ' Runs after the ReDim, so with no vertices SortedList is left empty.
         If N = 0 Then Exit Function
 
-        value = 0
-        ' Walks keys 0 to Count - 1 three at a time, so it depends on the keys being contiguous,
-        ' with each triangle's corners adjacent.
-        For i = 0 To m_GraphicsPositionNormalColoredVertices.Vertices.Count - 1 Step 3
+        value = -1
+        ' Walks each triangle from its starting key, its corners being that key and the next two;
+        ' value numbers the triangles from 0, in the order TriangleSelected uses.
+        For Each i In m_StartingPointIndex.Values
             x1 = m_GraphicsPositionNormalColoredVertices.Vertices(i)
             x2 = m_GraphicsPositionNormalColoredVertices.Vertices(i + 1)
             x3 = m_GraphicsPositionNormalColoredVertices.Vertices(i + 2)
@@ -311,9 +310,7 @@ Public Class GraphicsPositionNormalColoredTriangleCollection
             difference(value) = System.Math.Sqrt(((Inx - ((x1.X + x2.X + x3.X) / 3)) ^ 2) + ((inY - ((x1.Y + x2.Y + x3.Y) / 3)) ^ 2) + ((InZ - ((x1.Z + x2.Z + x3.Z) / 3)) ^ 2))
             SortedList(value) = value
         Next
-        ' Sorts both arrays by distance, so SortedList ends up nearest first. Slot 0 holds
-        ' distance 0 and number 0 and sorts to the front, so the triangle numbers, which start at
-        ' 1, follow from slot 1 unless some triangle is also at distance 0.
+        ' Sorts both arrays by distance, so SortedList holds the triangle numbers nearest first.
         Array.Sort(difference, SortedList)
     End Function
     Public Function FindMaxMin() As Boolean
@@ -326,9 +323,11 @@ Public Class GraphicsPositionNormalColoredTriangleCollection
         Dim TotalX As Double
         Dim TotalY As Double
         Dim TotalZ As Double
+        ' Vertices are taken in key order by position, as removed triangles leave gaps in the keys.
+        Dim AllVertices() As CustomVertex.PositionNormalColored = m_GraphicsPositionNormalColoredVertices.Vertices.Values.ToArray()
 
         For i = 0 To m_GraphicsPositionNormalColoredVertices.Vertices.Count - 1
-            x1 = m_GraphicsPositionNormalColoredVertices.Vertices(i)
+            x1 = AllVertices(i)
             If i = 0 Then
 
                 m_Max(1) = x1.X
@@ -371,8 +370,8 @@ Public Class GraphicsPositionNormalColoredTriangleCollection
         'and this parameter receives the depth of the nearest detected triangle.
         Dim hit As Boolean = False
         Dim i As Integer
-        ' Same contiguous three-keys-per-triangle layout as PrepareSortedList.
-        For i = 0 To m_GraphicsPositionNormalColoredVertices.Vertices.Count - 1 Step 3
+        ' Same walk from each triangle's starting key as PrepareSortedList.
+        For Each i In m_StartingPointIndex.Values
             Dim vertex1 As CustomVertex.PositionNormalColored = m_GraphicsPositionNormalColoredVertices.Vertices(i)
             Dim vertex2 As CustomVertex.PositionNormalColored = m_GraphicsPositionNormalColoredVertices.Vertices(i + 1)
             Dim vertex3 As CustomVertex.PositionNormalColored = m_GraphicsPositionNormalColoredVertices.Vertices(i + 2)
@@ -441,7 +440,7 @@ Public Class GraphicsPositionNormalColoredTriangleCollection
         MinY = CInt(System.Math.Min(y1, y2))
         MaxY = CInt(System.Math.Max(y1, y2))
         Rectangle1 = New System.Drawing.Rectangle(MinX, MinY, MaxX - MinX, MaxY - MinY)
-        For i = 0 To m_GraphicsPositionNormalColoredVertices.Vertices.Count - 1 Step 3
+        For Each i In m_StartingPointIndex.Values
             Dim vertex1 As CustomVertex.PositionNormalColored = m_GraphicsPositionNormalColoredVertices.Vertices(i)
             Dim vertex2 As CustomVertex.PositionNormalColored = m_GraphicsPositionNormalColoredVertices.Vertices(i + 1)
             Dim vertex3 As CustomVertex.PositionNormalColored = m_GraphicsPositionNormalColoredVertices.Vertices(i + 2)

@@ -358,6 +358,58 @@ Public Class GraphicsTests
         Assert.Equal(New Double() {0, 3, 1}, r.Z)
     End Sub
 
+    ' Lines, triangles and the ray tracer
+
+    ' A window dragged from bottom right to top left around a line selects it.
+    <Fact>
+    Public Sub WindowDraggedLeftwardsAroundALineSelectsIt()
+        Using pic As New PictureBox With {.Width = 400, .Height = 300}
+            Dim dx As GraphicsDX = NewView(pic, 3)
+            Dim gm As GraphicsModel = AddModel(dx, 0)
+            Dim a As Double() = Screen(dx, -1, -1, 0), b As Double() = Screen(dx, 11, 11, 0)
+            Assert.True(gm.Lines.PerformHitTest(CInt(Math.Max(a(0), b(0))), CInt(Math.Max(a(1), b(1))), CInt(Math.Min(a(0), b(0))), CInt(Math.Min(a(1), b(1)))))
+        End Using
+    End Sub
+
+    ' Lines 0 and 1: after line 0 is removed, a click on line 1 still finds it.
+    <Fact>
+    Public Sub ClickAfterALineIsRemovedFindsTheOtherLine()
+        Using pic As New PictureBox With {.Width = 400, .Height = 300}
+            Dim dx As GraphicsDX = NewView(pic, 3)
+            Dim l As New GraphicsPositionColoredLineCollection(dx.m_D3DDev)
+            l.AddOneLine(0, 0, 0, 0, 10, 0, 0, 0)
+            l.AddOneLine(10, 0, 0, 10, 10, 0, 0, 0)
+            l.RemoveLine(0)
+            Dim p As Double() = Screen(dx, 10, 5, 0), depth As Double
+            Assert.True(l.PerformHitTest(CInt(p(0)), CInt(p(1)), depth))
+        End Using
+    End Sub
+
+    ' Triangles 0 and 1: after triangle 0 is removed, a click inside triangle 1 still finds it.
+    <Fact>
+    Public Sub ClickAfterATriangleIsRemovedFindsTheOtherTriangle()
+        Using pic As New PictureBox With {.Width = 400, .Height = 300}
+            Dim dx As GraphicsDX = NewView(pic, 3)
+            Dim t As New GraphicsPositionNormalColoredTriangleCollection(dx.m_D3DDev)
+            t.AddOneTriangle(0, 0, 0, 4, 0, 0, 0, 4, 0, 0, 0, 1, 0, 0, 1, 0, 0, 1, 0, 0, 0)
+            t.AddOneTriangle(6, 6, 0, 10, 6, 0, 6, 10, 0, 0, 0, 1, 0, 0, 1, 0, 0, 1, 0, 0, 0)
+            t.RemoveTriangle(0)
+            Dim p As Double() = Screen(dx, 7, 7, 0), depth As Double
+            Assert.True(t.PerformHitTest(CInt(p(0)), CInt(p(1)), depth))
+        End Using
+    End Sub
+
+    ' Triangles 0, 1 and 2 along x, seen from x = 100: nearest first they are 2, 1 and 0.
+    <Fact>
+    Public Sub SortedTrianglesAreTheTriangleNumbersNearestFirst()
+        Dim t As New GraphicsPositionNormalColoredTriangleCollection(Nothing)
+        For i As Integer = 0 To 2
+            t.AddOneTriangle(i * 10, 0, 0, i * 10 + 1, 0, 0, i * 10, 1, 0, 0, 0, 1, 0, 0, 1, 0, 0, 1, 0, 0, 0)
+        Next
+        t.PrepareSortedList(100, 0, 0)
+        Assert.Equal(New Integer() {2, 1, 0}, t.SortedList)
+    End Sub
+
 End Class
 
 ' The host's callback object for the window test: each Get*/get_* returns what the matching Set*/set_*
