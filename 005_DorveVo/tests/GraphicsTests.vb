@@ -410,6 +410,22 @@ Public Class GraphicsTests
         Assert.Equal(New Integer() {2, 1, 0}, t.SortedList)
     End Sub
 
+    ' A sphere about (5, 0, 5), traced through the grid along z from a light in front: its lit face is
+    ' the material's colour, 200.
+    <Fact>
+    Public Sub GridTracedRayHitsASphereAwayFromTheOrigin()
+        Dim o As New RayTracer.Object
+        o.elementArray.Add(New RayTracer.Sphere(5, 0, 5, 1, Nothing))
+        o.boundingSphere = New RayTracer.Sphere(5, 0, 5, 1, Nothing)
+        Dim rt As New RayTracer.RayTracer(1, True)
+        rt.AddObject(o)
+        rt.AddLight(New RayTracer.rtPoint(5, 0, -20))
+        rt.Initialize(10, 10)
+        Dim shot As New RayTracer.Ray(New RayTracer.rtPoint(5, 0, -10), 1)
+        shot.target = New RayTracer.rtPoint(5, 0, 0)
+        Assert.Equal(200, rt.trace_ray(shot).x, 6)
+    End Sub
+
 End Class
 
 ' The host's callback object for the window test: each Get*/get_* returns what the matching Set*/set_*

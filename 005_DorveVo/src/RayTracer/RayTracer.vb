@@ -55,11 +55,13 @@ Public Class RayTracer
             For Each e As ElementBase In o.elementArray
                 If e.GetType().Name = "Sphere" Then
                     Dim s As Sphere = CType(e, Sphere)
+                    ' The sphere is entered by its outline about its centre in x and z, the plane
+                    ' the cells are looked up in.
                     For B As Double = 0 To (2 * Math.PI) Step 0.01
-                        Dim x As Double = s.radius * Math.Cos(B)
-                        Dim y As Double = s.radius * Math.Sin(B)
-                        Dim c As Cell = Me.oGrid.GetCell(x, y)
-                        c.AddObject(e)
+                        Dim x As Double = s.cx + s.radius * Math.Cos(B)
+                        Dim z As Double = s.cz + s.radius * Math.Sin(B)
+                        Dim c As Cell = Me.oGrid.GetCell(x, z)
+                        If Not c Is Nothing Then c.AddObject(e)
                     Next
                 ElseIf e.GetType().Name = "Triangle" Then
                     Dim t As Triangle = CType(e, Triangle)

@@ -255,11 +255,11 @@ Public Class Grid
                     xMin = Min(xMin, .cx - .radius) : xMax = Max(xMax, .cx + .radius)
                     zMin = Min(zMin, .cz - .radius) : zMax = Max(zMax, .cz + .radius)
                 End With
-                ' Spheres are also entered by their outline about the origin (RayTracer.Initialize).
+                ' Spheres are also entered by their outline about their centre (RayTracer.Initialize).
                 For Each el As ElementBase In o.elementArray
                     If TypeOf el Is Sphere Then
-                        Dim r As Double = CType(el, Sphere).radius
-                        xMin = Min(xMin, -r) : xMax = Max(xMax, r) : zMin = Min(zMin, -r) : zMax = Max(zMax, r)
+                        Dim sp As Sphere = CType(el, Sphere)
+                        xMin = Min(xMin, sp.cx - sp.radius) : xMax = Max(xMax, sp.cx + sp.radius) : zMin = Min(zMin, sp.cz - sp.radius) : zMax = Max(zMax, sp.cz + sp.radius)
                     End If
                 Next
             End If
