@@ -1132,9 +1132,10 @@ Public Class xCurveData
                 MidX = (X(Numpnts) + X(1)) / 2
                 MidY = (Y(Numpnts) + Y(1)) / 2
                 MidZ = (Z(Numpnts) + Z(1)) / 2
-                ' Scales all points about the midpoint of the end points by (1 - f) / 2. Factor 0
-                ' halves the curve, and factor 0.2 scales it by 0.4.
-                OffsetFactor = (1 - OffsetFactor) / 2
+                ' Scales all points about the midpoint of the end points by 1 - f, as a line keeps
+                ' its length times 1 - f. Factor 0 leaves the curve as it is, and factor 0.2 scales
+                ' it by 0.8.
+                OffsetFactor = 1 - OffsetFactor
                 With OutValue
                     For i = 1 To Numpnts
                         .X(i) = MidX + (X(i) - MidX) * OffsetFactor
