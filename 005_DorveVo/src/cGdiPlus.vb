@@ -1759,8 +1759,8 @@ Partial Public Class cGdiPlus
                         ysplit = cy + cz * Sin(Angle2 * PI / 180)
                         zj = 0
 
-                        sqx(count + 1 + a1) = getXOrdinate(xsplit)
-                        sqy(count + 1 + a1) = getYordinate(ysplit)
+                        sqx(count + a1) = getXOrdinate(xsplit)
+                        sqy(count + a1) = getYordinate(ysplit)
                     Else
                         a1 = m
 

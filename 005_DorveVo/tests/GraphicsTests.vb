@@ -358,6 +358,45 @@ Public Class GraphicsTests
         Assert.Equal(New Double() {0, 3, 1}, r.Z)
     End Sub
 
+    ' Curves, sections, GDI+ and symbols
+
+    ' A polyline shortened by factor 0 stays as it is, as a line does.
+    <Fact>
+    Public Sub PolylineOffsetByZeroKeepsItsPoints()
+        Dim c As New xCurveData
+        c.Curvetype = 2 : c.Numpnts = 3
+        c.X = New Double() {0, 0, 4, 8} : c.Y = New Double() {0, 0, 3, 0} : c.Z = New Double() {0, 0, 0, 0}
+        Dim o As xCurveData = c.GetOffSet(0)
+        Assert.Equal(c.X, o.X)
+        Assert.Equal(c.Y, o.Y)
+    End Sub
+
+    ' A half disc on screen, its arc through (15, 15) from (20, 10) to (10, 10) and its chord along
+    ' y 10, at 10 pixels a unit: the fill stays within the half disc, off the window's corner.
+    <Fact>
+    Public Sub ScreenOutlineWithAnArcFillsOnlyTheArcsArea()
+        Dim proxy As New DorveVo.Interop.MainForm
+        proxy.SetCallBackObject(NewHost())
+        proxy.SetProgramForReleaseFromVB6(True)
+        proxy.Show()
+        Try
+            Dim n As Integer
+            proxy.AddOneChildFormFromVB6("Model", n)
+            Dim pw As ChildForm = xMdi.GetChildForm(n)
+            pw.CurrentGraphics = 0 : pw.UpdatingWindow = True
+            pw.DllDrawPw.WXmin = 0 : pw.DllDrawPw.WYmax = 30 : pw.ModelPixelsPerUnit = 10
+            cGdiPlus.SetCurrentDA(n, &HFFFFFF, True)
+            pw.bmpGraphics.Clear(Drawing.Color.White)
+            cGdiPlus.DrawNSidedAdvScreen(n, 3, New Double() {0, 10, 15, 20}, New Double() {0, 10, 15, 10}, New Double(3) {}, _
+                                         New Boolean() {False, False, True, False}, 0, 255, 255)
+            pw.DummyBuffer.Render()
+            Assert.NotEqual(Drawing.Color.White.ToArgb(), pw.bmpBack.GetPixel(150, 180).ToArgb())
+            Assert.Equal(Drawing.Color.White.ToArgb(), pw.bmpBack.GetPixel(60, 100).ToArgb())
+        Finally
+            xApplication.MDIMe.Close()
+        End Try
+    End Sub
+
 End Class
 
 ' The host's callback object for the window test: each Get*/get_* returns what the matching Set*/set_*
