@@ -50,28 +50,26 @@ Public Class cTinySect
         Dim BOffset(,) As Double
         Dim BObj As Object = B.p
         BOffset = CType(aOffset.Clone(), Double(,))
-        Dim CsysList As Object
-        Dim NodeCsys As Object
         Dim TEM As Double
         Dim TE2 As Double
         Dim TE3 As Double
         Dim exu As Object
         Dim Tbar(,) As Double
-        Dim TL1() As Double
+        Dim TL1(,) As Double
         Dim csysi As Integer
         csysi = a.csys
-        ' B takes every field of a before its offsets are replaced, so the point index n and the
+        ' B takes every field of a before its offsets are replaced, so the line index n and the
         ' alive flag carry over unchanged.
         B = a
         B.csys = csyso
 
         ' Systems 0 and 1 are taken as already global, so no rotation into global is made for
-        ' them. A value of -1 means the offset was given in the local system of point a.n.
+        ' them. A value of -1 means the offset was given in the local system of line a.n.
         If csysi <> 0 And csysi <> 1 Then
             If csysi = -1 Then
-                TL1 = NodeCsys(a.n).T
+                TL1 = cSapDataStructures.LineObjects(a.n).T
             Else
-                TL1 = CsysList(csysi).T
+                TL1 = cSapDataStructures.CoordSystem(csysi).T
             End If
             ' TEM, TE2 and TE3 hold the source vector while the product is written, so the input
             ' components are read before any output component is stored.
@@ -92,7 +90,7 @@ Public Class cTinySect
         End If
         ' Only systems above 1 need the return rotation. 0 and 1 leave the global vector as it is.
         If csyso > 1 Then
-            TL1 = CsysList(csyso).T
+            TL1 = cSapDataStructures.CoordSystem(csyso).T
             exu = TL1
             Tbar = exu
             TEM = BOffset(1, 1)
