@@ -26,21 +26,21 @@ Public Class cMidi
     ByVal SizeOfStruc As Integer) As Integer
 
     Declare Function midiOutOpen Lib "winmm.dll" _
-    (ByRef lphMidiOut As Integer, _
+    (ByRef lphMidiOut As IntPtr, _
      ByVal uDeviceID As Integer, _
      ByVal dwCallback As Integer, _
      ByVal dwInstance As Integer, _
      ByVal dwFlags As Integer) As Integer
 
     Declare Function midiOutClose Lib "winmm.dll" _
-    (ByVal hMidiOut As Integer) As Integer
+    (ByVal hMidiOut As IntPtr) As Integer
 
     Declare Function midiOutShortMsg Lib "winmm.dll" _
-    (ByVal hMidiOut As Integer, _
+    (ByVal hMidiOut As IntPtr, _
     ByVal dwMsg As Integer) As Integer
 
     Declare Function midiOutReset Lib "winmm.dll" _
-    (ByVal hMidiOut As Integer) As Integer
+    (ByVal hMidiOut As IntPtr) As Integer
 
     Declare Function midiOutSetVolume Lib "winmm.dll" _
     (ByVal uDeviceID As Integer, ByVal dwVolume As Integer) As Integer
@@ -76,7 +76,7 @@ Public Class cMidi
 
     Public Shared NumberMidiOutDevices As Integer
     Public Shared CurrentMidiOutDevice As Integer
-    Public Shared CurrentMidiOutHandle As Integer
+    Public Shared CurrentMidiOutHandle As IntPtr
     Public Shared DeviceOpen As Integer
     Public Const MAXPNAMELEN As Short = 32
     'public array
