@@ -84,7 +84,7 @@ Friend Class cDrawForZoomAndPan
 	''' <summary>
 	''' dx and DY shift the window only while this pass draws. The extents are restored afterwards.
 	''' </summary>
-	Public Shared Sub UpdateWindowForZoomAndPan(ByVal i As Integer, ByRef IsComplete As Boolean, ByVal CurrentObjectNumber As Integer, ByRef ExtraMargin As Double, ByVal OrthoView As Integer, ByVal Grid As Boolean, ByVal MARGINFACTor As Double, ByRef dx As Double, ByRef DY As Double)
+	Public Shared Sub UpdateWindowForZoomAndPan(ByVal i As Integer, ByRef IsComplete As Boolean, ByRef CurrentObjectNumber As Integer, ByRef ExtraMargin As Double, ByVal OrthoView As Integer, ByVal Grid As Boolean, ByVal MARGINFACTor As Double, ByRef dx As Double, ByRef DY As Double)
 		'Copy the StaticBuffer to the MainBuffer
 		
 		'Clear the MainBuffer
@@ -136,7 +136,7 @@ Friend Class cDrawForZoomAndPan
     ''' Unlike panning, this sets the extents directly from xmin..xmax shifted by dx and DY, and
     ''' leaves them set.
     ''' </summary>
-    Public Shared Sub UpdateWindowForMouseWheel(ByVal i As Integer, ByRef IsComplete As Boolean, ByVal CurrentObjectNumber As Integer, ByRef ExtraMargin As Double, ByVal OrthoView As Integer, ByVal Grid As Boolean, ByVal MARGINFACTor As Double, ByRef dx As Double, ByRef DY As Double, ByVal xmin As Double, ByVal ymin As Double, ByVal xmax As Double, ByVal ymax As Double, ByVal factor As Double)
+    Public Shared Sub UpdateWindowForMouseWheel(ByVal i As Integer, ByRef IsComplete As Boolean, ByRef CurrentObjectNumber As Integer, ByRef ExtraMargin As Double, ByVal OrthoView As Integer, ByVal Grid As Boolean, ByVal MARGINFACTor As Double, ByRef dx As Double, ByRef DY As Double, ByVal xmin As Double, ByVal ymin As Double, ByVal xmax As Double, ByVal ymax As Double, ByVal factor As Double)
         'Copy the StaticBuffer to the MainBuffer
 
         'Clear the MainBuffer
@@ -178,7 +178,7 @@ Friend Class cDrawForZoomAndPan
     End Sub
 
 	
-	Private Shared Sub UpdateObjectsForZoomAndPan(ByRef i As Integer, ByRef IsComplete As Boolean, ByVal CurrentObjectNumber As Integer)
+	Private Shared Sub UpdateObjectsForZoomAndPan(ByRef i As Integer, ByRef IsComplete As Boolean, ByRef CurrentObjectNumber As Integer)
 		' Static, so it keeps its value between calls.
 		Static IsSAPguideLinesVisible As Boolean
 		Dim LastTime, Now As Double

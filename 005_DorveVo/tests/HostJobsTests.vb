@@ -374,4 +374,43 @@ Public Class HostJobsTests
         End Try
     End Sub
 
+    ' Drawing, handles and curves
+
+    ' Panning a plan window redraws the host's line set a quarter second at a time: the host calls
+    ' again from the line the last call stopped at, until the pass is complete. Of 60000 lines
+    ' across the window the last alone is red and level, at y = 5.
+    <Fact>
+    Public Sub PanRedrawResumesWhereTheLastCallStopped()
+        Dim p As DorveVo.Interop.MainForm = Start("SAP2000")
+        Try
+            Dim n As Integer = PlanWindow(p)
+            p.DrawingEndFromVB6(n, False)
+            Const count As Integer = 60000
+            Dim x1(count), y1(count), x2(count), y2(count) As Double, clr(count) As Integer
+            For k As Integer = 1 To count
+                x1(k) = -1 : y1(k) = -1 : x2(k) = 7 : y2(k) = 6 : clr(k) = &HFF00
+            Next
+            y1(count) = 5 : y2(count) = 5 : clr(count) = &HFF
+            Assert.True(p.SetLinesForZoomAndPan(count, x1, y1, x2, y2, clr))
+            Dim complete As Boolean, at As Integer, margin As Double, calls As Integer
+            Do
+                p.UpdateWindowForZoomAndPan(n, complete, at, margin, 3, False, 0.1, 0, 0)
+                calls += 1
+            Loop While at > 0 AndAlso calls < 100
+            Assert.Equal(0, at)
+            Dim cf As ChildForm = xMdi.GetChildForm(n)
+            Dim red As Boolean = False
+            Using bm As New Bitmap(cf.pic.ClientSize.Width, cf.pic.ClientSize.Height), g As Graphics = Graphics.FromImage(bm)
+                cf.MainBuffer.Render(g)
+                For py As Integer = 0 To bm.Height - 1
+                    Dim c As Color = bm.GetPixel(bm.Width \ 2, py)
+                    If c.R > c.G + 64 Then red = True
+                Next
+            End Using
+            Assert.True(red)
+        Finally
+            Finish()
+        End Try
+    End Sub
+
 End Class

@@ -169,10 +169,11 @@ Partial Public Class MainForm
     End Function
 
     ''' <summary>
-    ''' IsComplete and ExtraMargin are ByRef, so values set by cDrawForZoomAndPan reach the VB6
-    ''' caller.
+    ''' IsComplete, CurrentObjectNumber and ExtraMargin are ByRef, so values set by
+    ''' cDrawForZoomAndPan reach the VB6 caller: a pass that runs out of time hands back the line
+    ''' to resume from.
     ''' </summary>
-    <System.Diagnostics.DebuggerStepThrough()> Public Overridable Sub UpdateWindowForZoomAndPan(ByVal i As Integer, ByRef IsComplete As Boolean, ByVal CurrentObjectNumber As Integer, ByRef ExtraMargin As Double, ByVal OrthoView As Integer, ByVal Grid As Boolean, ByVal MARGINFACTor As Double, ByVal dx As Double, ByVal dy As Double)
+    <System.Diagnostics.DebuggerStepThrough()> Public Overridable Sub UpdateWindowForZoomAndPan(ByVal i As Integer, ByRef IsComplete As Boolean, ByRef CurrentObjectNumber As Integer, ByRef ExtraMargin As Double, ByVal OrthoView As Integer, ByVal Grid As Boolean, ByVal MARGINFACTor As Double, ByVal dx As Double, ByVal dy As Double)
         Try
             Call cDrawForZoomAndPan.UpdateWindowForZoomAndPan(i, IsComplete, CurrentObjectNumber, ExtraMargin, OrthoView, Grid, MARGINFACTor, dx, dy)
         Catch ex As Exception
@@ -185,7 +186,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' This is the same as UpdateWindowForZoomAndPan, plus the window bounds and the wheel factor.
     ''' </summary>
-    <System.Diagnostics.DebuggerStepThrough()> Public Overridable Sub UpdateWindowForMouseWheel(ByVal i As Integer, ByRef IsComplete As Boolean, ByVal CurrentObjectNumber As Integer, ByRef ExtraMargin As Double, ByVal OrthoView As Integer, ByVal Grid As Boolean, ByVal MARGINFACTor As Double, ByVal dx As Double, ByVal dy As Double, ByVal xmin As Double, ByVal ymin As Double, ByVal xmax As Double, ByVal ymax As Double, ByVal factor As Double)
+    <System.Diagnostics.DebuggerStepThrough()> Public Overridable Sub UpdateWindowForMouseWheel(ByVal i As Integer, ByRef IsComplete As Boolean, ByRef CurrentObjectNumber As Integer, ByRef ExtraMargin As Double, ByVal OrthoView As Integer, ByVal Grid As Boolean, ByVal MARGINFACTor As Double, ByVal dx As Double, ByVal dy As Double, ByVal xmin As Double, ByVal ymin As Double, ByVal xmax As Double, ByVal ymax As Double, ByVal factor As Double)
         Try
             Call cDrawForZoomAndPan.UpdateWindowForMouseWheel(i, IsComplete, CurrentObjectNumber, ExtraMargin, OrthoView, Grid, MARGINFACTor, dx, dy, xmin, ymin, xmax, ymax, factor)
         Catch ex As Exception
