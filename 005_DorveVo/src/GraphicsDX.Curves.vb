@@ -373,6 +373,12 @@ Partial Public Class GraphicsDX
             ' After finishing, one click is counted, because point 1 already holds the start of
             ' the next curve.
             m_ClickCount = 1
+        End With
+        ' The next curve is a new entry after the finished one, which keeps its own points. It
+        ' starts at point 2, with the cursor slot there too.
+        With m_Curves.Curves(m_Curves.AddCurve(New xCurveData))
+            .Initialize()
+            .X(0) = XP : .Y(0) = YP : .Z(0) = ZP
             .X(1) = XP
             .Y(1) = YP
             .Z(1) = ZP
