@@ -40,7 +40,8 @@ Partial Public Class MainForm
                         ' stop the rest.
                         If CInt(child.Text) = ipw Then
                             ' What is drawn through CreateGraphics is not kept by the control.
-                            ' The next repaint of pic draws over it.
+                            ' The next repaint of pic draws over it, so pic is repainted first.
+                            child.pic.Refresh()
                             gr = child.pic.CreateGraphics()
                             gr.SmoothingMode = SmoothingMode.AntiAlias
                             brush = New SolidBrush(System.Drawing.Color.FromArgb(color))
@@ -48,7 +49,6 @@ Partial Public Class MainForm
                             ' size. Anything past the drawable area is clipped.
                             rect = New RectangleF(0.0F, 0.0F, CSng(child.pic.Width), CSng(child.pic.Height))
                             gr.FillRectangle(brush, rect)
-                            child.pic.Refresh()
                         End If
                     Catch ex As Exception
                         ' In a release build errors are swallowed without any message.
