@@ -36,7 +36,7 @@ Public Class clsSharedParam
     ''' </summary>
     Public Shared LSections(93) As Auto_Base.SSection
     Public Function Life(ByVal Time As Double) As Boolean
-        Dim value As Object
+        Dim value As Double = Time
         Return value.Equals(0)
     End Function
 

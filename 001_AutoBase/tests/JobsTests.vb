@@ -171,4 +171,10 @@ Public Class JobsTests
                    f.Connection.Stiffners.ClearStiffners()
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub LifeAnswersForTheTimeItIsGiven()
+        Assert.True(New clsSharedParam().Life(0))
+        Assert.False(New clsSharedParam().Life(5))
+    End Sub
 End Class
