@@ -101,16 +101,17 @@ Public Class frmSection
 
     ' مثلاً برای حالتی که 2آیپی داریم و ورق فاصله ای بین آن ها هست
     Private Sub txte_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txte.Enter
-        ' Keeps the gap from before the edit so Leave can take it back out of B.
-        Current_e = CDbl(txte.Text)
+        ' Keeps the gap from before the edit so Leave can take it back out of B. A gap that is not a
+        ' number keeps the last one.
+        If IsNumeric(txte.Text) Then Current_e = CDbl(txte.Text)
     End Sub
 
     ''' <summary>
-    ''' Only for II and UU, B is rebuilt as the two outer parts plus the new gap. Example: B=220
-    ''' with old e=20 gives B0=100; a new e=30 makes B=230.
+    ''' Only for II and UU, and while B and the gap are numbers, B is rebuilt as the two outer parts
+    ''' plus the new gap. Example: B=220 with old e=20 gives B0=100; a new e=30 makes B=230.
     ''' </summary>
     Private Sub txte_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txte.Leave
-        If PictureBox1.Image.Tag = Sectype.II Or PictureBox1.Image.Tag = Sectype.UU Then
+        If (PictureBox1.Image.Tag = Sectype.II Or PictureBox1.Image.Tag = Sectype.UU) AndAlso IsNumeric(txtB.Text) AndAlso IsNumeric(txte.Text) Then
             Dim B0 As Double = (CDbl(txtB.Text) - Current_e) / 2
             txtB.Text = (B0 * 2) + CDbl(txte.Text)
         Else

@@ -177,4 +177,37 @@ Public Class JobsTests
         Assert.True(New clsSharedParam().Life(0))
         Assert.False(New clsSharedParam().Life(5))
     End Sub
+
+    <Fact>
+    Public Sub ClearingTheGapOfADoubleSectionRaisesNoError()
+        Ui.Run(Sub()
+                   Dim f As frmMain = Ui.Main()
+                   Dim widths As New List(Of String)
+                   Dim err As Exception = Nothing
+                   Ui.Answer = Function(dlg)
+                                   Dim sec = TryCast(dlg, frmSection)
+                                   If sec Is Nothing Then Return False
+                                   If sec.ComboBox1.Items.Count = 0 Then Return True
+                                   sec.ComboBox1.SelectedItem = "2IPE300"
+                                   widths.Add(sec.txtB.Text)
+                                   ' The gap box gets and loses the focus as a tab into it and out of it raises them.
+                                   Dim focus = Sub(name As String) GetType(Control).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(sec.txte, {EventArgs.Empty})
+                                   Try
+                                       For Each gap As String In {"", "30"}
+                                           focus("OnEnter")
+                                           sec.txte.Text = gap
+                                           focus("OnLeave")
+                                       Next
+                                   Catch ex As Exception
+                                       err = ex
+                                   End Try
+                                   widths.Add(sec.txtB.Text)
+                                   sec.DialogResult = DialogResult.Cancel
+                                   Return True
+                               End Function
+                   f.BtnCol.PerformClick()
+                   Assert.Null(err)
+                   Assert.Equal(CDbl(widths(0)) + 30, CDbl(widths(1)))
+               End Sub)
+    End Sub
 End Class
