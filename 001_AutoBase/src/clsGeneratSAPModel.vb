@@ -440,7 +440,8 @@ Public Class clsGeneratSAPModel
         For I = 0 To frmMain.Connection.Bolts.Number - 1
             CoordX = frmMain.Connection.Bolts.Coord.List(0)(I).X
             CoordY = frmMain.Connection.Bolts.Coord.List(0)(I).Y
-            ' Each link runs from plate level z = 0 down to z = -H at the bolt's plan position.
+            ' IsSingleJoint is True, so each bolt is a one-joint link from the plate joint at the bolt's
+            ' plan position to the ground; the end given at z = -H is not a joint of the plate.
             ' GetLinkForces reads the links back by the names "1" to Bolts.Number, so they must be
             ' added in this order.
             ret = SapModel.LinkObj.AddByCoord(CoordX, CoordY, 0, CoordX, CoordY, CoordZ, Name(I), True, "NonlinBolt", "")
