@@ -162,10 +162,9 @@ Public Class cDisplay
     ''' each index picks the column and its sign flips it, e.g. i1 = -3, i2 = 1 gives column 1 =
     ''' -T(.,3) and column 2 = T(.,1). The ReDim discards whatever FontDC held before.
     ''' </summary>
-    Public Shared Sub FontDCFromEl(ByRef FontDC(,) As Double, ByVal T() As Double, ByVal i1 As Long, ByVal i2 As Long, ByVal ws As WINDOWSTATEARRAY)
+    Public Shared Sub FontDCFromEl(ByRef FontDC(,) As Double, ByVal T(,) As Double, ByVal i1 As Long, ByVal i2 As Long, ByVal ws As WINDOWSTATEARRAY)
         Dim temp1 As Double, temp2 As Double
-        ' Going through Object lets the two-dimensional view of T be taken by a late-bound
-        ' conversion at run time under Option Strict Off.
+        ' v is T itself, taken through Object.
         Dim A As Object = T
         Dim v(,) As Double = A
         Dim factor1 As Double = 1, factor2 As Double = 1

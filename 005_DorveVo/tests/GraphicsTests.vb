@@ -548,6 +548,76 @@ Public Class GraphicsTests
         End Try
     End Sub
 
+    ' Point axes and end offsets
+
+    ' The window test's host, answering that point 1 has restraint 1 (pinned), drawn as symbol 3: two
+    ' crossed strokes in the plane of the point's local axes 3 and 1.
+    Private Class RestraintHost
+        Inherits RealProxy
+        Private ReadOnly m_Inner As IComCallBack
+        Public Sub New(ByVal inner As IComCallBack)
+            MyBase.New(GetType(IComCallBack))
+            m_Inner = inner
+        End Sub
+        Public Overrides Function Invoke(ByVal msg As IMessage) As IMessage
+            Dim c As IMethodCallMessage = CType(msg, IMethodCallMessage)
+            Dim args() As Object = c.Args, result As Object = Nothing
+            Select Case c.MethodName
+                Case "RestraintIndex"
+                    result = If(CInt(args(0)) = 1, 1, 0)
+                Case "SetRestraintDPattern"
+                    args(1) = 3 : args(2) = 0
+                Case Else
+                    result = c.MethodBase.Invoke(m_Inner, args)
+            End Select
+            Return New ReturnMessage(result, args, args.Length, c.LogicalCallContext, c)
+        End Function
+    End Class
+
+    ' Point 1 with its local axis 1 along global y (turned 90 degrees about z): its restraint symbol
+    ' stands in the global y-z plane, at x = 0.
+    <Fact>
+    Public Sub RestraintSymbolFollowsThePointsLocalAxes()
+        Dim inner As IComCallBack = NewHost()
+        Dim pt As S_POINTOBJECTS = inner.GetPointObject(1)
+        Dim axes(3, 3) As Double
+        axes(2, 1) = 1 : axes(1, 2) = -1 : axes(3, 3) = 1
+        Dim t As Object = axes
+        pt.T = t
+        inner.SetPointObject(1, pt)
+        inner.NumberRestraints = 1
+        inner.SetRestraint(1, New TYRestraint With {.alive = True, .jn = 1, .Pattern = 1, .DOFs = New Boolean() {False, True, True, True, False, False, False}})
+        inner.SetDisplayInteger(New Integer(3) {})
+        Dim ws() As WINDOWSTATEARRAY = inner.GetWs()
+        With ws(1)
+            .NumberObjects = 4
+            ReDim Preserve .ObjectList(4) : ReDim Preserve .PaintOrder(4)
+            .ObjectList(4).ObjectType = eItemType.POINT : .ObjectList(4).ObjectID = 1 : .PaintOrder(4) = 4
+            .ItemShow.pointShow = True : .ItemShow.pointRestraints = True
+        End With
+        inner.SetWs(ws)
+        Dim proxy As New DorveVo.Interop.MainForm
+        proxy.SetCallBackObject(CType(New RestraintHost(inner).GetTransparentProxy(), IComCallBack))
+        proxy.SetProgramForReleaseFromVB6(True)
+        proxy.Show()
+        Try
+            Dim n As Integer
+            proxy.AddOneChildFormFromVB6("Model", n)
+            Dim ppu As Single
+            proxy.DXInitializeObjectModel(n, False, 0, 0.1, "Arial", False, False, False, 0, 0, ppu)
+            proxy.DXUpdateWindowFromVB6(n, True, 0, 0.1, 0, 0)
+            Dim symbol As New List(Of CustomVertex.PositionColored)
+            For Each c As DrawCall In xMdi.GetChildForm(n).dx.m_D3DDev.DrawCalls.FindAll(Function(d) TypeOf d.Vertices Is CustomVertex.PositionColored())
+                ' Past the column, the beam and the slab's edges, all at whole units.
+                symbol.AddRange(CType(c.Vertices, CustomVertex.PositionColored()).Where(Function(v) v.Y <> Math.Round(v.Y) Or v.Z <> Math.Round(v.Z)))
+            Next
+            Assert.NotEmpty(symbol)
+            Assert.All(symbol, Sub(v) Assert.Equal(0.0F, v.X, 4))
+        Finally
+            xApplication.MDIMe.Close()
+        End Try
+    End Sub
+
 End Class
 
 ' The host's callback object for the window test: each Get*/get_* returns what the matching Set*/set_*

@@ -269,7 +269,7 @@ Namespace SAP2000Form
         <MarshalAs(UnmanagedType.Struct)> Dim PlVect As TYVectorSpecification
 
         '  * Coordinate transformation matrix
-        Dim T() As Double
+        Dim T(,) As Double
 
         ' * Global translations vector
         Dim tg(,) As Double
