@@ -618,6 +618,32 @@ Public Class GraphicsTests
         End Try
     End Sub
 
+    ' The model's column C1 (0, 0, 0)-(0, 0, 3) with both ends offset 1 along its local axis 2, which
+    ' is global x: its 0.36 deep section is drawn about x = 1, after the slab.
+    <Fact>
+    Public Sub ColumnOffsetInItsLocalAxesIsDrawnMoved()
+        Dim p As DorveVo.Interop.MainForm = HostJobsTests.Start("SAP2000")
+        Try
+            Dim ends(3, 2) As Double
+            ends(2, 1) = 1 : ends(2, 2) = 1
+            Dim o As Object = ends
+            Dim off As New TYFOffset With {.alive = True, .n = 1, .csys = -1}
+            off.p = o
+            Host005.Host.Model.SetFOffset(1, off)
+            Host005.Host.Model.NumberFOffsets = 1
+            Dim n As Integer = Host005.Host.OpenModelWindow()
+            p.DXUpdateWindowFromVB6(n, True, 0, 0.1, 0, 0)
+            p.RefreshWithoutSelectionFromVB6(n)
+            Dim meshes As List(Of DrawCall) = xMdi.GetChildForm(n).dx.m_D3DDev.DrawCalls.FindAll(Function(d) TypeOf d.Vertices Is CustomVertex.PositionNormalColored())
+            Assert.Equal(6, meshes.Count)
+            Dim c1 As CustomVertex.PositionNormalColored() = CType(meshes(1).Vertices, CustomVertex.PositionNormalColored())
+            Assert.Equal(0.82, c1.Min(Function(v) v.X), 3)
+            Assert.Equal(1.18, c1.Max(Function(v) v.X), 3)
+        Finally
+            HostJobsTests.Finish()
+        End Try
+    End Sub
+
 End Class
 
 ' The host's callback object for the window test: each Get*/get_* returns what the matching Set*/set_*

@@ -79,9 +79,10 @@ Public Structure TYFOffset
     <MarshalAs(UnmanagedType.VariantBool)> Dim alive As Boolean
     Dim n As Integer 'line object index
     ''' <summary>
-    ''' p has no fixed size here; its length is set where the array is allocated.
+    ''' p has no fixed size here; it is set where the array is allocated. Rows 1-3 are x, y, z and
+    ''' columns 1 and 2 the i-end and j-end offsets.
     ''' </summary>
-    Dim p() As Double 'offset percentage
+    Dim p(,) As Double 'offset percentage
     Dim csys As Integer 'coordinate system
     <MarshalAs(UnmanagedType.VariantBool)> Dim AutoBridge As Boolean 'true is the range comes from bridge object
     Dim BridgeObjectIndex As Integer 'object index
