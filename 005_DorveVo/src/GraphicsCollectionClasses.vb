@@ -417,8 +417,10 @@ Public Class GraphicsMeshCollection
     Public Function RemoveMesh(ByVal Index As Integer) As Boolean
         'Remove Mesh from collection
         If m_MeshIndex.Remove(Index) Then
-            m_Matrix.RemoveAt(m_MeshIndex.Keys.Where(Function(k) k < Index).Count())
-            m_Materials.RemoveAt(m_MeshIndex.Keys.Where(Function(k) k < Index).Count())
+            ' The mesh's position is the number of keys below it.
+            Dim Position As Integer = m_MeshIndex.Keys.Where(Function(k) k < Index).Count()
+            m_Matrix.RemoveAt(Position)
+            m_Materials.RemoveAt(Position)
         End If
         RemoveMesh = True
     End Function
