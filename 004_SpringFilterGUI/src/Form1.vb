@@ -366,8 +366,9 @@ Public Class Form1
 
     Private Sub extrCSV_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles extrSV.Click
         ' Only a path containing lower-case ".inp" runs the external extractor; otherwise the
-        ' plotted series is written out.
-        If fileinpg <> "" And fileinpg.Contains(".inp") Then
+        ' plotted series of the loaded file is written out.
+        If fileinpg <> "" AndAlso fileinpg.Contains(".inp") Then
+            If listb.SelectedIndex = -1 Then Exit Sub
             Dim temp As Integer
             If comboc.Checked = True Then
                 ' Combo spring names carry a one-character prefix that is removed before the
@@ -400,7 +401,7 @@ Public Class Form1
             If MessageBox.Show("CSV file created! Open it?", "Open results?", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then
                 Process.Start(IO.Path.GetDirectoryName(fileinpg) & IO.Path.DirectorySeparatorChar & IO.Path.GetFileNameWithoutExtension(fileinpg) & "_SDV_" & temp & ".csv")
             End If
-        Else
+        ElseIf fileinpg <> "" Then
             Dim r As String = listb.SelectedItem
             ' Writes the points currently in list, which belong to the spring last plotted.
             Dim sw As New IO.StreamWriter(IO.Path.GetDirectoryName(fileinpg) & IO.Path.DirectorySeparatorChar & IO.Path.GetFileNameWithoutExtension(fileinpg) & "_spring_" & r & ".csv", False)

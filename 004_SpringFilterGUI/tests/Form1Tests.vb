@@ -167,6 +167,12 @@ Public Class Form1Tests
         Assert.True(Drawing.Image.FromFile(target).Width > 0)
     End Sub
 
+    <Fact>
+    Public Sub ExtractBeforeAnyFileDoesNothing()
+        Handler("extrCSV_Click")
+        Assert.Empty(Directory.GetFiles(dir))
+    End Sub
+
     Private Sub WithAbaqusOnPath()
         Dim abaqus As String = Path.Combine(root, "stubs", "Abaqus")
         If Not Environment.GetEnvironmentVariable("PATH").StartsWith(abaqus) Then
@@ -191,6 +197,15 @@ Public Class Form1Tests
         AnswerNextDialog()
         Handler("extrCSV_Click")
         Assert.True(IO.File.Exists(Path.Combine(dir, "shake_SDV_12.csv")))
+    End Sub
+
+    <Fact>
+    Public Sub ExtractOfAComboJobBeforePickingASpringDoesNothing()
+        WithAbaqusOnPath()
+        Ctl(Of CheckBox)("comboc").Checked = True
+        Drop(Write("shake.inp", Inp))
+        Handler("extrCSV_Click")
+        Assert.Empty(Directory.GetFiles(dir, "*_SDV_*"))
     End Sub
 
     <Fact>
