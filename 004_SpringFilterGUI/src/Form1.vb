@@ -63,10 +63,10 @@ Public Class Form1
 
             If timeActive = True Then
                 Dim tslist As New PointPairList
-                For a As Integer = 1 To timeSerie.Count - 1
+                For a As Integer = 0 To timeSerie.Count - 1
                     ' Exact equality against the typed text, so the value entered must match a
-                    ' stored time exactly.
-                    If timeSerie(a) = timesel.Text Then
+                    ' stored time exactly; text that is not a number matches none.
+                    If IsNumeric(timesel.Text) AndAlso timeSerie(a) = timesel.Text Then
                         ' The index into the time list is also the index into vX/vY, so this
                         ' relies on each data row having added one time and one point per spring.
                         tslist.Add(tabelle(r).vX(a), tabelle(r).vY(a))

@@ -137,6 +137,22 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub GoWithTheFirstTimeMarksItsPoint()
+        LoadAndSelect(1)
+        Ctl(Of TextBox)("timesel").Text = "0"
+        Handler("findtime_event")
+        Assert.Equal(1, Ctl(Of ZedGraphControl)("zgc1").GraphPane.CurveList(1).Points.Count)
+    End Sub
+
+    <Fact>
+    Public Sub GoWithTextThatIsNoTimeMarksNothing()
+        LoadAndSelect(1)
+        Ctl(Of TextBox)("timesel").Text = "abc"
+        Handler("findtime_event")
+        Assert.Equal(0, Ctl(Of ZedGraphControl)("zgc1").GraphPane.CurveList(1).Points.Count)
+    End Sub
+
+    <Fact>
     Public Sub FindSelectsTheSpring()
         LoadAndSelect(1)
         Ctl(Of TextBox)("sprnum").Text = "L1"
