@@ -235,8 +235,7 @@ Public Class Form1
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles exportIMG.Click
         Dim myPane As GraphPane = zgc1.GraphPane
-        saveimage.ShowDialog()
-        If saveimage.FileName <> "" Then
+        If saveimage.ShowDialog() = Windows.Forms.DialogResult.OK Then
             myPane.GetImage().Save(saveimage.FileName)
         End If
     End Sub

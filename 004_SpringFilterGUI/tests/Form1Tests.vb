@@ -189,6 +189,18 @@ Public Class Form1Tests
         Assert.Empty(Directory.GetFiles(dir))
     End Sub
 
+    <Fact>
+    Public Sub CancelledExportKeepsTheEarlierImage()
+        LoadAndSelect(0)
+        Dim target As String = Path.Combine(dir, "plot.bmp")
+        Dim dialog As SaveFileDialog = CType(GetType(Form1).GetProperty("saveimage", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form), SaveFileDialog)
+        ' The name an earlier save left in the dialog; Cancel is pressed this time.
+        dialog.FileName = target
+        AnswerNextDialog(Sub(f) CType(GetType(FileDialog).GetField("cancelButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog), Button).PerformClick())
+        Handler("Button2_Click")
+        Assert.False(IO.File.Exists(target))
+    End Sub
+
     Private Sub WithAbaqusOnPath()
         Dim abaqus As String = Path.Combine(root, "stubs", "Abaqus")
         If Not Environment.GetEnvironmentVariable("PATH").StartsWith(abaqus) Then
