@@ -309,7 +309,7 @@ Public Class Form1
                 End If
             End If
 
-            fileinpg = My.Application.CommandLineArgs(0)
+            fileinpg = IO.Path.GetFullPath(My.Application.CommandLineArgs(0))
             Me.Cursor = Cursors.WaitCursor
             If IO.Path.GetExtension(fileinpg).ToLower = ".csv" Then
                 readCSV(fileinpg)

@@ -237,6 +237,29 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub ExtractAfterStartingOnAFileNameWritesBesideTheFile()
+        ' Starts the form on the command line "t-LINKS.csv hide 0" from the file's folder.
+        Dim app As Object = GetType(Form1).Assembly.GetType("SpringFilterGUI.My.MyProject").GetProperty("Application", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Dim commandLine As PropertyInfo = app.GetType().GetProperty("InternalCommandLine", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim oldArgs As Object = app.CommandLineArgs
+        Dim oldDir As String = Environment.CurrentDirectory
+        Try
+            Write("t-LINKS.csv", Links)
+            Environment.CurrentDirectory = dir
+            commandLine.SetValue(app, New ObjectModel.ReadOnlyCollection(Of String)({"t-LINKS.csv", "hide", "0"}))
+            form.Show()
+            Ctl(Of ListBox)("listb").SelectedIndex = 0
+            AnswerNextDialog()
+            Handler("extrCSV_Click")
+            Assert.True(IO.File.Exists(Path.Combine(dir, "t-LINKS_spring_F1-L1.csv")))
+        Finally
+            Environment.CurrentDirectory = oldDir
+            commandLine.SetValue(app, oldArgs)
+            form.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub CommandLineCsvReadsDotDecimalsUnderACommaCulture()
         ' Starts the form on the command line "<file> hide" with the thread in a comma-decimal culture.
         Dim app As Object = GetType(Form1).Assembly.GetType("SpringFilterGUI.My.MyProject").GetProperty("Application", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
