@@ -126,12 +126,10 @@ Public Class GraphicsMeshCollection
             index(i) = myIndices(i)
         Next i
         myMesh.UnlockIndexBuffer()
-        ' This is an Integer copy of the index list, handed to TessellateNPatches. The copy loop
-        ' starts at 1.
+        ' TessellateNPatches takes the face adjacency: for each edge of each face, the face that
+        ' shares it, or -1.
         ReDim myIndices2(3 * NumberFaces - 1)
-        For i = 1 To 3 * NumberFaces - 1
-            myIndices2(i) = myIndices(i)
-        Next i
+        myMesh.GenerateAdjacency(0.0!, myIndices2)
         ' Any failure in Clone or TessellateNPatches is swallowed. myMesh then holds the
         ' untessellated mesh if Clone failed, or the 32-bit clone if tessellation failed.
         Try

@@ -1,5 +1,6 @@
 ' Stands in for Managed DirectX (Microsoft.DirectX.Direct3D): meshes that keep their vertices and indices,
-' build box, sphere, cylinder and torus geometry, compute normals and intersect rays with their triangles.
+' build box, sphere, cylinder and torus geometry, compute normals, find the faces that share each edge
+' and intersect rays with their triangles.
 
 Imports System.Runtime.InteropServices
 
@@ -150,6 +151,28 @@ Namespace Microsoft.DirectX.Direct3D
                 Array.Copy(BitConverter.GetBytes(n.Z), 0, b, o + 8, 4)
             Next
             CopyInto(b, m_VertexBuffer.GetData())
+        End Sub
+
+        ''' <summary>Fills adjacency(3 * f + e) with the other face that has edge e of face f (corners e and e + 1,
+        ''' the last edge closing on corner 0), or -1. Two corners are one when they share a vertex or their
+        ''' positions are less than epsilon apart.</summary>
+        Public Sub GenerateAdjacency(ByVal epsilon As Single, ByVal adjacency As Integer())
+            Dim b As Byte() = VertexBytes()
+            Dim nv As Integer = NumberVertices, nf As Integer = NumberFaces
+            Dim same As Func(Of Integer, Integer, Boolean) = Function(i, j) i = j OrElse (i >= 0 AndAlso j >= 0 AndAlso i < nv AndAlso j < nv AndAlso (VertexPosition(b, i) - VertexPosition(b, j)).Length() < epsilon)
+            For f As Integer = 0 To nf - 1
+                For e As Integer = 0 To 2
+                    Dim a0 As Integer = Index(f * 3 + e), a1 As Integer = Index(f * 3 + (e + 1) Mod 3)
+                    adjacency(f * 3 + e) = -1
+                    For g As Integer = 0 To nf - 1
+                        If g = f OrElse adjacency(f * 3 + e) >= 0 Then Continue For
+                        For k As Integer = 0 To 2
+                            Dim b0 As Integer = Index(g * 3 + k), b1 As Integer = Index(g * 3 + (k + 1) Mod 3)
+                            If (same(a0, b0) AndAlso same(a1, b1)) OrElse (same(a0, b1) AndAlso same(a1, b0)) Then adjacency(f * 3 + e) = g : Exit For
+                        Next
+                    Next
+                Next
+            Next
         End Sub
 
         Public Sub DrawSubset(ByVal attributeID As Integer)
