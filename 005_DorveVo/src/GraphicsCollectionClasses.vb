@@ -369,18 +369,17 @@ Public Class GraphicsMeshCollection
         ' The click is clamped to the viewport, with Width and Height themselves allowed.
         If x > m_D3DDev.Viewport.Width Then x = m_D3DDev.Viewport.Width
         If y > m_D3DDev.Viewport.Height Then y = m_D3DDev.Viewport.Height
-        Dim pickRaySource As New Vector3(x, y, 0)
-        Dim pickRayTarget As New Vector3(x, y, 1)
-        ' The ray is unprojected through the device's current World transform. The per-mesh
-        ' matrices in m_Matrix are not applied, so each mesh is tested against its vertex
-        ' positions as stored.
-        pickRaySource.Unproject(m_D3DDev.Viewport, m_D3DDev.Transform.Projection, m_D3DDev.Transform.View, m_D3DDev.Transform.World)
-        pickRayTarget.Unproject(m_D3DDev.Viewport, m_D3DDev.Transform.Projection, m_D3DDev.Transform.View, m_D3DDev.Transform.World)
-        ' The ray runs from the near plane (z=0) toward the far plane (z=1).
-        Dim Direction As New Vector3(pickRayTarget.X - pickRaySource.X, pickRayTarget.Y - pickRaySource.Y, pickRayTarget.Z - pickRaySource.Z)
-        Direction.Normalize()
         For I As Integer = 0 To Size - 1
             Dim Mesh As Mesh = m_MeshIndex.ElementAt(I).Value
+            Dim pickRaySource As New Vector3(x, y, 0)
+            Dim pickRayTarget As New Vector3(x, y, 1)
+            ' Each mesh is drawn with its own matrix in m_Matrix as the World transform, so the
+            ' ray is unprojected through that matrix into the frame its vertices are stored in.
+            pickRaySource.Unproject(m_D3DDev.Viewport, m_D3DDev.Transform.Projection, m_D3DDev.Transform.View, m_Matrix(I))
+            pickRayTarget.Unproject(m_D3DDev.Viewport, m_D3DDev.Transform.Projection, m_D3DDev.Transform.View, m_Matrix(I))
+            ' The ray runs from the near plane (z=0) toward the far plane (z=1).
+            Dim Direction As New Vector3(pickRayTarget.X - pickRaySource.X, pickRayTarget.Y - pickRaySource.Y, pickRayTarget.Z - pickRaySource.Z)
+            Direction.Normalize()
             Dim Info As Direct3D.IntersectInformation
             Dim Hit As Boolean = Mesh.Intersect(pickRaySource, Direction, Info)
             If Hit Then

@@ -441,6 +441,19 @@ Public Class GraphicsTests
         End Using
     End Sub
 
+    ' A 1 x 1 x 1 box placed at (8, 8, 0) is picked where it is drawn, not at the origin.
+    <Fact>
+    Public Sub PickFindsAMeshWhereItsPlacementPutsIt()
+        Using pic As New PictureBox With {.Width = 400, .Height = 300}
+            Dim dx As GraphicsDX = NewView(pic, 3)
+            Dim gm As New GraphicsModel("box", dx.m_D3DDev)
+            gm.Meshes.AddBox(1, 1, 1, -1, 8, 8, 0)
+            Dim s As Double() = Screen(dx, 8, 8, 0), o As Double() = Screen(dx, 0, 0, 0), dist As Double
+            Assert.True(gm.Meshes.PerformHitTest(CInt(s(0)), CInt(s(1)), dist))
+            Assert.False(gm.Meshes.PerformHitTest(CInt(o(0)), CInt(o(1)), dist))
+        End Using
+    End Sub
+
     ' Lines, triangles and the ray tracer
 
     ' A window dragged from bottom right to top left around a line selects it.
