@@ -473,7 +473,7 @@ Public Class GraphicsTextCollection
             CurrentDXText = m_TextIndex.ElementAt(index).Value
         End Get
         Set(ByVal value As DXText)
-            m_TextIndex.Item(index) = value
+            m_TextIndex.Item(m_TextIndex.ElementAt(index).Key) = value
         End Set
     End Property
 #End Region
@@ -598,12 +598,12 @@ Public Class GraphicsPointCollection
 
     Default Public Property CurrentDXText(ByVal index As Integer) As DX2dPoint
         Get
-            ' Get reads by position, but Set writes by key. After a removal, the same index can
-            ' refer to two different entries.
+            ' Get and Set both take the index as a position in ascending key order, not the key
+            ' returned by the Add functions.
             CurrentDXText = m_2dTextIndex.ElementAt(index).Value
         End Get
         Set(ByVal value As DX2dPoint)
-            m_2dTextIndex.Item(index) = value
+            m_2dTextIndex.Item(m_2dTextIndex.ElementAt(index).Key) = value
         End Set
     End Property
 #End Region

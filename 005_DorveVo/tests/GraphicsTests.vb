@@ -454,6 +454,35 @@ Public Class GraphicsTests
         End Using
     End Sub
 
+    ' After a removal, a text read by position and written back at that position replaces that text only.
+    <Fact>
+    Public Sub TextWrittenAtAPositionAfterARemovalReplacesThatText()
+        Dim texts As New GraphicsTextCollection()
+        For Each t As String In New String() {"a", "b", "c"}
+            texts.AddOneText(t, 0, 0, 0, 1, 0, 0, 1, -1, 0)
+        Next
+        texts.RemoveText(0)
+        Dim item As GraphicsTextCollection.DXText = texts(1)
+        item.text = "d"
+        texts(1) = item
+        Assert.Equal(New String() {"b", "d"}, New String() {texts(0).text, texts(1).text})
+    End Sub
+
+    ' The same for a point: the one at position 1 takes the new colour, and no point is added.
+    <Fact>
+    Public Sub PointWrittenAtAPositionAfterARemovalReplacesThatPoint()
+        Dim points As New GraphicsPointCollection()
+        For c As Integer = 1 To 3
+            points.AddOne2dPoint(c, 0, 0, c)
+        Next
+        points.Remove2dPoint(0)
+        Dim item As GraphicsPointCollection.DX2dPoint = points(1)
+        item.color = 9
+        points(1) = item
+        Assert.Equal(New Integer() {2, 9}, New Integer() {points(0).color, points(1).color})
+        Assert.Equal(2, points.Size)
+    End Sub
+
     ' Lines, triangles and the ray tracer
 
     ' A window dragged from bottom right to top left around a line selects it.
