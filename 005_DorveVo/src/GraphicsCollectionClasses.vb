@@ -126,12 +126,10 @@ Public Class GraphicsMeshCollection
             index(i) = myIndices(i)
         Next i
         myMesh.UnlockIndexBuffer()
-        ' This is an Integer copy of the index list, handed to TessellateNPatches. The copy loop
-        ' starts at 1.
+        ' TessellateNPatches takes the face adjacency: for each edge of each face, the face that
+        ' shares it, or -1.
         ReDim myIndices2(3 * NumberFaces - 1)
-        For i = 1 To 3 * NumberFaces - 1
-            myIndices2(i) = myIndices(i)
-        Next i
+        myMesh.GenerateAdjacency(0.0!, myIndices2)
         ' Any failure in Clone or TessellateNPatches is swallowed. myMesh then holds the
         ' untessellated mesh if Clone failed, or the 32-bit clone if tessellation failed.
         Try
@@ -371,18 +369,17 @@ Public Class GraphicsMeshCollection
         ' The click is clamped to the viewport, with Width and Height themselves allowed.
         If x > m_D3DDev.Viewport.Width Then x = m_D3DDev.Viewport.Width
         If y > m_D3DDev.Viewport.Height Then y = m_D3DDev.Viewport.Height
-        Dim pickRaySource As New Vector3(x, y, 0)
-        Dim pickRayTarget As New Vector3(x, y, 1)
-        ' The ray is unprojected through the device's current World transform. The per-mesh
-        ' matrices in m_Matrix are not applied, so each mesh is tested against its vertex
-        ' positions as stored.
-        pickRaySource.Unproject(m_D3DDev.Viewport, m_D3DDev.Transform.Projection, m_D3DDev.Transform.View, m_D3DDev.Transform.World)
-        pickRayTarget.Unproject(m_D3DDev.Viewport, m_D3DDev.Transform.Projection, m_D3DDev.Transform.View, m_D3DDev.Transform.World)
-        ' The ray runs from the near plane (z=0) toward the far plane (z=1).
-        Dim Direction As New Vector3(pickRayTarget.X - pickRaySource.X, pickRayTarget.Y - pickRaySource.Y, pickRayTarget.Z - pickRaySource.Z)
-        Direction.Normalize()
         For I As Integer = 0 To Size - 1
             Dim Mesh As Mesh = m_MeshIndex.ElementAt(I).Value
+            Dim pickRaySource As New Vector3(x, y, 0)
+            Dim pickRayTarget As New Vector3(x, y, 1)
+            ' Each mesh is drawn with its own matrix in m_Matrix as the World transform, so the
+            ' ray is unprojected through that matrix into the frame its vertices are stored in.
+            pickRaySource.Unproject(m_D3DDev.Viewport, m_D3DDev.Transform.Projection, m_D3DDev.Transform.View, m_Matrix(I))
+            pickRayTarget.Unproject(m_D3DDev.Viewport, m_D3DDev.Transform.Projection, m_D3DDev.Transform.View, m_Matrix(I))
+            ' The ray runs from the near plane (z=0) toward the far plane (z=1).
+            Dim Direction As New Vector3(pickRayTarget.X - pickRaySource.X, pickRayTarget.Y - pickRaySource.Y, pickRayTarget.Z - pickRaySource.Z)
+            Direction.Normalize()
             Dim Info As Direct3D.IntersectInformation
             Dim Hit As Boolean = Mesh.Intersect(pickRaySource, Direction, Info)
             If Hit Then
@@ -476,7 +473,7 @@ Public Class GraphicsTextCollection
             CurrentDXText = m_TextIndex.ElementAt(index).Value
         End Get
         Set(ByVal value As DXText)
-            m_TextIndex.Item(index) = value
+            m_TextIndex.Item(m_TextIndex.ElementAt(index).Key) = value
         End Set
     End Property
 #End Region
@@ -601,12 +598,12 @@ Public Class GraphicsPointCollection
 
     Default Public Property CurrentDXText(ByVal index As Integer) As DX2dPoint
         Get
-            ' Get reads by position, but Set writes by key. After a removal, the same index can
-            ' refer to two different entries.
+            ' Get and Set both take the index as a position in ascending key order, not the key
+            ' returned by the Add functions.
             CurrentDXText = m_2dTextIndex.ElementAt(index).Value
         End Get
         Set(ByVal value As DX2dPoint)
-            m_2dTextIndex.Item(index) = value
+            m_2dTextIndex.Item(m_2dTextIndex.ElementAt(index).Key) = value
         End Set
     End Property
 #End Region
