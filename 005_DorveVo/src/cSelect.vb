@@ -643,11 +643,11 @@ Public Class cSelect
 #Region "Gen Ref Line Click Functions"
 
     ''' <summary>
-    ''' ModelPixelsPerUnitPW is typed Integer here, so a Double argument is rounded on the way in.
+    ''' ModelPixelsPerUnitPW is the present window's scale, passed on unrounded to Get3dFromPlane.
     ''' </summary>
     Public Shared Function FindGenRefLineClick(ByRef ipw As Integer, ByRef x As Double, ByRef y As Double, _
                                                    ByRef OneGenRefLine As DorveVo.SAP2000Form.S_GenRefLine, ByRef Distance As Double, ByRef RD As Double, ByRef dM As Double, _
-    ByRef AvgZ As Double, ByRef GenRefLineStation As Double, ByVal ModelPixelsPerUnitPW As Integer, _
+    ByRef AvgZ As Double, ByRef GenRefLineStation As Double, ByVal ModelPixelsPerUnitPW As Double, _
                                                    ByVal ws As DorveVo.SAP2000Form.WINDOWSTATEARRAY) As Boolean
 
         FindGenRefLineClick = False

@@ -413,4 +413,37 @@ Public Class HostJobsTests
         End Try
     End Sub
 
+    ' A click near a gen ref line in a 3D view drawn at 0.4 pixels per unit. The line runs from
+    ' (0, 0, 3) to (12, 0, 3); the click lands 0.1 from point 3 at (6, 0, 3), within the scale, so
+    ' it is lifted to that point and the station is 6.
+    <Fact>
+    Public Sub GenRefLineClickBelowHalfAPixelPerUnitFindsTheStation()
+        Dim p As DorveVo.Interop.MainForm = Start("SAP2000")
+        Try
+            Dim n As Integer
+            p.AddOneChildFormFromVB6("Plan", n)
+            Dim w As SAP2000Form.WINDOWSTATEARRAY = Host005.Host.Model.GetOneWs(n)
+            w.Display.Orthoview = eOrthoView.ViewNone
+            w.Display.CT(1) = 1 : w.Display.CT(2) = 0 : w.Display.CT(3) = 0
+            w.Display.st(1) = 0 : w.Display.st(2) = 1 : w.Display.st(3) = 0
+            Host005.Host.Model.SetOneWs(n, w)
+            cSapDataStructures.GetWs()
+            ' The global system, in which the line is given.
+            Dim cs As New SAP2000Form.COORDSYSTEMARRAY
+            ReDim cs.T(3, 3) : cs.T(1, 1) = 1 : cs.T(2, 2) = 1 : cs.T(3, 3) = 1
+            Host005.Host.Model.SetCoordSystem(1, cs)
+            Dim g As New SAP2000Form.S_GenRefLine
+            g.CSys = 1
+            g.NumberDrawingPoints = 2 : ReDim g.DrawingPoint(2)
+            g.DrawingPoint(1).z = 3 : g.DrawingPoint(2).x = 12 : g.DrawingPoint(2).z = 3
+            g.NumberDiscPointPlans = 2 : ReDim g.DiscPointPlan(2)
+            g.DiscPointPlan(2).x = 12 : g.DiscPointPlan(2).s = 12
+            Dim x As Double = 6.1, y As Double = 0.05, distance, rd, avgZ, station As Double, dM As Double = 0.5
+            Assert.True(cSelect.FindGenRefLineClick(n, x, y, g, distance, rd, dM, avgZ, station, 0.4, w))
+            Assert.Equal(6.0, station, 6)
+        Finally
+            Finish()
+        End Try
+    End Sub
+
 End Class
