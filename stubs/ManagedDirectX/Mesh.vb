@@ -153,23 +153,34 @@ Namespace Microsoft.DirectX.Direct3D
             CopyInto(b, m_VertexBuffer.GetData())
         End Sub
 
-        ''' <summary>Fills adjacency(3 * f + e) with the other face that has edge e of face f (corners e and e + 1,
-        ''' the last edge closing on corner 0), or -1. Two corners are one when they share a vertex or their
-        ''' positions are less than epsilon apart.</summary>
+        ''' <summary>Fills adjacency(3 * f + e) with another face that has edge e of face f (corners e and e + 1,
+        ''' the last edge closing on corner 0), or -1. Two corners are one when they share a vertex or a position;
+        ''' with epsilon above 0, positions are first rounded to steps of epsilon.</summary>
         Public Sub GenerateAdjacency(ByVal epsilon As Single, ByVal adjacency As Integer())
             Dim b As Byte() = VertexBytes()
-            Dim nv As Integer = NumberVertices, nf As Integer = NumberFaces
-            Dim same As Func(Of Integer, Integer, Boolean) = Function(i, j) i = j OrElse (i >= 0 AndAlso j >= 0 AndAlso i < nv AndAlso j < nv AndAlso (VertexPosition(b, i) - VertexPosition(b, j)).Length() < epsilon)
-            For f As Integer = 0 To nf - 1
+            Dim corner(NumberVertices - 1) As Integer
+            Dim seen As New Dictionary(Of Tuple(Of Single, Single, Single), Integer)
+            For i As Integer = 0 To NumberVertices - 1
+                Dim p As Vector3 = VertexPosition(b, i)
+                If epsilon > 0 Then p = New Vector3(CSng(Math.Round(p.X / epsilon)), CSng(Math.Round(p.Y / epsilon)), CSng(Math.Round(p.Z / epsilon)))
+                Dim key As Tuple(Of Single, Single, Single) = Tuple.Create(p.X, p.Y, p.Z)
+                If Not seen.TryGetValue(key, corner(i)) Then seen.Add(key, i) : corner(i) = i
+            Next
+            Dim edgeKey As Func(Of Integer, Integer, Tuple(Of Integer, Integer)) =
+                Function(f, e) Tuple.Create(Math.Min(corner(Index(f * 3 + e)), corner(Index(f * 3 + (e + 1) Mod 3))),
+                                            Math.Max(corner(Index(f * 3 + e)), corner(Index(f * 3 + (e + 1) Mod 3))))
+            Dim edgeFaces As New Dictionary(Of Tuple(Of Integer, Integer), List(Of Integer))
+            For f As Integer = 0 To NumberFaces - 1
                 For e As Integer = 0 To 2
-                    Dim a0 As Integer = Index(f * 3 + e), a1 As Integer = Index(f * 3 + (e + 1) Mod 3)
+                    If Not edgeFaces.ContainsKey(edgeKey(f, e)) Then edgeFaces.Add(edgeKey(f, e), New List(Of Integer))
+                    edgeFaces(edgeKey(f, e)).Add(f)
+                Next
+            Next
+            For f As Integer = 0 To NumberFaces - 1
+                For e As Integer = 0 To 2
                     adjacency(f * 3 + e) = -1
-                    For g As Integer = 0 To nf - 1
-                        If g = f OrElse adjacency(f * 3 + e) >= 0 Then Continue For
-                        For k As Integer = 0 To 2
-                            Dim b0 As Integer = Index(g * 3 + k), b1 As Integer = Index(g * 3 + (k + 1) Mod 3)
-                            If (same(a0, b0) AndAlso same(a1, b1)) OrElse (same(a0, b1) AndAlso same(a1, b0)) Then adjacency(f * 3 + e) = g : Exit For
-                        Next
+                    For Each g As Integer In edgeFaces(edgeKey(f, e))
+                        If g <> f Then adjacency(f * 3 + e) = g : Exit For
                     Next
                 Next
             Next
