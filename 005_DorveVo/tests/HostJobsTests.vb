@@ -31,12 +31,13 @@ Public Class HostJobsTests
         Return CType(CType(Ctl("msMain"), MenuStrip).Items(name), ToolStripMenuItem)
     End Function
 
-    ''' <summary>Opens a model window in plan view (screen x, y are the model's x, y), drawn in GDI+.</summary>
-    Private Shared Function PlanWindow(ByVal p As DorveVo.Interop.MainForm) As Integer
+    ''' <summary>Opens a model window that shows the plan (screen x, y are the model's x, y), drawn in GDI+,
+    ''' as a plan view unless another view is asked for.</summary>
+    Private Shared Function PlanWindow(ByVal p As DorveVo.Interop.MainForm, Optional ByVal view As eOrthoView = eOrthoView.Pers) As Integer
         Dim n As Integer
         p.AddOneChildFormFromVB6("Plan", n)
         Dim w As SAP2000Form.WINDOWSTATEARRAY = Host005.Host.Model.GetOneWs(n)
-        w.Display.Orthoview = eOrthoView.Pers
+        w.Display.Orthoview = view
         w.Display.CT(1) = 1 : w.Display.CT(2) = 0 : w.Display.CT(3) = 0
         w.Display.st(1) = 0 : w.Display.st(2) = 1 : w.Display.st(3) = 0
         Host005.Host.Model.SetOneWs(n, w)
@@ -420,14 +421,8 @@ Public Class HostJobsTests
     Public Sub GenRefLineClickBelowHalfAPixelPerUnitFindsTheStation()
         Dim p As DorveVo.Interop.MainForm = Start("SAP2000")
         Try
-            Dim n As Integer
-            p.AddOneChildFormFromVB6("Plan", n)
+            Dim n As Integer = PlanWindow(p, eOrthoView.ViewNone)
             Dim w As SAP2000Form.WINDOWSTATEARRAY = Host005.Host.Model.GetOneWs(n)
-            w.Display.Orthoview = eOrthoView.ViewNone
-            w.Display.CT(1) = 1 : w.Display.CT(2) = 0 : w.Display.CT(3) = 0
-            w.Display.st(1) = 0 : w.Display.st(2) = 1 : w.Display.st(3) = 0
-            Host005.Host.Model.SetOneWs(n, w)
-            cSapDataStructures.GetWs()
             ' The global system, in which the line is given.
             Dim cs As New SAP2000Form.COORDSYSTEMARRAY
             ReDim cs.T(3, 3) : cs.T(1, 1) = 1 : cs.T(2, 2) = 1 : cs.T(3, 3) = 1

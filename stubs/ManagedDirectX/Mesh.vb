@@ -172,8 +172,9 @@ Namespace Microsoft.DirectX.Direct3D
             Dim edgeFaces As New Dictionary(Of Tuple(Of Integer, Integer), List(Of Integer))
             For f As Integer = 0 To NumberFaces - 1
                 For e As Integer = 0 To 2
-                    If Not edgeFaces.ContainsKey(edgeKey(f, e)) Then edgeFaces.Add(edgeKey(f, e), New List(Of Integer))
-                    edgeFaces(edgeKey(f, e)).Add(f)
+                    Dim key As Tuple(Of Integer, Integer) = edgeKey(f, e)
+                    If Not edgeFaces.ContainsKey(key) Then edgeFaces.Add(key, New List(Of Integer))
+                    edgeFaces(key).Add(f)
                 Next
             Next
             For f As Integer = 0 To NumberFaces - 1
