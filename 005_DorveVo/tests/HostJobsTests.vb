@@ -268,16 +268,7 @@ Public Class HostJobsTests
     Public Sub ClickOnAFrameInPlanSelectsIt()
         Dim p As DorveVo.Interop.MainForm = Start("SAP2000")
         Try
-            Dim n As Integer
-            p.AddOneChildFormFromVB6("Plan", n)
-            ' Plan view: screen x, y are the model's x, y.
-            Dim w As SAP2000Form.WINDOWSTATEARRAY = Host005.Host.Model.GetOneWs(n)
-            w.Display.Orthoview = eOrthoView.Pers
-            w.Display.CT(1) = 1 : w.Display.CT(2) = 0 : w.Display.CT(3) = 0
-            w.Display.st(1) = 0 : w.Display.st(2) = 1 : w.Display.st(3) = 0
-            Host005.Host.Model.SetOneWs(n, w)
-            cSapDataStructures.GetWs()
-            p.DrawingStartFromVB6(n, 0, 3, False, 0.1, &HFFFFFF, &HFFFFFF, &HFFFFFF, &HFFFFFF, -1, 7, -1, 6, 0, False)
+            Dim n As Integer = PlanWindow(p)
             Dim x As Double = 3, y As Double = 0.02
             p.FindObjectAtClick(n, x, y, "All")
             Assert.Equal("LineObject", Host005.Host.Model.HighlitedObjectType)
@@ -291,16 +282,8 @@ Public Class HostJobsTests
     Public Sub CursorNearAPointInPlanSnapsToIt()
         Dim p As DorveVo.Interop.MainForm = Start("SAP2000")
         Try
-            Dim n As Integer
-            p.AddOneChildFormFromVB6("Plan", n)
-            Dim w As SAP2000Form.WINDOWSTATEARRAY = Host005.Host.Model.GetOneWs(n)
-            w.Display.Orthoview = eOrthoView.Pers
-            w.Display.CT(1) = 1 : w.Display.CT(2) = 0 : w.Display.CT(3) = 0
-            w.Display.st(1) = 0 : w.Display.st(2) = 1 : w.Display.st(3) = 0
-            Host005.Host.Model.SetOneWs(n, w)
-            cSapDataStructures.GetWs()
+            Dim n As Integer = PlanWindow(p)
             Host005.Host.Model.SnapToColumn = True
-            p.DrawingStartFromVB6(n, 0, 3, False, 0.1, &HFFFFFF, &HFFFFFF, &HFFFFFF, &HFFFFFF, -1, 7, -1, 6, 0, False)
             ' Point 3 of the model file is at (6, 0, 3).
             Dim x As Double = 6.02, y As Double = 0.01, cx As Double, cy As Double, cz As Double, label As String = ""
             p.DoSnapVB6(n, x, y, cx, cy, cz, label)
